@@ -19,7 +19,7 @@ Public Module モジュール
         Dim HaveCash As Integer       '金額'
     End Structure
 
-    Public Structure Item
+    Private Structure Item
         Dim ItemName As String   '項目名'
     End Structure
 
@@ -42,7 +42,7 @@ Public Module モジュール
     ''' One DataSet shared by the whole program through this module; it stays Nothing until some
     ''' code assigns it.
     ''' </summary>
-    Public CustmerData As 家計簿Alfa.顧客DataSet
+    Public CustmerData As System.Data.DataSet
 
 #End Region
 

@@ -1,0 +1,58 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Shared by the tests: a book in the layout MakeNewBook writes, and a way to drive a modal
+''' dialog. The program's globals are shared, so the tests run one at a time.
+''' </summary>
+Public Module TestSupport
+
+    ''' <summary>
+    ''' Sets the globals that FormMain_Load sets from the program's own assembly version.
+    ''' </summary>
+    Public Sub UseProgramVersion()
+        Dim v As Version = GetType(家計簿.FormMain).Assembly.GetName().Version
+        MajorVersion = v.Major
+        MinorVersion = v.Minor
+    End Sub
+
+    ''' <summary>
+    ''' A new folder for one test, named with backslashes as the program joins paths.
+    ''' </summary>
+    Public Function NewFolder() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "kakeibo-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Return folder.Replace("/", "\")
+    End Function
+
+    ''' <summary>
+    ''' Writes a catalog and its twelve empty month files as MakeNewBook does, and returns the
+    ''' catalog's full name.
+    ''' </summary>
+    Public Function MakeBook(ByVal folder As String, ByVal year As Integer) As String
+        Dim catalog As String = folder & "\book.bhk"
+        Dim lines As New List(Of String) From {"家計簿V" & MajorVersion, "Create = " & Date.Now, CStr(year)}
+        For m As Integer = 1 To 12
+            lines.Add("book" & year & Format(m, "00") & ".txt")
+            File.WriteAllLines(folder & "\book" & year & Format(m, "00") & ".txt",
+                {"家計簿V" & MajorVersion, "Create = " & Date.Now, "Update = " & Date.Now, CStr(m), "0", "0", "0", "0", "0"})
+        Next
+        File.WriteAllLines(catalog, lines)
+        Return catalog
+    End Function
+
+    ''' <summary>
+    ''' Shows the dialog modally and, once it is up, runs act on the UI thread (for example,
+    ''' fill the controls and click OK). Closes the dialog if act left it open.
+    ''' </summary>
+    Public Function ShowAndDo(ByVal dialog As Form, ByVal act As Action) As DialogResult
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               act()
+                               If dialog.Visible Then dialog.Close()
+                           End Sub
+        t.Start()
+        Return dialog.ShowDialog()
+    End Function
+
+End Module
