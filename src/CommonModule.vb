@@ -738,17 +738,18 @@ Module CommonModule
     End Function
 
     ''' <summary>
-    ''' "C:\a\b.txt" gives "C:\a". A name without "\" is returned whole as the folder.
+    ''' "C:\a\b.txt" gives "C:\a"; a "/" in the name (Mono's file dialogs) counts as "\". A name
+    ''' without either is returned whole as the folder.
     ''' </summary>
     Function GetFolderName(ByVal fName As String) As String
-        GetFolderName = GetBeforeLast(fName, CChar("\"))
+        GetFolderName = GetBeforeLast(Replace(fName, "/", "\"), CChar("\"))
     End Function
 
     ''' <summary>
-    ''' "C:\a\b.txt" gives "b.txt". A name without "\" gives "".
+    ''' "C:\a\b.txt" gives "b.txt", and so does "/a/b.txt". A name without "\" or "/" gives "".
     ''' </summary>
     Function GetFileName(ByVal fName As String) As String
-        GetFileName = GetFollowLast(fName, CChar("\"))
+        GetFileName = GetFollowLast(Replace(fName, "/", "\"), CChar("\"))
     End Function
 
     ''' <summary>
@@ -1962,4 +1963,109 @@ Module CommonModule
         colorCode = Color.FromArgb(Red, Green, Blue)
         Return colorCode
     End Function
+
+    ''' <summary>
+    ''' Reads one value of the settings file IniFileName; a missing file, section or key gives
+    ''' DefaultValue.
+    ''' </summary>
+    Private Function ReadIniValue(ByVal Section As String, ByVal Key As String, ByVal DefaultValue As String) As String
+        Dim buf As String = Space(512)
+        Dim n As Integer
+        n = GetPrivateProfileString(Section, Key, DefaultValue & "", buf, Len(buf), IniFileName & "")
+        Return Left(buf, n)
+    End Function
+
+    ''' <summary>
+    ''' Writes one value of the settings file IniFileName. The arguments are handed on as
+    ''' copies, since the KERNEL32.DLL stand-in blanks the non-ASCII strings it is given (stubs/).
+    ''' </summary>
+    Private Sub WriteIniValue(ByVal Section As String, ByVal Key As String, ByVal Value As String)
+        WritePrivateProfileString(Section, Key, Value & "", IniFileName & "")
+    End Sub
+
+    ''' <summary>
+    ''' 初期設定ファイル読み込み: every setting keeps the value it already has where the file has
+    ''' none, so the defaults set before the call stay when there is no file.
+    ''' </summary>
+    Public Sub ReadIniFile()
+        Dim i As Integer
+
+        ' 最後に開いた家計簿
+        CatalogFolder = ReadIniValue("File", "CatalogFolder", CatalogFolder)
+        CatalogFileName = ReadIniValue("File", "CatalogFileName", CatalogFileName)
+        ' 暦と元号
+        CalenderType = ReadIniValue("Calender", "CalenderType", CalenderType)
+        YearCounts = Val(ReadIniValue("Calender", "YearCounts", Str(YearCounts)))
+        ReDim Preserve YearName(YearCounts - 1)
+        ReDim Preserve YearBegin(YearCounts - 1)
+        For i = 0 To YearCounts - 1
+            YearName(i) = ReadIniValue("Calender", "YearName" & Format(i), YearName(i))
+            YearBegin(i) = Val(ReadIniValue("Calender", "YearBegin" & Format(i), Str(YearBegin(i))))
+        Next
+        ' 消費税と電卓
+        TaxRate = Val(ReadIniValue("Calcurater", "TaxRate", Str(TaxRate)))
+        CalcRound = ReadIniValue("Calcurater", "CalcRound", CalcRound)
+        SubOrders = Val(ReadIniValue("Calcurater", "SubOrders", Str(SubOrders)))
+        ' 印刷
+        LeftMargin = Val(ReadIniValue("Print", "LeftMargin", Str(LeftMargin)))
+        RightMargin = Val(ReadIniValue("Print", "RightMargin", Str(RightMargin)))
+        TopMargin = Val(ReadIniValue("Print", "TopMargin", Str(TopMargin)))
+        BottomMargin = Val(ReadIniValue("Print", "BottomMargin", Str(BottomMargin)))
+        PrtLandscape = ReadIniValue("Print", "PrtLandscape", PrtLandscape) = "True"
+        PrinterName = ReadIniValue("Print", "PrinterName", PrinterName)
+        AccountDirection = ReadIniValue("Print", "AccountDirection", AccountDirection) = "True"
+        DepositDirection = ReadIniValue("Print", "DepositDirection", DepositDirection) = "True"
+        CreditDirection = ReadIniValue("Print", "CreditDirection", CreditDirection) = "True"
+        CashDirection = ReadIniValue("Print", "CashDirection", CashDirection) = "True"
+        TableDirection = ReadIniValue("Print", "TableDirection", TableDirection) = "True"
+        SettleDirection = ReadIniValue("Print", "SettleDirection", SettleDirection) = "True"
+        AssetDirection = ReadIniValue("Print", "AssetDirection", AssetDirection) = "True"
+        TotalSDirection = ReadIniValue("Print", "TotalSDirection", TotalSDirection) = "True"
+        TotalADirection = ReadIniValue("Print", "TotalADirection", TotalADirection) = "True"
+        TotalBDirection = ReadIniValue("Print", "TotalBDirection", TotalBDirection) = "True"
+        TotalDDirection = ReadIniValue("Print", "TotalDDirection", TotalDDirection) = "True"
+        AddCurrentDate = ReadIniValue("Print", "AddCurrentDate", AddCurrentDate) = "True"
+        SkipNoData = ReadIniValue("Print", "SkipNoData", SkipNoData) = "True"
+        ChangePage = ReadIniValue("Print", "ChangePage", ChangePage) = "True"
+    End Sub
+
+    ''' <summary>
+    ''' 初期設定ファイル書き込み: the same settings that ReadIniFile reads. Numbers are written
+    ''' with Str, which, like Val, always uses "." for decimals.
+    ''' </summary>
+    Public Sub WriteIniFile()
+        Dim i As Integer
+
+        WriteIniValue("File", "CatalogFolder", CatalogFolder)
+        WriteIniValue("File", "CatalogFileName", CatalogFileName)
+        WriteIniValue("Calender", "CalenderType", CalenderType)
+        WriteIniValue("Calender", "YearCounts", Trim(Str(YearCounts)))
+        For i = 0 To YearCounts - 1
+            WriteIniValue("Calender", "YearName" & Format(i), YearName(i))
+            WriteIniValue("Calender", "YearBegin" & Format(i), Trim(Str(YearBegin(i))))
+        Next
+        WriteIniValue("Calcurater", "TaxRate", Trim(Str(TaxRate)))
+        WriteIniValue("Calcurater", "CalcRound", CalcRound)
+        WriteIniValue("Calcurater", "SubOrders", Trim(Str(SubOrders)))
+        WriteIniValue("Print", "LeftMargin", Trim(Str(LeftMargin)))
+        WriteIniValue("Print", "RightMargin", Trim(Str(RightMargin)))
+        WriteIniValue("Print", "TopMargin", Trim(Str(TopMargin)))
+        WriteIniValue("Print", "BottomMargin", Trim(Str(BottomMargin)))
+        WriteIniValue("Print", "PrtLandscape", PrtLandscape)
+        WriteIniValue("Print", "PrinterName", PrinterName)
+        WriteIniValue("Print", "AccountDirection", AccountDirection)
+        WriteIniValue("Print", "DepositDirection", DepositDirection)
+        WriteIniValue("Print", "CreditDirection", CreditDirection)
+        WriteIniValue("Print", "CashDirection", CashDirection)
+        WriteIniValue("Print", "TableDirection", TableDirection)
+        WriteIniValue("Print", "SettleDirection", SettleDirection)
+        WriteIniValue("Print", "AssetDirection", AssetDirection)
+        WriteIniValue("Print", "TotalSDirection", TotalSDirection)
+        WriteIniValue("Print", "TotalADirection", TotalADirection)
+        WriteIniValue("Print", "TotalBDirection", TotalBDirection)
+        WriteIniValue("Print", "TotalDDirection", TotalDDirection)
+        WriteIniValue("Print", "AddCurrentDate", AddCurrentDate)
+        WriteIniValue("Print", "SkipNoData", SkipNoData)
+        WriteIniValue("Print", "ChangePage", ChangePage)
+    End Sub
 End Module
