@@ -219,6 +219,9 @@ Partial Module DisplayModule
             FormMain.VScrollBar1.Height = FormMain.PictureBox1.Height
             FormMain.VScrollBar1.Top = FormMain.PictureBox1.Top
             FormMain.VScrollBar1.Left = FormMain.PictureBox1.Left + FormMain.PictureBox1.Width
+            ' The width was set twice above; under Mono each change repaints the whole box later,
+            ' over the grid, so that repaint is done now, before the drawing.
+            FormMain.PictureBox1.Update()
             ' Right-aligns the combo panel with the data area, which starts after the button
             ' panel.
             FormMain.ComboPanel.Left = FormMain.PanelButtons.Width + PanelDataWidth - FormMain.ComboPanel.Width
