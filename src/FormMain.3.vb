@@ -108,8 +108,6 @@ Partial Public Class FormMain
 
                     '合計資産を表示
                     DisplayAssetsTotals()
-                ' TotalBudgets and TotalDiffer share SetupBudgetTable and differ only in the
-                ' top-row variable passed.
                 Case TotalBudgets
                     'テーブルのセットアップ
                     If DispReady = False Then SetupBudgetTable(TotalBudgetTop)
@@ -118,7 +116,7 @@ Partial Public Class FormMain
                     DisplayBudgetTotals()
                 Case TotalDiffer
                     'テーブルのセットアップ
-                    If DispReady = False Then SetupBudgetTable(TotalDifferTop)
+                    If DispReady = False Then SetupDifferTable(TotalDifferTop)
 
                     '合計差額を表示
                     DisplayDifferTotals()

@@ -190,8 +190,8 @@ Partial Public Class FormMain
 
     Private Sub ViewTableDifferMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewTableDifferMenu.Click
         ToolsUndoMenu.Enabled = False
-        InitTable(TotalBudgets)
-        SetupBudgetTable(TotalBudgetTop)
+        InitTable(TotalDiffer)
+        SetupDifferTable(TotalDifferTop)
         Timer1.Enabled = True
     End Sub
 

@@ -114,7 +114,7 @@ Partial Public Class FormMain
                     KeepSetting()                       ' 繰り越しの為の情報を残す
                     ' The year and month are switched before the new book is made and read. The
                     ' January data saved below therefore goes to DataFileName(0).
-                    ToYear = CurrentYear                ' 繰越し年度を設定する（現在の製作年度＋１）
+                    ToYear = ToYear + 1                 ' 繰越し年度を設定する（現在の製作年度＋１）
                     ToMonth = 1                         ' 年が変わった時は１月とする
                     If MakeNewBook() = True Then        ' 新しい年度での帳簿作成
                         ReadBook(CatalogFolder + CatalogFileName)  ' 帳簿の読込
@@ -124,6 +124,7 @@ Partial Public Class FormMain
                             RestoreBook(True)           ' 書き込みエラーの時は戻す
                         End If
                     Else
+                        ToYear = ToYear - 1             ' 繰越し年度を元に戻す
                         RestoreBook(True)               ' 読込エラーの時は戻す
                     End If
                 Else
