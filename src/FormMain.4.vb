@@ -52,7 +52,7 @@ Partial Public Class FormMain
                 ReDim PrintItemsTables(I).Residual(J - 1)
                 ReDim PrintItemsTables(I).Comment(J - 1)
                 PrintItemsTables(I).Code = mName
-                PrintItemsTables(I).Budget = Bank(I).InitialAccount
+                PrintItemsTables(I).Budget = Card(I).InitialResidue
                 PrintItemsTables(I).InTotals = 0
                 PrintItemsTables(I).OutTotals = 0
                 J = 0

@@ -154,6 +154,7 @@ Partial Public Class FormMain
                         ' The row count is the longer of the income and payment lists, each
                         ' counted with one extra row.
                         PrintRows = Math.Max(IncomeCounts + 1, PaymentCounts + 1) '収入と支出の多い方
+                        PrintChars = stChars * 2 '左右に２つの表
                         PrintSize = stpColSize.Clone
                         '印刷されるサイズを計算する
                         PrtFontSize = Math.Round(PrintWidth * 10 / (FontWidth * PrintChars), 1) '印刷文字サイズ
@@ -182,6 +183,7 @@ Partial Public Class FormMain
                         ReDim PrintTitle(stCols)
                         PrintCols = stCols
                         PrintRows = Math.Max(BankCounts + 1, CardCounts + 1) '貯金と取崩の多い方
+                        PrintChars = stChars * 2 '左右に２つの表
                         PrintSize = stpColSize.Clone
                         '印刷されるサイズを計算する
                         PrtFontSize = Math.Round(PrintWidth * 10 / (FontWidth * PrintChars), 1) '印刷文字サイズ

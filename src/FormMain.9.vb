@@ -6,6 +6,7 @@ Partial Public Class FormMain
         Dim i As Integer
 
         'プリンタの設定
+        PrintDocument1.DefaultPageSettings.Landscape = PrtLandscape
         PrintDialog1.Document = PrintDocument1
         PrintDialog1.AllowPrintToFile = True
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then

@@ -60,6 +60,7 @@ Public Class PrintDataDialog
         ' "9.9".
         RightMargin = CShort(Math.Round(RM / 0.254, 1))
         TopMargin = CShort(Math.Round(TM / 0.254, 1))
+        BottomMargin = CShort(Math.Round(BM / 0.254, 1))
 
         ' A combo index plus one gives the 1-based entry number or day.
         FirstPrintNumber = (FirstNumCombo.SelectedIndex + 1)
@@ -88,6 +89,7 @@ Public Class PrintDataDialog
         Else
             PrtLandscape = True
         End If
+        AddCurrentDate = CheckBox1.Checked
 
         ' ダイアログ ボックスを閉じます
         DialogResult = System.Windows.Forms.DialogResult.OK
