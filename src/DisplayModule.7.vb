@@ -302,9 +302,10 @@ Partial Module DisplayModule
     ''' <summary>
     ''' Draws one yearly settlement row: the name, twelve month amounts and a yearly total in column
     ''' 13. The rows DivLine1 and DivLine2 are section headings and get TotalTitlecolor in every
-    ''' cell. Unlike the other rows, negative amounts here stay black.
+    ''' cell. Unlike the other rows, negative amounts here stay black, unless MinusRed is set (the
+    ''' 予実一覧表, whose differences share this layout).
     ''' </summary>
-    Private Sub WriteSettleTotal(ByVal g As Graphics, ByVal cd As Integer, ByVal Row As Integer)
+    Private Sub WriteSettleTotal(ByVal g As Graphics, ByVal cd As Integer, ByVal Row As Integer, Optional ByVal MinusRed As Boolean = False)
         Dim DispFont As Font
         Dim Text As String
         Dim i As Integer
@@ -353,7 +354,7 @@ Partial Module DisplayModule
             End If
             x = yColPos(i + 1) + w4p
             y = LineHeight * (Row + 1) - h1p25
-            g.DrawString(Text, DispFont, Brushes.Black, x, y)
+            g.DrawString(Text, DispFont, If(MinusRed And YearSettleTotals(cd).Munth(i) < 0, Brushes.Red, Brushes.Black), x, y)
         Next
 
         '集計
@@ -372,7 +373,7 @@ Partial Module DisplayModule
         End If
         x = yColPos(13) + w4p
         y = LineHeight * (Row + 1) - h1p25
-        g.DrawString(Text, DispFont, Brushes.Black, x, y)
+        g.DrawString(Text, DispFont, If(MinusRed And YearSettleTotals(cd).Total < 0, Brushes.Red, Brushes.Black), x, y)
 
     End Sub
 
@@ -500,87 +501,11 @@ Partial Module DisplayModule
     End Sub
 
     ''' <summary>
-    ''' 予実一覧表の１行（SetupDifferTable が YearSettleTotals に残した実績と予算の差額）を、
-    ''' 年次集計表と同じ列・フォント・色で表示する。負の差額（月ごと・集計）は赤で表示する。
+    ''' 予実一覧表の１行：SetupDifferTable が YearSettleTotals に残した実績と予算の差額を、
+    ''' 年次集計表と同じ形で表示する。負の差額は赤で表示する。
     ''' </summary>
     Private Sub WriteDifferTotal(ByVal g As Graphics, ByVal cd As Integer, ByVal Row As Integer)
-        Dim DispFont As Font
-        Dim Text As String
-        Dim i As Integer
-        Dim x As Integer, y As Integer
-        Dim w As Integer, h As Integer
-        Dim c As Color
-        Dim w4p As Integer
-        Dim h1p25 As Integer
-
-        '表示フォントの設定
-        DispFont = New Font(myFontName, SettleFontSize, FontStyle.Regular)
-
-        '表示位置微調整用
-        w4p = PixelCount(SettleFontSize, 0.15)
-        h1p25 = PixelCount(SettleFontSize, 1.25)
-
-        '項目
-        x = yColPos(0) + 1
-        y = LineHeight * Row + 1
-        w = PixelCount(SettleFontSize, yColSize(0)) - 1
-        h = LineHeight - 2
-
-        If cd = DivLine1 Or cd = DivLine2 Then
-            g.FillRectangle(New SolidBrush(TotalTitlecolor), x, y, w, h)
-        Else
-            g.FillRectangle(New SolidBrush(TotalColor), x, y, w, h)
-        End If
-        x = yColPos(0) + w4p
-        y = LineHeight * (Row + 1) - h1p25
-        Text = CripString(YearSettleTotals(cd).Name, CInt(yColSize(0)))
-        g.DrawString(Text, DispFont, Brushes.Black, x, y)
-
-        '月ごとの差額
-        For i = 0 To 11
-            Text = RSet(Format(YearSettleTotals(cd).Munth(i), "#,##0"), CInt(yColSize(i + 1) * 2))
-            If YearSettleTotals(cd).Munth(i) >= 0 Then
-                c = Color.Black
-            Else
-                c = Color.Red
-            End If
-
-            x = yColPos(i + 1) + 1
-            y = LineHeight * Row + 1
-            w = PixelCount(SettleFontSize, yColSize(i + 1)) - 1
-            h = LineHeight - 2
-
-            If cd = DivLine1 Or cd = DivLine2 Then
-                g.FillRectangle(New SolidBrush(TotalTitlecolor), x, y, w, h)
-            Else
-                g.FillRectangle(New SolidBrush(TotalColor), x, y, w, h)
-            End If
-            x = yColPos(i + 1) + w4p
-            y = LineHeight * (Row + 1) - h1p25
-            g.DrawString(Text, DispFont, New SolidBrush(c), x, y)
-        Next
-
-        '集計
-        Text = RSet(Format(YearSettleTotals(cd).Total, "#,##0"), CInt(yColSize(13) * 2))
-        If YearSettleTotals(cd).Total >= 0 Then
-            c = Color.Black
-        Else
-            c = Color.Red
-        End If
-        w4p = PixelCount(SettleFontSize, 0.25)
-        x = yColPos(13) + 1
-        y = LineHeight * Row + 1
-        w = PixelCount(SettleFontSize, yColSize(13)) - 1
-        h = LineHeight - 2
-        If cd = DivLine1 Or cd = DivLine2 Then
-            g.FillRectangle(New SolidBrush(TotalTitlecolor), x, y, w, h)
-        Else
-            g.FillRectangle(New SolidBrush(TotalColor), x, y, w, h)
-        End If
-        x = yColPos(13) + w4p
-        y = LineHeight * (Row + 1) - h1p25
-        g.DrawString(Text, DispFont, New SolidBrush(c), x, y)
-
+        WriteSettleTotal(g, cd, Row, True)
     End Sub
 
 End Module
