@@ -1965,6 +1965,68 @@ Module CommonModule
     End Function
 
     ''' <summary>
+    ''' 印刷マージンのチェックと代入：入力は mm で、LeftMargin などには 1/100 インチで代入する。
+    ''' 不正な値ではメッセージを出して False を返し、何も代入しない。
+    ''' </summary>
+    Function SetMargins(ByVal LeftText As String, ByVal RightText As String, ByVal TopText As String, ByVal BottomText As String) As Boolean
+        Dim LM As Short
+        Dim RM As Short
+        Dim TM As Short
+        Dim BM As Short
+
+        '数値をチェックする
+        If LeftText <> "" Then
+            ' Empty or non-numeric text gives no message and leaves the margin at 0. Left and
+            ' right accept 0, but top and bottom must be at least 10. MaxLength 4 keeps the text
+            ' within Short range.
+            If IsNumeric(LeftText) = True Then
+                LM = CType(LeftText, Short)
+                If LM < 0 Then
+                    MsgBox("左マージンの指定が不正です。", MsgBoxStyle.Exclamation)
+                    Return False
+                End If
+            End If
+        End If
+        If RightText <> "" Then
+            If IsNumeric(RightText) = True Then
+                RM = CType(RightText, Short)
+                If RM < 0 Then
+                    MsgBox("右マージンの指定が不正です。", MsgBoxStyle.Exclamation)
+                    Return False
+                End If
+            End If
+        End If
+        If TopText <> "" Then
+            If IsNumeric(TopText) = True Then
+                TM = CType(TopText, Short)
+                If TM < 10 Then
+                    MsgBox("上マージンの指定が不正です。", MsgBoxStyle.Exclamation)
+                    Return False
+                End If
+            End If
+        End If
+        If BottomText <> "" Then
+            If IsNumeric(BottomText) = True Then
+                BM = CType(BottomText, Short)
+                If BM < 10 Then
+                    MsgBox("下マージンの指定が不正です。", MsgBoxStyle.Exclamation)
+                    Return False
+                End If
+            End If
+        End If
+
+        '値を代入する
+        LeftMargin = CShort(Math.Round(LM / 0.254, 1))
+        ' Margins are stored in hundredths of an inch (0.254 mm each). For example, 10 mm / 0.254
+        ' = 39.37, rounded to 39.4, then stored as 39. Load converts back: 39 × 0.254 shows as
+        ' "9.9".
+        RightMargin = CShort(Math.Round(RM / 0.254, 1))
+        TopMargin = CShort(Math.Round(TM / 0.254, 1))
+        BottomMargin = CShort(Math.Round(BM / 0.254, 1))
+        Return True
+    End Function
+
+    ''' <summary>
     ''' Reads one value of the settings file IniFileName; a missing file, section or key gives
     ''' DefaultValue.
     ''' </summary>

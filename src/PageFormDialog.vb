@@ -2,54 +2,8 @@ Public Class PageFormDialog
 
     ' OK ボタンがクリックされると、マージンをテストしてダイアログ ボックスを閉じます
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        Dim LM As Short
-        Dim RM As Short
-        Dim TM As Short
-        Dim BM As Short
-
-        '数値をチェックする（左右は０以上、上下は１０mm以上）
-        If TextBox1.Text <> "" Then
-            If IsNumeric(TextBox1.Text) = True Then
-                LM = CType(TextBox1.Text, Short)
-                If LM < 0 Then
-                    MsgBox("左マージンの指定が不正です。", MsgBoxStyle.Exclamation)
-                    Exit Sub
-                End If
-            End If
-        End If
-        If TextBox2.Text <> "" Then
-            If IsNumeric(TextBox2.Text) = True Then
-                RM = CType(TextBox2.Text, Short)
-                If RM < 0 Then
-                    MsgBox("右マージンの指定が不正です。", MsgBoxStyle.Exclamation)
-                    Exit Sub
-                End If
-            End If
-        End If
-        If TextBox3.Text <> "" Then
-            If IsNumeric(TextBox3.Text) = True Then
-                TM = CType(TextBox3.Text, Short)
-                If TM < 10 Then
-                    MsgBox("上マージンの指定が不正です。", MsgBoxStyle.Exclamation)
-                    Exit Sub
-                End If
-            End If
-        End If
-        If TextBox4.Text <> "" Then
-            If IsNumeric(TextBox4.Text) = True Then
-                BM = CType(TextBox4.Text, Short)
-                If BM < 10 Then
-                    MsgBox("下マージンの指定が不正です。", MsgBoxStyle.Exclamation)
-                    Exit Sub
-                End If
-            End If
-        End If
-
-        '値を代入する（マージンは 1/100 インチ単位）
-        LeftMargin = CShort(Math.Round(LM / 0.254, 1))
-        RightMargin = CShort(Math.Round(RM / 0.254, 1))
-        TopMargin = CShort(Math.Round(TM / 0.254, 1))
-        BottomMargin = CShort(Math.Round(BM / 0.254, 1))
+        '数値をチェックして代入する（左右は０以上、上下は１０mm以上）
+        If SetMargins(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text) = False Then Exit Sub
 
         If RadioButton1.Checked = True Then
             PrtLandscape = False

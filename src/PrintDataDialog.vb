@@ -7,60 +7,9 @@ Public Class PrintDataDialog
     ' OK ボタンがクリックされると、マージンをテストしてダイアログ ボックスを閉じます
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Dim i As Integer
-        Dim LM As Short
-        Dim RM As Short
-        Dim TM As Short
-        Dim BM As Short
 
-        '数値をチェックする
-        If TextBox1.Text <> "" Then
-            ' Empty or non-numeric text gives no message and leaves the margin at 0. Left and
-            ' right accept 0, but top and bottom must be at least 10. MaxLength 4 keeps the text
-            ' within Short range.
-            If IsNumeric(TextBox1.Text) = True Then
-                LM = CType(TextBox1.Text, Short)
-                If LM < 0 Then
-                    MsgBox("左マージンの指定が不正です。", MsgBoxStyle.Exclamation)
-                    Exit Sub
-                End If
-            End If
-        End If
-        If TextBox2.Text <> "" Then
-            If IsNumeric(TextBox2.Text) = True Then
-                RM = CType(TextBox2.Text, Short)
-                If RM < 0 Then
-                    MsgBox("右マージンの指定が不正です。", MsgBoxStyle.Exclamation)
-                    Exit Sub
-                End If
-            End If
-        End If
-        If TextBox3.Text <> "" Then
-            If IsNumeric(TextBox3.Text) = True Then
-                TM = CType(TextBox3.Text, Short)
-                If TM < 10 Then
-                    MsgBox("上マージンの指定が不正です。", MsgBoxStyle.Exclamation)
-                    Exit Sub
-                End If
-            End If
-        End If
-        If TextBox4.Text <> "" Then
-            If IsNumeric(TextBox4.Text) = True Then
-                BM = CType(TextBox4.Text, Short)
-                If BM < 10 Then
-                    MsgBox("下マージンの指定が不正です。", MsgBoxStyle.Exclamation)
-                    Exit Sub
-                End If
-            End If
-        End If
-
-        '値を代入する
-        LeftMargin = CShort(Math.Round(LM / 0.254, 1))
-        ' Margins are stored in hundredths of an inch (0.254 mm each). For example, 10 mm / 0.254
-        ' = 39.37, rounded to 39.4, then stored as 39. Load converts back: 39 × 0.254 shows as
-        ' "9.9".
-        RightMargin = CShort(Math.Round(RM / 0.254, 1))
-        TopMargin = CShort(Math.Round(TM / 0.254, 1))
-        BottomMargin = CShort(Math.Round(BM / 0.254, 1))
+        '数値をチェックして代入する
+        If SetMargins(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text) = False Then Exit Sub
 
         ' A combo index plus one gives the 1-based entry number or day.
         FirstPrintNumber = (FirstNumCombo.SelectedIndex + 1)
