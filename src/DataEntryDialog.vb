@@ -160,6 +160,7 @@ Public Class DataEntryDialog
     Private Sub Me_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         DialogLeft = Left
         DialogTop = Top
+        Timer1.Enabled = False
         g.Dispose()
     End Sub
 

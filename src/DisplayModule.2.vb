@@ -214,8 +214,8 @@ Partial Module DisplayModule
             FormMain.ComboBox1.SelectedIndex = -1
         End If
 
-        ' BankCombo 0 shows all note lines. Otherwise a line is counted once for a matching Code
-        ' and once more for a matching PayCode.
+        ' BankCombo 0 shows all note lines. Otherwise a line is counted once, on the test that
+        ' DisplayBank draws it by.
         If BankCombo = 0 Then
             DispLines = NoteLines
         Else
@@ -223,8 +223,7 @@ Partial Module DisplayModule
             DispCode = GetBankID(BankName)
             DispLines = 0
             For J = 0 To NoteLines - 1
-                If NoteTable(J).Code = DispCode Then DispLines = DispLines + 1
-                If NoteTable(J).PayCode = DispCode Then DispLines = DispLines + 1
+                If (NoteTable(J).Group = 3 And NoteTable(J).Code = DispCode) Or (NoteTable(J).PayGrp = 3 And NoteTable(J).PayCode = DispCode) Then DispLines = DispLines + 1
             Next
         End If
         ' Same opening position rule as the expense view: the end of the list, or -1 when it fits
@@ -361,8 +360,8 @@ Partial Module DisplayModule
             FormMain.ComboBox1.SelectedIndex = -1
         End If
 
-        ' CardCombo 0 shows all card lines. Otherwise both the Code and the PayCode sides are
-        ' counted.
+        ' CardCombo 0 shows all card lines. Otherwise a line is counted once, on the test that
+        ' DisplayCard draws it by.
         If CardCombo = 0 Then
             DispLines = CardLines
         Else
@@ -370,8 +369,7 @@ Partial Module DisplayModule
             DispCode = GetCardID(CardName)
             DispLines = 0
             For J = 0 To CardLines - 1
-                If CardTable(J).Code = DispCode Then DispLines = DispLines + 1
-                If CardTable(J).PayCode = DispCode Then DispLines = DispLines + 1
+                If (CardTable(J).Group = 4 And CardTable(J).Code = DispCode) Or (CardTable(J).PayGrp = 4 And CardTable(J).PayCode = DispCode) Then DispLines = DispLines + 1
             Next
         End If
         If Pos < 0 Then

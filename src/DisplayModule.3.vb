@@ -42,13 +42,10 @@ Partial Module DisplayModule
             TempCode = FormMain.ComboBox1.Text
             DispCode = GetCodeID(TempCode)
 			DispLines = 0
-            ' A row counts once if Code equals DispCode and once more if PayCode does. DispLines
-            ' sizes DispIndex and the scroll range used by DisplayCash.
+            ' A row counts once, on the test that DisplayCash draws it by. DispLines sizes DispIndex
+            ' and the scroll range used by DisplayCash.
             For TopPos = 0 To CashLines - 1
-                If CashTable(TopPos).Code = DispCode Then
-                    DispLines = DispLines + 1
-                End If
-                If CashTable(TopPos).PayCode = DispCode Then
+                If CashTable(TopPos).Group = 2 And CashTable(TopPos).Code = DispCode Then
                     DispLines = DispLines + 1
                 End If
             Next TopPos

@@ -120,6 +120,7 @@ Partial Public Class FormMain
                         ReadBook(CatalogFolder + CatalogFileName)  ' 帳簿の読込
                         SetMonthButton(1)               ' 月ボタン設定
                         CarryToNextYear()               ' 一年繰越し
+                        SetNormalCondition()            ' 繰り越した口座・カード・品名でメニュー設定
                         If SaveMonthlyData(ToMonth, DataFileName(ToMonth - 1)) = False Then  ' 月データ保存
                             RestoreBook(True)           ' 書き込みエラーの時は戻す
                         End If

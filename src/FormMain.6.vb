@@ -520,6 +520,8 @@ Partial Public Class FormMain
         ViewTotalSettleMenu.Enabled = False
         ViewTotalAssetsMenu.Enabled = False
         ViewDailyTableMenu.Enabled = False
+        ViewTableBudgetMenu.Enabled = False
+        ViewTableDifferMenu.Enabled = False
 
         SetupBudgetMenu.Enabled = False
         SetupBankMenu.Enabled = False
@@ -551,6 +553,8 @@ Partial Public Class FormMain
         ButtonSettleTotal.Enabled = False
         ButtonAssetsTotal.Enabled = False
         ButtonDailyTable.Enabled = False
+        ButtonBudgetTable.Enabled = False
+        ButtonDifferTable.Enabled = False
         ButtonPrint.Enabled = False
 
         ButtonBudget.Enabled = False
@@ -621,8 +625,7 @@ Partial Public Class FormMain
     End Sub
     ''' <summary>
     ''' This is the state once a book is open. CSV save, table print and the CSV and print buttons
-    ''' are left as they were. The enabled state of the budget and difference table buttons is not
-    ''' set here.
+    ''' are left as they were.
     ''' </summary>
     Private Sub SetNormalCondition()
 
@@ -645,6 +648,8 @@ Partial Public Class FormMain
         ViewTotalSettleMenu.Enabled = True
         ViewTotalAssetsMenu.Enabled = True
         ViewDailyTableMenu.Enabled = True
+        ViewTableBudgetMenu.Enabled = True
+        ViewTableDifferMenu.Enabled = True
 
         SetupBudgetMenu.Enabled = True
         SetupBankMenu.Enabled = True
@@ -665,6 +670,8 @@ Partial Public Class FormMain
         ButtonSettleTotal.Enabled = True
         ButtonAssetsTotal.Enabled = True
         ButtonDailyTable.Enabled = True
+        ButtonBudgetTable.Enabled = True
+        ButtonDifferTable.Enabled = True
 
         ButtonBudget.Enabled = True
         ButtonDeposit.Enabled = True

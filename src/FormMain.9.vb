@@ -108,9 +108,9 @@ Partial Public Class FormMain
         ElseIf DocumetType = DocumentCodeTable Then 'コード表の印刷処理
             DataCount = PrintCodePage(DataCount, CodeCounts, sender, e)
             If ItemsCount < CodeCounts Then
-                ' A DataCount of zero or more that is below the table's row count means rows of
-                ' the current table are left for the next page.
-                If DataCount >= 0 And DataCount < PrintItemsTables(ItemsCount).Counts Then
+                ' A DataCount of zero or more means the table at ItemsCount goes on, or starts
+                ' when it is 0, on the next page; an empty table too.
+                If DataCount >= 0 Then
                     PageNumber = PageNumber + 1
                     e.HasMorePages = True
                 ElseIf DataCount < 0 Or DataCount >= PrintItemsTables(ItemsCount).Counts Then
@@ -139,7 +139,7 @@ Partial Public Class FormMain
         ElseIf DocumetType = DocumentBankTable Then '金融機関コード表の印刷処理
             DataCount = PrintBankPage(DataCount, BankCounts, sender, e)
             If ItemsCount < BankCounts Then
-                If DataCount >= 0 And DataCount < PrintItemsTables(ItemsCount).Counts Then
+                If DataCount >= 0 Then
                     PageNumber = PageNumber + 1
                     e.HasMorePages = True
                 ElseIf DataCount < 0 Or DataCount >= PrintItemsTables(ItemsCount).Counts Then
@@ -165,7 +165,7 @@ Partial Public Class FormMain
         ElseIf DocumetType = DocumentCardTable Then  'カードコード表の印刷処理
             DataCount = PrintCardPage(DataCount, CardCounts, sender, e)
             If ItemsCount < CardCounts Then
-                If DataCount >= 0 And DataCount < PrintItemsTables(ItemsCount).Counts Then
+                If DataCount >= 0 Then
                     PageNumber = PageNumber + 1
                     e.HasMorePages = True
                 ElseIf DataCount < 0 Or DataCount >= PrintItemsTables(ItemsCount).Counts Then

@@ -66,12 +66,14 @@ Public Class SelectPaymentDialog
             Case "card" : Counts = CardCounts
         End Select
 
-        ' Both picture boxes share one size, so the row count follows the longer of the two lists.
+        ' Both picture boxes share one size, so the row count follows the longer of the two lists,
+        ' plus one for the 現金 cell that each list starts with.
         Select Case Tabs(1)
             Case "code" : Counts = Math.Max(Counts, CodeCounts)
             Case "bank" : Counts = Math.Max(Counts, BankCounts)
             Case "card" : Counts = Math.Max(Counts, CardCounts)
         End Select
+        Counts = Counts + 1
 
         Cols = 5
         ' Rows rounds up: 12 items over 5 columns gives 2 full rows plus one partial, so 3 rows.

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class DifferTableTests
 
     ''' <summary>
@@ -41,10 +39,6 @@ Public Class DifferTableTests
         Next
         Return rows.ToArray()
     End Function
-
-    Private Sub Run(ByVal name As String, ByVal ParamArray args As Object())
-        GetType(FormMain).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(家計簿.My.MyProject.Forms.FormMain, args)
-    End Sub
 
     <Fact>
     Public Sub DifferTableHoldsActualAgainstBudgetPerCodeAndMonth()

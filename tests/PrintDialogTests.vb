@@ -2,10 +2,10 @@ Public Class PrintDialogTests
 
     ''' <summary>
     ''' Every 200 ms clicks OK on dialog once it is up (when clickOK) and closes any other window
-    ''' that is up (a message box or the printer dialog), so code that shows them runs on. Stop the
-    ''' timer when done.
+    ''' that is up (a message box or the printer dialog), or accepts it (when print), so code that
+    ''' shows them runs on. Stop the timer when done.
     ''' </summary>
-    Private Function Answer(ByVal dialog As PageFormDialog, ByVal clickOK As Boolean) As Timer
+    Private Function Answer(ByVal dialog As PageFormDialog, ByVal clickOK As Boolean, Optional ByVal print As Boolean = False) As Timer
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                Dim forms(Application.OpenForms.Count - 1) As Form
@@ -13,6 +13,8 @@ Public Class PrintDialogTests
                                For Each f As Form In forms
                                    If f Is dialog Then
                                        If clickOK AndAlso f.Visible Then dialog.OK_Button.PerformClick()
+                                   ElseIf f.Visible AndAlso print AndAlso f.AcceptButton IsNot Nothing Then
+                                       f.AcceptButton.PerformClick()
                                    ElseIf f.Visible Then
                                        f.Close()
                                    End If
@@ -113,6 +115,40 @@ Public Class PrintDialogTests
             main.Timer1.Enabled = False
         End Try
         Assert.Equal({1000L, 2000L, 3000L}, {PrintItemsTables(0).Budget, PrintItemsTables(1).Budget, PrintItemsTables(2).Budget})
+    End Sub
+
+    <Fact>
+    Public Sub CodeReportPrintsEachEmptyCodeOnceAcrossPageBreaks()
+        ' Shown, so that its Load sets up the printer and the report's columns.
+        Dim main As 家計簿.FormMain = 家計簿.My.MyProject.Forms.FormMain
+        main.Show()
+        main.Timer0.Enabled = False
+        ' Sixty codes without rows take three lines each (title, header, total), so every page
+        ' break falls before an empty code. One amount lets the menu print.
+        CodeCounts = 60
+        ReDim Code(59)
+        For i As Integer = 0 To 59
+            Code(i).ID = i + 1 : Code(i).Name = "科目" & (i + 1) : Code(i).Group = 2
+        Next
+        Code(0).Account = 1
+        BookLines = 0
+        SkipNoData = False : ChangePage = False : AddCurrentDate = False : PrtLandscape = False
+        LeftMargin = 79 : RightMargin = 79 : TopMargin = 79 : BottomMargin = 79
+        ' Run after the program's own handler: the codes each page ended with.
+        Dim codesOnPage As New List(Of Integer)
+        Dim count As Drawing.Printing.PrintPageEventHandler = Sub(s, e) codesOnPage.Add((PrintRow - 1) \ 3)
+        AddHandler main.PrintDocument1.PrintPage, count
+        main.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController
+        Dim t As Timer = Answer(家計簿.My.MyProject.Forms.PrintCodeDialog, True, True)
+        Try
+            Run("FilePrintItemMenu_Click", Nothing, EventArgs.Empty)
+        Finally
+            t.Stop()
+            main.Timer1.Enabled = False
+            main.Close()
+        End Try
+        Assert.True(codesOnPage.Count > 1)
+        Assert.Equal(60, codesOnPage.Sum())
     End Sub
 
 End Class

@@ -41,6 +41,13 @@ Public Module TestSupport
     End Function
 
     ''' <summary>
+    ''' Calls a private method of the thread's FormMain, as its menus and events do.
+    ''' </summary>
+    Public Sub Run(ByVal name As String, ByVal ParamArray args As Object())
+        GetType(家計簿.FormMain).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(家計簿.My.MyProject.Forms.FormMain, args)
+    End Sub
+
+    ''' <summary>
     ''' Shows the dialog modally and, once it is up, runs act on the UI thread (for example,
     ''' fill the controls and click OK). Closes the dialog if act left it open.
     ''' </summary>
