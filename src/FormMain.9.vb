@@ -82,7 +82,9 @@ Partial Public Class FormMain
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         ' Under Mono the printer's text is placed in points while lines follow the page unit
         ' (1/100 inch). Points with a 0.72 scale put both in 1/100 inch; the text prints at 72 %.
+        ' Mono hands every page the same Graphics, so the scale is set anew, not multiplied.
         e.Graphics.PageUnit = GraphicsUnit.Point
+        e.Graphics.ResetTransform()
         e.Graphics.ScaleTransform(0.72F, 0.72F)
 
         If DocumetType = DocumentDisplay Then       '月毎データの印刷
