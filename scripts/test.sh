@@ -3,7 +3,7 @@
 # builds the program and runs the tests under Xvfb.
 set -e
 cd "$(dirname "$0")/.."
-PACKAGES="mono-devel libgdiplus xvfb xauth fonts-noto-cjk cups printer-driver-cups-pdf"
+PACKAGES="mono-devel libgdiplus xvfb xauth fonts-noto-cjk fonts-ipafont-mincho cups printer-driver-cups-pdf netsurf-gtk"
 if ! dpkg -s $PACKAGES >/dev/null 2>&1; then
     apt-get update -q
     DEBIAN_FRONTEND=noninteractive apt-get install -y -q $PACKAGES

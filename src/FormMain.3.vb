@@ -48,6 +48,9 @@ Partial Public Class FormMain
     Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
         ' Turning the timer off makes each tick a single redraw rather than a repeating one.
         Timer1.Enabled = False
+        ' Repaints still pending (under Mono, those after a file dialog) are done first, so that
+        ' they do not erase the table drawn below.
+        Application.DoEvents()
 
         ' This stops a redraw that fires before the startup tick has hidden the logo.
         If LogoPictureBox.Visible Then Exit Sub

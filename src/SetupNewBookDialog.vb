@@ -63,7 +63,8 @@ Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System
 End Sub
 
 Private Sub SetupNewBookDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-    If FolderText.Text = "" Then FolderText.Text = MyDir
+    ' 完全パスで示す（Mono では "C:\家計簿" のような相対パスは DirectoryExists で見つからない）
+    If FolderText.Text = "" Then FolderText.Text = IO.Path.GetFullPath(MyDir)
     ' 翌年へ繰越では CarryYear が ToYear に新しい年を入れてから呼ぶ
     If ToYear > 0 Then
         YearText.Text = Format(ToYear)

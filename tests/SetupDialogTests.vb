@@ -22,6 +22,7 @@ Public Class SetupDialogTests
     <Fact>
     Public Sub NewBookDialogGivesCatalogPathAndYearForMakeNewBook()
         Dim folder As String = NewFolder()
+        MyDir = folder      ' set by FormMain's Load before the dialog's Load reads it
         Dim dialog As SetupNewBookDialog = 家計簿.My.MyProject.Forms.SetupNewBookDialog
         Assert.Equal(DialogResult.OK, ShowAndDo(dialog, Sub()
                                                             dialog.FolderText.Text = folder
