@@ -115,7 +115,7 @@ Partial Public Class FormMain
                 If DataCount >= 0 Then
                     PageNumber = PageNumber + 1
                     e.HasMorePages = True
-                ElseIf DataCount < 0 Or DataCount >= PrintItemsTables(ItemsCount).Counts Then
+                Else
                     ' The current table is finished. If a later table is available (one with rows,
                     ' when SkipNoData is set), move on by one table and start it from row 0 on a
                     ' new page.
@@ -131,8 +131,6 @@ Partial Public Class FormMain
                     Else
                         e.HasMorePages = False
                     End If
-                Else
-                    e.HasMorePages = False
                 End If
             Else
                 e.HasMorePages = False
@@ -144,7 +142,7 @@ Partial Public Class FormMain
                 If DataCount >= 0 Then
                     PageNumber = PageNumber + 1
                     e.HasMorePages = True
-                ElseIf DataCount < 0 Or DataCount >= PrintItemsTables(ItemsCount).Counts Then
+                Else
                     If CheckTableEnd(ItemsCount + 1, BankCounts) Then
                         PageNumber = PageNumber + 1
                         ItemsCount += 1
@@ -157,8 +155,6 @@ Partial Public Class FormMain
                     Else
                         e.HasMorePages = False
                     End If
-                Else
-                    e.HasMorePages = False
                 End If
             Else
                 e.HasMorePages = False
@@ -170,7 +166,7 @@ Partial Public Class FormMain
                 If DataCount >= 0 Then
                     PageNumber = PageNumber + 1
                     e.HasMorePages = True
-                ElseIf DataCount < 0 Or DataCount >= PrintItemsTables(ItemsCount).Counts Then
+                Else
                     If CheckTableEnd(ItemsCount + 1, CardCounts) Then
                         PageNumber = PageNumber + 1
                         ItemsCount += 1
@@ -183,9 +179,6 @@ Partial Public Class FormMain
                     Else
                         e.HasMorePages = False
                     End If
-
-                Else
-                    e.HasMorePages = False
                 End If
             Else
                 e.HasMorePages = False
