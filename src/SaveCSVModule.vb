@@ -15,9 +15,8 @@ Module SaveCSVModule
         K = 0
         For I = 0 To BookLines - 1
             If AccountCombo = 0 Or BookTable(I).Code = DispCode Then
-                If BookTable(I).Group = 2 Then
-                    Name = GetCodeName(BookTable(I).Code)
-                    If Name = "" Then Name = "未定義科目"
+                If BookTable(I).Group = clItem Then
+                    Name = GetGroupCodeName(clItem, BookTable(I).Code)
                 Else
                     Name = "未定義科目"
                 End If
@@ -35,7 +34,6 @@ Module SaveCSVModule
     Public Sub SaveCSVBank()
         Dim cWriter As System.IO.TextWriter
         Dim I, K As Integer
-        Dim Name As String
 
         cWriter = OpenCSVFile(String.Join(",", bColTitle, 0, bCols))
         If cWriter Is Nothing Then Exit Sub
@@ -43,9 +41,7 @@ Module SaveCSVModule
         K = 0
         For I = 0 To NoteLines - 1
             If (NoteTable(I).Group = 3 And NoteTable(I).Code = DispCode) Or (NoteTable(I).PayGrp = 3 And NoteTable(I).PayCode = DispCode) Or BankCombo = 0 Then
-                Name = GetBankName(NoteTable(I).Code)
-                If Name = "" Then Name = "未定義口座"
-                WriteTableLine(cWriter, K + 1, NoteTable(I), Name, _
+                WriteTableLine(cWriter, K + 1, NoteTable(I), GetGroupCodeName(clBank, NoteTable(I).Code), _
                     GetGroupCodeName(NoteTable(I).PayGrp, NoteTable(I).PayCode), NoteTable(I).Item)
                 K = K + 1
             End If
@@ -59,7 +55,6 @@ Module SaveCSVModule
     Public Sub SaveCSVCard()
         Dim cWriter As System.IO.TextWriter
         Dim I, K As Integer
-        Dim Name As String
 
         cWriter = OpenCSVFile(String.Join(",", cColTitle, 0, cCols))
         If cWriter Is Nothing Then Exit Sub
@@ -67,9 +62,7 @@ Module SaveCSVModule
         K = 0
         For I = 0 To CardLines - 1
             If (CardTable(I).Group = 4 And CardTable(I).Code = DispCode) Or (CardTable(I).PayGrp = 4 And CardTable(I).PayCode = DispCode) Or CardCombo = 0 Then
-                Name = GetCardName(CardTable(I).Code)
-                If Name = "" Then Name = "未定義カード"
-                WriteTableLine(cWriter, K + 1, CardTable(I), Name, _
+                WriteTableLine(cWriter, K + 1, CardTable(I), GetGroupCodeName(clCard, CardTable(I).Code), _
                     GetGroupCodeName(CardTable(I).PayGrp, CardTable(I).PayCode), CardTable(I).Item)
                 K = K + 1
             End If
