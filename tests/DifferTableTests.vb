@@ -18,18 +18,6 @@ Public Class DifferTableTests
     End Function
 
     ''' <summary>
-    ''' Writes one month file of the book with the given codes (ID,Name,Group,Budget) and entries
-    ''' (No,Day,Code1,Group1,Item,Code2,Group2,Account,Comment), no banks, cards or items.
-    ''' </summary>
-    Private Sub WriteMonth(ByVal folder As String, ByVal month As Integer, ByVal codes As String(), ByVal entries As String())
-        Dim lines As New List(Of String) From {"家計簿V" & MajorVersion, "Create = " & Date.Now, "Update = " & Date.Now, CStr(month), CStr(codes.Length)}
-        lines.AddRange(codes)
-        lines.AddRange({"0", "0", "0", CStr(entries.Length)})
-        lines.AddRange(entries)
-        File.WriteAllLines(folder & "\book2026" & Format(month, "00") & ".txt", lines)
-    End Sub
-
-    ''' <summary>
     ''' Each shown row as "name January February year-total".
     ''' </summary>
     Private Function Figures() As String()

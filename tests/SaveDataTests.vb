@@ -13,19 +13,6 @@ Public Class SaveDataTests
         t.Start()
     End Sub
 
-    ''' <summary>
-    ''' Types name into the save dialog's file-name box and presses Save, or presses Cancel.
-    ''' </summary>
-    Private Shared Sub AnswerSaveDialog(ByVal name As String, ByVal save As Boolean)
-        OnNextWindow(Sub(f)
-                         For Each c As Control In f.Controls
-                             Dim box As ComboBox = TryCast(c, ComboBox)
-                             If box IsNot Nothing AndAlso box.DropDownStyle = ComboBoxStyle.DropDown Then box.Text = name
-                         Next
-                         CType(If(save, f.AcceptButton, f.CancelButton), Button).PerformClick()
-                     End Sub)
-    End Sub
-
     <Fact>
     Public Sub MonthSavedAndReadBackGivesTheSameMonth()
         UseProgramVersion()

@@ -41,6 +41,41 @@ Public Module TestSupport
     End Function
 
     ''' <summary>
+    ''' Writes one month file of a MakeBook book for 2026 with the given codes (ID,Name,Group,
+    ''' Budget) and entries (No,Day,Code1,Group1,Item,Code2,Group2,Account,Comment), no banks,
+    ''' cards or items.
+    ''' </summary>
+    Public Sub WriteMonth(ByVal folder As String, ByVal month As Integer, ByVal codes As String(), ByVal entries As String())
+        Dim lines As New List(Of String) From {"家計簿V" & MajorVersion, "Create = " & Date.Now, "Update = " & Date.Now, CStr(month), CStr(codes.Length)}
+        lines.AddRange(codes)
+        lines.AddRange({"0", "0", "0", CStr(entries.Length)})
+        lines.AddRange(entries)
+        File.WriteAllLines(folder & "\book2026" & Format(month, "00") & ".txt", lines)
+    End Sub
+
+    ''' <summary>
+    ''' Once the save dialog is up, types fileName into its name box and then clicks its save
+    ''' button (save True) or closes it (save False).
+    ''' </summary>
+    Public Sub AnswerSaveDialog(ByVal fileName As String, ByVal save As Boolean)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               Dim dialog As Form = Application.OpenForms(Application.OpenForms.Count - 1)
+                               dialog.ActiveControl.Text = fileName
+                               If save Then
+                                   DirectCast(dialog.AcceptButton, Button).PerformClick()
+                               Else
+                                   ' Held as the dialog's file name too, where a save that ignored
+                                   ' the cancel would write.
+                                   家計簿.My.MyProject.Forms.FormMain.SaveFileDialog1.FileName = fileName
+                                   dialog.Close()
+                               End If
+                           End Sub
+        t.Start()
+    End Sub
+
+    ''' <summary>
     ''' Calls a private method of the thread's FormMain, as its menus and events do.
     ''' </summary>
     Public Sub Run(ByVal name As String, ByVal ParamArray args As Object())
