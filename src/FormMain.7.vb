@@ -241,9 +241,10 @@ Partial Public Class FormMain
         Dim saveFlag As Boolean
         Dim i As Integer
         Dim value As Integer
+        Dim saveStatus As String = DispStatus
 
         ' The open book is saved only if it holds records. saveFlag remembers this so it can be
-        ' restored if the new file gives 0.
+        ' restored, in the view it was shown in, if the new file gives 0.
         If DataCounts > 0 Then
             SaveBook()
             saveFlag = True
@@ -278,6 +279,7 @@ Partial Public Class FormMain
         If (value = 0) Then
             If (saveFlag = True) Then
                 RestoreBook(True)
+                DispStatus = saveStatus
             End If
         ElseIf value > 0 Then
             DisplayData((CurrentMonth))

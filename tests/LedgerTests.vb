@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The ledgers as the main window sets them up: the rows a filtered ledger counts, deleting an
-''' entry, and the view controls with no book open.
+''' entry, cancelling an open, and the view controls with no book open.
 ''' </summary>
 Public Class LedgerTests
 
@@ -67,6 +67,29 @@ Public Class LedgerTests
                 Assert.False(dialog.Timer1.Enabled)
             End Using
             Assert.Equal({2, -1}, {NewData.No, NewData.Code1})
+        Finally
+            main.Timer1.Enabled = False
+            main.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CancellingAnOpenKeepsTheFilteredLedgerShown()
+        IniFileName = NewFolder() & "\家計簿.ini"
+        Dim main As 家計簿.FormMain = 家計簿.My.MyProject.Forms.FormMain
+        main.Show()
+        main.Timer0.Enabled = False
+        Try
+            UseMonthInMemory()
+            InitTable(Deposit) : BankCombo = 1 : SetupBankTable(-1)
+            Dim t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   t.Stop()
+                                   Application.OpenForms(Application.OpenForms.Count - 1).Close()
+                               End Sub
+            t.Start()
+            Run("ButtonOpen_Click", main.ButtonOpen, EventArgs.Empty)
+            Assert.Equal({Deposit, "1", "3"}, {DispStatus, CStr(BankCombo), CStr(DispLines)})
         Finally
             main.Timer1.Enabled = False
             main.Close()
