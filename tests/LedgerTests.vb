@@ -55,13 +55,10 @@ Public Class LedgerTests
                 ShowAndDo(dialog, Sub()
                                       ' A paint while the confirm box is up re-arms the redraw, as
                                       ' Me_Paint does; then the box is answered OK.
-                                      Dim t As New Timer With {.Interval = 200}
-                                      AddHandler t.Tick, Sub()
-                                                             t.Stop()
-                                                             dialog.Timer1.Enabled = True
-                                                             Application.OpenForms(Application.OpenForms.Count - 1).AcceptButton.PerformClick()
-                                                         End Sub
-                                      t.Start()
+                                      OnNextWindow(Sub(box)
+                                                       dialog.Timer1.Enabled = True
+                                                       box.AcceptButton.PerformClick()
+                                                   End Sub)
                                       dialog.Delete_Button.PerformClick()
                                   End Sub)
                 Assert.False(dialog.Timer1.Enabled)
@@ -82,12 +79,7 @@ Public Class LedgerTests
         Try
             UseMonthInMemory()
             InitTable(Deposit) : BankCombo = 1 : SetupBankTable(-1)
-            Dim t As New Timer With {.Interval = 200}
-            AddHandler t.Tick, Sub()
-                                   t.Stop()
-                                   Application.OpenForms(Application.OpenForms.Count - 1).Close()
-                               End Sub
-            t.Start()
+            OnNextWindow(Sub(f) f.Close())
             Run("ButtonOpen_Click", main.ButtonOpen, EventArgs.Empty)
             Assert.Equal({Deposit, "1", "3"}, {DispStatus, CStr(BankCombo), CStr(DispLines)})
         Finally

@@ -1,18 +1,5 @@
 Public Class SaveDataTests
 
-    ''' <summary>
-    ''' Once the next window is up (a file dialog or a message), runs act on it. A WinForms timer
-    ''' keeps ticking inside the modal loop, so the code under test does not block.
-    ''' </summary>
-    Private Shared Sub OnNextWindow(ByVal act As Action(Of Form))
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               t.Stop()
-                               act(Application.OpenForms(Application.OpenForms.Count - 1))
-                           End Sub
-        t.Start()
-    End Sub
-
     <Fact>
     Public Sub MonthSavedAndReadBackGivesTheSameMonth()
         UseProgramVersion()

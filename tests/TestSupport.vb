@@ -54,25 +54,34 @@ Public Module TestSupport
     End Sub
 
     ''' <summary>
+    ''' Once the next window is up (a file dialog or a message), runs act on it. A WinForms timer
+    ''' keeps ticking inside the modal loop, so the code under test does not block.
+    ''' </summary>
+    Public Sub OnNextWindow(ByVal act As Action(Of Form))
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               act(Application.OpenForms(Application.OpenForms.Count - 1))
+                           End Sub
+        t.Start()
+    End Sub
+
+    ''' <summary>
     ''' Once the save dialog is up, types fileName into its name box and then clicks its save
     ''' button (save True) or closes it (save False).
     ''' </summary>
     Public Sub AnswerSaveDialog(ByVal fileName As String, ByVal save As Boolean)
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               t.Stop()
-                               Dim dialog As Form = Application.OpenForms(Application.OpenForms.Count - 1)
-                               dialog.ActiveControl.Text = fileName
-                               If save Then
-                                   DirectCast(dialog.AcceptButton, Button).PerformClick()
-                               Else
-                                   ' Held as the dialog's file name too, where a save that ignored
-                                   ' the cancel would write.
-                                   家計簿.My.MyProject.Forms.FormMain.SaveFileDialog1.FileName = fileName
-                                   dialog.Close()
-                               End If
-                           End Sub
-        t.Start()
+        OnNextWindow(Sub(dialog)
+                         dialog.ActiveControl.Text = fileName
+                         If save Then
+                             DirectCast(dialog.AcceptButton, Button).PerformClick()
+                         Else
+                             ' Held as the dialog's file name too, where a save that ignored the
+                             ' cancel would write.
+                             家計簿.My.MyProject.Forms.FormMain.SaveFileDialog1.FileName = fileName
+                             dialog.Close()
+                         End If
+                     End Sub)
     End Sub
 
     ''' <summary>
