@@ -931,7 +931,10 @@ Module CommonModule
                 Topp = LineHeight * Row + adjHeight
                 Bottom = LineHeight - adjHeight
         End Select
-        g.FillRectangle(New SolidBrush(ColorCode), Left, Topp, Right, Bottom)
+        Using br As New SolidBrush(ColorCode)
+            g.FillRectangle(br, Left, Topp, Right, Bottom)
+        End Using
+        g.Dispose()
     End Sub
 
     ''' <summary>
@@ -1495,13 +1498,13 @@ Module CommonModule
 
         MaxBankCounts = 0
         ' The first pass only sizes the work table to the largest per-month bank count. If any
-        ' month fails to read, the function returns -1 at once, before RestoreBook. The shared
-        ' tables then hold whatever the last read left.
+        ' month fails to read, the function puts the saved book back and returns -1 at once.
         For FileID = 0 To 11
             result = ReadMonthlyFile(FileID + 1, DataFileName(FileID))
             If result Then
                 MaxBankCounts = Math.Max(MaxBankCounts, BankCounts)
             Else
+                RestoreBook(False)
                 Return (-1)
             End If
         Next
@@ -1589,6 +1592,7 @@ Module CommonModule
                     End If
                 Else
                     MaxBankCounts = -1
+                    RestoreBook(False)
                     Return (-1)
                 End If
             Next FileID
@@ -1631,12 +1635,13 @@ Module CommonModule
 
         MaxCardCounts = 0
         ' Same two-pass merge as GetAllBanks, keyed by card ID. If any month fails to read, the
-        ' function returns -1 before RestoreBook.
+        ' function puts the saved book back and returns -1.
         For FileID = 0 To 11
             result = ReadMonthlyFile(FileID + 1, DataFileName(FileID))
             If result Then
                 MaxCardCounts = Math.Max(MaxCardCounts, CardCounts)
             Else
+                RestoreBook(False)
                 Return -1
             End If
         Next
@@ -1722,6 +1727,7 @@ Module CommonModule
                     End If
                 Else
                     MaxCardCounts = -1
+                    RestoreBook(False)
                     Return (-1)
                 End If
             Next FileID
