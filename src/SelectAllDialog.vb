@@ -275,6 +275,10 @@ Public Class SelectAllDialog
             End If
         Next i
 
+        g1.Dispose()
+        g2.Dispose()
+        g3.Dispose()
+
     End Sub
 
     ''' <summary>

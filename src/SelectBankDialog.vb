@@ -106,6 +106,7 @@ Public Class SelectBankDialog
                 ee += 1
             End If
         Next
+        g.Dispose()
     End Sub
     Private Sub Me_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Timer1.Enabled = True

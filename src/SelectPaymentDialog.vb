@@ -222,6 +222,7 @@ Public Class SelectPaymentDialog
                     If Number = Cols Then Number = 0 : Start = Start + 1
                 Next
         End Select
+        g1.Dispose() : g2.Dispose()
     End Sub
 
     Private Sub Me_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
