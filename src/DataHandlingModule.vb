@@ -72,6 +72,9 @@ Module DataHandlingModule
         ' Entries are taken in stored order, and that order sets the sequence of every running
         ' balance below.
         For lp = 0 To DataCounts - 1
+            ' An entry deleted below leaves Data, so lp is stepped back to take the entry moved
+            ' into its place, and the loop stops at the lowered DataCounts.
+            If lp >= DataCounts Then Exit For
 
             ' DataNo ends as the largest No in Data, not the No of the last entry. It stays 0 when
             ' there are no entries or no No above 0.
@@ -126,6 +129,7 @@ Module DataHandlingModule
                             If MsgBox("Illegal Data at MakeTables" & " Number = " & Format$(Data(lp).No) & vbLf & "削除しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 'データを１件削除
                                 Delete_Data(lp)
+                                lp -= 1
 
                                 '「現金」等のテーブルも１件減らす
                                 CashLines -= 1
@@ -287,6 +291,7 @@ Module DataHandlingModule
                         Case Else
                             If MsgBox("Illegal Data at MakeTables" & " Number = " & Format$(Data(lp).No) & vbLf & "削除しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 Delete_Data(lp)
+                                lp -= 1
 
                                 CashLines -= 1
                                 ReDim Preserve CashTable(CashLines)
@@ -370,13 +375,7 @@ Module DataHandlingModule
                         Case 2
                             If MsgBox("Illegal Data at MakeTables" & " Number = " & Format$(Data(lp).No) & vbLf & "削除しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 Delete_Data(lp)
-
-                                CashLines -= 1
-                                ReDim Preserve CashTable(CashLines)
-
-                                BookLines -= 1
-                                ReDim Preserve BookTable(CashLines)
-
+                                lp -= 1
                             End If
 
                         ' Writes a book row for the Code1 category and a bank row that takes the
@@ -539,14 +538,7 @@ Module DataHandlingModule
                             If MsgBox("Illegal Data at MakeTables" & " Number = " & Format$(Data(lp).No) & vbLf & "削除しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
                                 Delete_Data(lp)
-
-                                CashLines -= 1
-
-                                ReDim Preserve CashTable(CashLines)
-
-                                BookLines -= 1
-
-                                ReDim Preserve BookTable(CashLines)
+                                lp -= 1
                             End If
                             '処理のみ次のデータに進む
                     End Select
@@ -779,13 +771,7 @@ Module DataHandlingModule
 
                             If MsgBox("Illegal Data at MakeTables" & " Number = " & Format$(Data(lp).No) & vbLf & "削除しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 Delete_Data(lp)
-
-                                CashLines -= 1
-                                ReDim Preserve CashTable(CashLines)
-
-                                NoteLines -= 1
-                                ReDim Preserve NoteTable(CashLines)
-
+                                lp -= 1
                             End If
 
                     End Select
@@ -793,8 +779,8 @@ Module DataHandlingModule
                 Case 4
                     'カード
                     Select Case Data(lp).Group2
-                        ' The cash row takes its code from the Code2 side, and the card row lowers
-                        ' the Code1 card's unpaid balance.
+                        ' The cash row takes its code from the Code1 card, and the card row lowers
+                        ' that card's unpaid balance.
                         Case 1
                             '支払区分がカードで、受取区分が現金
                             CashTable(CashLines).Index = lp
@@ -802,8 +788,8 @@ Module DataHandlingModule
                             CashTable(CashLines).Day = Data(lp).Day
                             CashTable(CashLines).Item = Data(lp).Item
                             CashTable(CashLines).Account = Data(lp).Account
-                            CashTable(CashLines).Code = Data(lp).Code2
-                            CashTable(CashLines).Group = Data(lp).Group2
+                            CashTable(CashLines).Code = Data(lp).Code1
+                            CashTable(CashLines).Group = Data(lp).Group1
                             CashTable(CashLines).InOut = 2 '支出
 
                             If CashLines = 0 Then
@@ -965,25 +951,14 @@ Module DataHandlingModule
                         Case 4
                             If MsgBox("Illegal Data at MakeTables" & " Number = " & Format$(Data(lp).No) & vbLf & "削除しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 Delete_Data(lp)
-
-                                CashLines -= 1
-                                ReDim Preserve CashTable(CashLines)
-
-                                CardLines -= 1
-                                ReDim Preserve CardTable(CashLines)
+                                lp -= 1
                             End If
 
                         Case Else
 
                             If MsgBox("Illegal Data at MakeTables" & " Number = " & Format$(Data(lp).No) & vbLf & "削除しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 Delete_Data(lp)
-
-                                CashLines -= 1
-                                ReDim Preserve CashTable(CashLines)
-
-                                CardLines -= 1
-                                ReDim Preserve CardTable(CashLines)
-
+                                lp -= 1
                             End If
 
                     End Select
@@ -993,6 +968,7 @@ Module DataHandlingModule
 
                     If MsgBox("Illegal Data at MakeTables" & " Number = " & Format$(Data(lp).No) & vbLf & "削除しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         Delete_Data(lp)
+                        lp -= 1
                     End If
 
             End Select
