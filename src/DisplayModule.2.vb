@@ -54,7 +54,7 @@ Partial Module DisplayModule
                 AccountTopPos = -1
             End If
         End If
-        If DispLines > LinesInPage Then 'スクロールバーを初期化する
+        If DispLines >= LinesInPage Then 'スクロールバーを初期化する
             ' When Pos >= 0 the previous scroll position is kept, but it is clamped so it never
             ' starts past the last full page.
             If AccountTopPos > AccountTop Then
@@ -238,7 +238,7 @@ Partial Module DisplayModule
                 BankTopPos = -1
             End If
         End If
-        If DispLines > LinesInPage Then 'スクロールバーを初期化する
+        If DispLines >= LinesInPage Then 'スクロールバーを初期化する
             If BankTopPos > BankTop Then BankTopPos = BankTop
             ScrollBottonHeight = 7
             FormMain.VScrollBar1.Maximum = BankTop + LinesInPage + 7
@@ -382,7 +382,7 @@ Partial Module DisplayModule
                 CardTopPos = -1
             End If
         End If
-        If DispLines > LinesInPage Then 'スクロールバーを初期化する
+        If DispLines >= LinesInPage Then 'スクロールバーを初期化する
             If CardTopPos > CardTop Then CardTopPos = CardTop
             ScrollBottonHeight = 7
             FormMain.VScrollBar1.Maximum = CardTop + LinesInPage + 7

@@ -76,7 +76,7 @@ Partial Module DisplayModule
         ' Relation  : 
         '----------------------------------------------------------------------------
 
-        If DispLines > LinesInPage - 1 Then
+        If DispLines >= LinesInPage - 1 Then
             ' Keep the remembered position within the new range when the row count has shrunk.
             ' Value must lie between Minimum and Maximum or the scroll bar throws.
             If CashTopPos > CashTop Then CashTopPos = CashTop
@@ -269,7 +269,7 @@ Partial Module DisplayModule
         ' Relation  : 
         '----------------------------------------------------------------------------
 
-        If DataCounts > LinesInPage Then
+        If DataCounts >= LinesInPage Then
             If DataTopPos > DataTop Then DataTopPos = DataTop
             ScrollBottonHeight = 7
             FormMain.VScrollBar1.Maximum = DataTop + LinesInPage + 7

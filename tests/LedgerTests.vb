@@ -1,6 +1,7 @@
 ''' <summary>
-''' The ledgers as the main window sets them up: the rows a filtered ledger counts, deleting an
-''' entry, cancelling an open, and the view controls with no book open.
+''' The ledgers as the main window sets them up: the rows a filtered ledger counts, the scroll
+''' bar of a ledger one page long, deleting an entry, cancelling an open, and the view controls
+''' with no book open.
 ''' </summary>
 Public Class LedgerTests
 
@@ -39,6 +40,33 @@ Public Class LedgerTests
         ' MyBank: the salary, the 米 and the cash drawn; C2: none; cash by 給与: none; cash by 食費:
         ' the 野菜.
         Assert.Equal({3, 0, 0, 1}, counted)
+    End Sub
+
+    <Fact>
+    Public Sub ALedgerOfExactlyOnePageCanScrollBackToItsFirstRow()
+        Dim main As 家計簿.FormMain = 家計簿.My.MyProject.Forms.FormMain
+        main.Show()
+        main.Timer0.Enabled = False
+        main.PanelData.Visible = True   ' as the start-up shows it, so that its scroll bar can show
+        Dim lines As Integer = LinesInPage
+        Try
+            UseMonthInMemory()
+            AccountCombo = 0 : BankCombo = 0 : CardCombo = 0 : CashCombo = 0
+            Dim shown As New List(Of Boolean)
+            ' A page as long as the ledger opens on its second row, leaving the last line empty;
+            ' the cash ledger's first line holds the carried-forward cash.
+            For Each setup As Action(Of Integer) In New Action(Of Integer)() {AddressOf SetupAccountTable, AddressOf SetupBankTable, AddressOf SetupCardTable, AddressOf SetupDataTable}
+                setup(-1) : LinesInPage = DispLines : setup(-1)
+                shown.Add(main.VScrollBar1.Visible)
+            Next
+            SetupCashTable(-1) : LinesInPage = DispLines + 1 : SetupCashTable(-1)
+            shown.Add(main.VScrollBar1.Visible)
+            Assert.Equal({True, True, True, True, True}, shown)
+        Finally
+            LinesInPage = lines
+            main.Timer1.Enabled = False
+            main.Close()
+        End Try
     End Sub
 
     <Fact>
