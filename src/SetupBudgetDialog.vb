@@ -64,8 +64,9 @@ Public Class SetupBudgetDialog
         If MaxCodeCounts > 0 Then
             'config保存用テーブル
             ReDim ReNewTable(MaxCodeCounts - 1)
-            ' ReNewTable starts by mapping each loaded code to itself. Edits change the new fields
-            ' and deletion sets newID to 0, while the old fields keep the loaded values.
+            ' ReNewTable starts by mapping each loaded code to itself. Edits change the new fields,
+            ' deletion sets newID to 0 and restoring sets it back, while the old fields keep the
+            ' loaded values.
             For I = 0 To MaxCodeCounts - 1
                 ReNewTable(I).oldName = TotalCodes(I).Name
                 ReNewTable(I).oldID = TotalCodes(I).ID
@@ -364,9 +365,11 @@ Public Class SetupBudgetDialog
 
         MaxCodeCounts = MaxCodeCounts + 1
         VScrollBar.Maximum = MaxCodeCounts - bgRows
-        ' Scroll bar visibility is decided only on load. While it is hidden, TopRow stays 0 here
-        ' even if the list now has more than bgRows entries.
+        ' The scroll bar shows once the list has more than bgRows entries. While it is hidden,
+        ' TopRow stays 0.
+        VScrollBar.Visible = MaxCodeCounts > bgRows
         If VScrollBar.Visible Then
+            VScrollBar.Minimum = 0
             TopRow = MaxCodeCounts - bgRows
             VScrollBar.Value = TopRow
         Else
@@ -387,7 +390,7 @@ Public Class SetupBudgetDialog
         Dim BG As Long
         Dim DG As Integer
         Dim I As Integer
-        If SelRow >= 0 And TotalCodes(TopRow + SelRow).Defined(ToMonth - 1) = True Then
+        If SelRow >= 0 AndAlso TotalCodes(TopRow + SelRow).Defined(ToMonth - 1) = True Then
             ' The ID is read from IDText, which the redraw fills. The entry is then found by ID
             ' rather than by position.
             NC = CInt(IDText.Text)
@@ -397,6 +400,14 @@ Public Class SetupBudgetDialog
                 Exit Sub
             End If
             TC = CodeText.Text
+            For I = 0 To MaxCodeCounts - 1
+                ' As when adding, the name must differ from every other entry.
+                If TC = TotalCodes(I).Name And TotalCodes(I).ID <> NC Then
+                    MsgBox("「" + TC + "」は既に登録済です。", MsgBoxStyle.Exclamation)
+                    Timer1.Enabled = True
+                    Exit Sub
+                End If
+            Next
             DG = TotalCodes(TopRow + SelRow).Group
             If IncomeButton.Checked = True Then
                 If (DG = 2) Then
@@ -509,6 +520,11 @@ Public Class SetupBudgetDialog
                     SelRow = 0 - TopRow
                 Else
                     TotalCodes(I).Defined(ToMonth - 1) = True
+                    For J = 0 To MaxCodeCounts - 1
+                        If ReNewTable(J).oldID = TotalCodes(I).ID Then
+                            ReNewTable(J).newID = TotalCodes(I).ID
+                        End If
+                    Next
                     DeleteButton.Text = "削除"
                     Panel2.Enabled = False
                     Edit.Enabled = False
@@ -710,7 +726,7 @@ Public Class SetupBudgetDialog
             ' and e.Y 45 give Int(2.25) - 1 = 1, the second data row. A click on the title gives
             ' -1 and is ignored.
             RID = Int(e.Y / RowHeight) - 1
-            If RID >= 0 And RID < MaxCodeCounts Then
+            If RID >= 0 And TopRow + RID < MaxCodeCounts Then
                 If RID = SelRow Then
                     ' Minus the row count keeps SelRow below zero when it is shifted by scrolling,
                     ' so the deselected row does not come back as selected.

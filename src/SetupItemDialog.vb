@@ -115,9 +115,9 @@ Public Class SetupItemDialog
             Else
                 ReDim Item(0)
             End If
+            Me.DialogResult = Windows.Forms.DialogResult.Cancel
 
         End If
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
 
     End Sub
 

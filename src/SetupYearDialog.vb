@@ -92,6 +92,24 @@ Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System
     Me.Close()
 End Sub
 
+''' <summary>
+''' Closing the window by its close box or Alt+F4 puts the copy back as Cancel does; only OK
+''' keeps the changes.
+''' </summary>
+Private Sub SetupYearDialog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Dim i As Integer
+
+    If Me.DialogResult <> System.Windows.Forms.DialogResult.OK Then
+        ReDim YearName(yCounts - 1)
+        ReDim YearBegin(yCounts - 1)
+        For i = 0 To yCounts - 1
+            YearName(i) = yName(i)
+            YearBegin(i) = yBegin(i)
+        Next i
+        YearCounts = yCounts
+    End If
+End Sub
+
 Private Sub SetupYearDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     Dim i As Integer
 
@@ -108,8 +126,12 @@ Private Sub SetupYearDialog_Load(ByVal sender As System.Object, ByVal e As Syste
         YearCombo.Items.Add(YearName(i))
     Next i
 
-    YearCombo.SelectedIndex = YearCounts - 1
-    YearText.Text = Format(YearBegin(YearCounts - 1))
+    If YearCounts > 0 Then
+        YearCombo.SelectedIndex = YearCounts - 1
+        YearText.Text = Format(YearBegin(YearCounts - 1))
+    Else
+        YearText.Text = ""
+    End If
 End Sub
 
 Private Sub YearCombo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles YearCombo.SelectedIndexChanged
