@@ -269,9 +269,11 @@ Partial Module DisplayModule
                             If BankID(j) = ID1 Then ID1 = 0 : Exit For
                         Next
                         ' ID1 was cleared to 0 when the account is already listed, so only unseen
-                        ' IDs are appended. As a result, an account whose ID is 0 is never added
-                        ' from a later month.
+                        ' IDs are appended, and the lists grow to hold them. As a result, an
+                        ' account whose ID is 0 is never added from a later month.
                         If ID1 Then
+                            ReDim Preserve BankNames(CountB)
+                            ReDim Preserve BankID(CountB)
                             BankNames(CountB) = Bank(i).Name
                             BankID(CountB) = Bank(i).ID
                             CountB += 1
@@ -283,6 +285,8 @@ Partial Module DisplayModule
                             If CardID(j) = ID1 Then ID1 = 0 : Exit For
                         Next
                         If ID1 Then
+                            ReDim Preserve CardNames(CountC)
+                            ReDim Preserve CardID(CountC)
                             CardNames(CountC) = Card(i).Name
                             CardID(CountC) = Card(i).ID
                             CountC += 1
@@ -447,7 +451,9 @@ Partial Module DisplayModule
     '======================================================================================
     Public Sub SetupBudgetTable(ByVal Pos As Integer)
         Dim i, j, m As Integer
-        Dim InCnt, OutCnt, TotalInCnt, TotalOutCnt As Integer
+        Dim TotalInCnt, TotalOutCnt As Integer
+        Dim InNames As New System.Collections.Generic.List(Of String)
+        Dim OutNames As New System.Collections.Generic.List(Of String)
         Dim Cnt As Integer
         ' Monthly budget sums are kept in Long.
         Dim TotalIn As Long : Dim TotalOut As Long
@@ -459,18 +465,16 @@ Partial Module DisplayModule
 
         SaveBook()
 
-        ' Finds the largest income and expense code counts over all months. One unreadable month
+        ' Counts the income and expense names used in any month of the year. One unreadable month
         ' aborts the table.
         TotalInCnt = 0 : TotalOutCnt = 0
         For m = 0 To 11
             If ReadMonthlyFile(m + 1, DataFileName(m)) Then
-                InCnt = 0 : OutCnt = 0
                 For i = 0 To (CodeCounts - 1)
-                    If Code(i).Group = 1 Then InCnt = InCnt + 1
-                    If Code(i).Group = 2 Then OutCnt = OutCnt + 1
+                    If Code(i).Group = 1 And Not InNames.Contains(Code(i).Name) Then InNames.Add(Code(i).Name)
+                    If Code(i).Group = 2 And Not OutNames.Contains(Code(i).Name) Then OutNames.Add(Code(i).Name)
                 Next
-                If TotalInCnt < InCnt Then TotalInCnt = InCnt
-                If TotalOutCnt < OutCnt Then TotalOutCnt = OutCnt
+                TotalInCnt = InNames.Count : TotalOutCnt = OutNames.Count
             Else
                 MsgBox(Format(m + 1, "") & "月ファイルが不正です。", MsgBoxStyle.Exclamation)
                 RestoreBook(True)
@@ -511,8 +515,7 @@ Partial Module DisplayModule
                         Next
                         ' Budget rows are matched by name, not by ID, and they keep first-seen
                         ' order without sorting. An unmatched name takes the first slot whose Name
-                        ' is still empty. If no slot is left, that code's budget appears in no row
-                        ' and is not added to TotalIn.
+                        ' is still empty; there is one for every name of the year.
                         If MatchFlag = False Then
                             For j = 0 To (TotalInCnt - 1)
                                 If InTotal(j).Name = "" Then
@@ -534,8 +537,7 @@ Partial Module DisplayModule
                                 Exit For
                             End If
                         Next
-                        ' Same slot rule as for income. An expense name with no free slot is not
-                        ' counted in TotalOut.
+                        ' Same slot rule as for income.
                         If MatchFlag = False Then
                             For j = 0 To (TotalOutCnt - 1)
                                 If OutTotal(j).Name = "" Then

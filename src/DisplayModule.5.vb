@@ -11,7 +11,8 @@ Partial Module DisplayModule
         Dim TempExp As Integer
         Dim i, j, k As Integer
         Dim total, gtotal As Long
-        Dim ln1, ln2 As Integer
+        Dim InNames As New System.Collections.Generic.List(Of String)
+        Dim OutNames As New System.Collections.Generic.List(Of String)
         Dim b1(), b2() As BudgetType
 
         ' DispReady stays False if any month fails to read, since only the last line of this
@@ -23,25 +24,23 @@ Partial Module DisplayModule
 
         TempInc = 0
         TempExp = 0
-        ' The first pass only counts codes per month to size the arrays, and the files are read
-        ' again below to fill them. A bad file in either pass ends the routine before
+        ' The first pass only collects the names of the year to size the arrays, and the files are
+        ' read again below to fill them. A bad file in either pass ends the routine before
         ' YearBudgetTotals is touched.
         For j = 0 To 11
             If ReadMonthlyFile(j + 1, DataFileName(j)) = True Then
-                ln1 = 0 : ln2 = 0
                 For k = 0 To CodeCounts - 1
-                    If Code(k).Group = 1 Then ln1 = ln1 + 1
-                    If Code(k).Group = 2 Then ln2 = ln2 + 1
+                    If Code(k).Group = 1 And Not InNames.Contains(Code(k).Name) Then InNames.Add(Code(k).Name)
+                    If Code(k).Group = 2 And Not OutNames.Contains(Code(k).Name) Then OutNames.Add(Code(k).Name)
                 Next k
-                If TempInc < ln1 Then TempInc = ln1
-                If TempExp < ln2 Then TempExp = ln2
+                TempInc = InNames.Count : TempExp = OutNames.Count
             Else
                 MsgBox(Format(j + 1, "") & "月ファイルが不正です。", MsgBoxStyle.Exclamation)
                 Call RestoreBook(True)
                 Exit Sub
             End If
         Next j
-        ' Each group gets one slot per code in its busiest month, plus a last slot at index
+        ' Each group gets one slot per name used in any month, plus a last slot at index
         ' TempInc or TempExp reserved for the monthly total row. If no month has income codes,
         ' TempInc is 0 and the income section is just its total row.
         ReDim b1(0 To TempInc)
