@@ -85,6 +85,7 @@ Partial Module DisplayModule
 			s = RSet(s, Length)
 			g.DrawString(s, f, New System.Drawing.SolidBrush(Clr), Start, shift)
 		End If
+		f.Dispose()
 		
 	End Sub
 	
@@ -240,6 +241,7 @@ Partial Module DisplayModule
 		Start = stColPos(3) - adj
 		shift = LineHeight * (Row + 1) - dif
 		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)
+		f.Dispose()
 		
 	End Sub
 	
@@ -308,6 +310,7 @@ Partial Module DisplayModule
 		Start = stColPos(3) - adj
 		shift = LineHeight * (Row + 1) - dif
 		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)
+		f.Dispose()
 		
 	End Sub
 	
@@ -374,6 +377,7 @@ Partial Module DisplayModule
 		Start = stColPos(3) - adj
 		shift = LineHeight * (Row + 1) - dif
 		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)
+		f.Dispose()
 		
 	End Sub
 	
@@ -440,6 +444,7 @@ Partial Module DisplayModule
 		Start = stColPos(3) - adj
 		shift = LineHeight * (Row + 1) - dif
 		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)
+		f.Dispose()
 		
 	End Sub
 	
@@ -523,6 +528,7 @@ Partial Module DisplayModule
 		Start = stColPos(3) - adj
 		shift = LineHeight * (Row + 1) - dif
 		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)
+		f.Dispose()
 		
 	End Sub
 	

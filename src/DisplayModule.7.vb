@@ -107,6 +107,7 @@ Partial Module DisplayModule
         x = stColPos(3) - w4p
         y = LineHeight * (Row + 1) - h1p25
         g.DrawString(Text, DispFont, New SolidBrush(c), x, y)
+        DispFont.Dispose()
 
     End Sub
 
@@ -202,6 +203,7 @@ Partial Module DisplayModule
         x = stColPos(3) - w4p
         y = LineHeight * (Row + 1) - h1p25
         g.DrawString(Text, DispFont, New SolidBrush(c), x, y)
+        DispFont.Dispose()
 
     End Sub
 
@@ -295,6 +297,7 @@ Partial Module DisplayModule
         x = stColPos(3) - w4p
         y = LineHeight * (Row + 1) - h1p25
         g.DrawString(Text, DispFont, New SolidBrush(c), x, y)
+        DispFont.Dispose()
 
     End Sub
 
@@ -374,6 +377,7 @@ Partial Module DisplayModule
         x = yColPos(13) + w4p
         y = LineHeight * (Row + 1) - h1p25
         g.DrawString(Text, DispFont, If(MinusRed And YearSettleTotals(cd).Total < 0, Brushes.Red, Brushes.Black), x, y)
+        DispFont.Dispose()
 
     End Sub
 
@@ -436,6 +440,7 @@ Partial Module DisplayModule
             y = LineHeight * (Row + 1) - h1p25
             g.DrawString(Text, DispFont, New SolidBrush(c), x, y)
         Next
+        DispFont.Dispose()
 
     End Sub
 
@@ -497,6 +502,7 @@ Partial Module DisplayModule
             y = LineHeight * (Row + 1) - h1p25
             g.DrawString(Text, DispFont, New SolidBrush(c), x, y)
         Next
+        DispFont.Dispose()
 
     End Sub
 

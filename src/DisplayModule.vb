@@ -180,7 +180,12 @@ Partial Module DisplayModule
         End If
 
         ' Drawing done through CreateGraphics is not kept by the controls. A repaint erases the
-        ' grid, so this routine has to run again to restore it.
+        ' grid, so this routine has to run again to restore it. The previous call's Graphics are
+        ' released first.
+        If g1 IsNot Nothing Then g1.Dispose()
+        If g2 IsNot Nothing Then g2.Dispose()
+        If g3 IsNot Nothing Then g3.Dispose()
+        If g4 IsNot Nothing Then g4.Dispose()
         g1 = FormMain.PictureBox1.CreateGraphics
         g2 = FormMain.PictureBox2.CreateGraphics
         g3 = FormMain.TitleBox1.CreateGraphics
@@ -407,5 +412,6 @@ Partial Module DisplayModule
         End If
         ' Records the name as given, including names no branch recognised.
         DispStatus = TableName
+        aFontStyle.Dispose()
     End Sub
 End Module

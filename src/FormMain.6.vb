@@ -362,8 +362,8 @@ Partial Public Class FormMain
 
                                 If NewData.Item = "" And NewData.Code1 = -1 And NewData.Code2 = -1 Then
 
-                                    ' The deletion marker and the copy sizing are the same as in
-                                    ' the entry views.
+                                    ' The deletion marker, the copy sizing and the undo list of at
+                                    ' most 20 deletions are the same as in the entry views.
                                     ReDim RowDataCopy(DataCounts - 2)
                                     i = 0
 
@@ -371,13 +371,20 @@ Partial Public Class FormMain
                                         If Data(r).No <> lDataNo Then
                                             RowDataCopy(i) = Data(r)
                                             i += 1
-                                        Else
+                                        ElseIf UndoCounts < 20 Then
                                             ReDim Preserve UndoData(UndoCounts)
                                             ReDim Preserve UndoRow(UndoCounts)
                                             UndoData(UndoCounts) = Data(r)
                                             UndoRow(UndoCounts) = GetDataRow(lDataNo)
                                             UndoCounts = UndoCounts + 1
                                             ToolsUndoMenu.Enabled = True
+                                        Else
+                                            For k = 0 To UndoCounts - 2
+                                                UndoData(k) = UndoData(k + 1)
+                                                UndoRow(k) = UndoRow(k + 1)
+                                            Next
+                                            UndoData(UndoCounts - 1) = Data(r)
+                                            UndoRow(UndoCounts - 1) = GetDataRow(lDataNo)
                                         End If
                                     Next r
 

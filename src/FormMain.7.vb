@@ -220,6 +220,7 @@ Partial Public Class FormMain
                     cWriter.Close()
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                    cWriter.Close()
                     ' If one month fails, the catalog and any month files already written stay on
                     ' disk.
                     Return False
