@@ -23,9 +23,9 @@ Public Class Calcurater
         ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         ButtonOK.Click
 
-        ' An empty display keeps the dialog open. Otherwise the amount is returned through
-        ' EntryData.
-        If TextBox1.Text <> "" Then
+        ' An empty display, or one that is no number yet such as a lone "-", keeps the dialog
+        ' open. Otherwise the amount is returned through EntryData.
+        If TextBox1.Text <> "" AndAlso IsNumeric(TextBox1.Text) Then
             EntryData = CType(TextBox1.Text, Double)
             Me.DialogResult = DialogResult.OK
             Me.Close()
@@ -228,11 +228,11 @@ Public Class Calcurater
             Exit Sub
         End If
 
-        If TextBox1.Text.IndexOf(".") < 0 Then
+        If Flag Or TextBox1.Text.IndexOf(".") < 0 Then
             If Flag = False Then
                 TextBox1.Text &= "."
             Else
-                TextBox1.Text = "0"
+                TextBox1.Text = "0."
                 Flag = False
             End If
         End If
@@ -261,7 +261,7 @@ Public Class Calcurater
             vat = tempnum * (1 + TaxRate)
 
             If vat <> 0 Then
-                If vat Mod 1 > 0 Then
+                If vat Mod 1 <> 0 Then
                     TextBox1.Text = SetSubDigits(vat)
                 Else
                     TextBox1.Text = Format(vat, "#0")
@@ -408,13 +408,14 @@ Public Class Calcurater
                         EnterOp = Operand / EnterOp
                 End Select
 
-                ' Double division never throws: x/0 gives Infinity and 0/0 gives NaN, and both
-                ' fail this test, so this range check is what shows the error. The limit of nine
-                ' digits matches the nine-character entry limit in SetTextBox.
-                If EnterOp <= 999999999 Then
+                ' Double division never throws: x/0 gives plus or minus Infinity and 0/0 gives
+                ' NaN, and all fail this test, so this range check is what shows the error. The
+                ' limit of nine digits either side of zero matches the nine-character entry limit
+                ' in SetTextBox.
+                If Math.Abs(EnterOp) <= 999999999 Then
 
                     '   Display result/最後まで入力する前に=をおしたとき小数点以下を自動的に追加する
-                    If EnterOp Mod 1 > 0 Then
+                    If EnterOp Mod 1 <> 0 Then
                         TextBox1.Text = SetSubDigits(EnterOp)
                     Else
                         TextBox1.Text = Format(EnterOp, "#0")
@@ -453,7 +454,7 @@ Public Class Calcurater
                 Exit Sub
             End If
 
-            If TextBox1.Text.IndexOf(".") < 0 Then
+            If Flag Or TextBox1.Text.IndexOf(".") < 0 Then
                 If Flag = False Then
                     If TextBox1.Text <> "" Then
                         TextBox1.Text &= "."
@@ -542,10 +543,12 @@ Public Class Calcurater
          ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
          TextBox1.TextChanged
 
-        ' EnterOp follows the display only while the text parses. Partial entries such as "-" or
-        ' "." leave the previous value in place.
+        ' EnterOp follows the display. An empty display and partial entries such as "-" or "."
+        ' count as zero, so an operator or = after backspacing the last digit uses what is shown.
         If TextBox1.Text <> "" And TextBox1.Text <> "-" And TextBox1.Text <> "." And IsNumeric(TextBox1.Text) Then
             EnterOp = CType(TextBox1.Text, Double)
+        Else
+            EnterOp = 0
         End If
 
         TextBox1.Focus()
