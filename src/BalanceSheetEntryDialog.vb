@@ -159,7 +159,9 @@ Public Class BalanceSheetEntryDialog
         '
         Start.X = 0 : [End].X = PictureBox1.Width
         Start.Y = 0 : [End].Y = PictureBox1.Height / 2 '　　タイトル欄に色を塗る
-        g.FillRectangle(New SolidBrush(DataTitleColor), Start.X, Start.Y, [End].X, [End].Y)
+        Using TitleBrush As New SolidBrush(DataTitleColor)
+            g.FillRectangle(TitleBrush, Start.X, Start.Y, [End].X, [End].Y)
+        End Using
         '
         Start.X = 0 : [End].X = PictureBox1.Width
         Start.Y = PictureBox1.Height / 2 : [End].Y = Start.Y ' タイトル欄の下にＬＩＮＥを引く

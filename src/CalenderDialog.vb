@@ -32,9 +32,14 @@ Public Class CalenderDialog
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        ' The timer is stopped first so the calendar is drawn only once per showing.
+        ' The timer is stopped first so the calendar is drawn once per showing and once per paint
+        ' of the picture box, which clears what CreateGraphics drew.
         Timer1.Enabled = False
         MakeCalender()
+    End Sub
+
+    Private Sub PictureBox_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox.Paint
+        Timer1.Enabled = True
     End Sub
 
     Private Sub MakeCalender()
@@ -132,9 +137,9 @@ Public Class CalenderDialog
             ' Row 0 is the weekday header, so week rows start at Y = 1. For a month starting on
             ' Wednesday (FirstWeek 3), row 1 column 3 gives 3 + 0 - 3 + 1 = 1.
             W = X + (Y - 1) * 7 - FirstWeek + 1
-            ' Header cells and blank cells before day 1 or after the last day fall outside this
-            ' range and are ignored.
-            If W >= 1 And W <= DaysInMonth Then
+            ' Header cells, blank cells before day 1 or after the last day, and the strip right of
+            ' the seventh column (X = 7) are ignored.
+            If W >= 1 And W <= DaysInMonth And X < 7 Then
                 ToDay = W
                 Me.DialogResult = System.Windows.Forms.DialogResult.OK
                 Me.Close()

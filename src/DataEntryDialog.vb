@@ -360,7 +360,9 @@ Public Class DataEntryDialog
         p1.Y = 0
         p2.Y = PictureBox1.Height / 2
 
-        g.FillRectangle(New SolidBrush(TtlColor), p1.X, p1.Y, p2.X, p2.Y)
+        Using TtlBrush As New SolidBrush(TtlColor)
+            g.FillRectangle(TtlBrush, p1.X, p1.Y, p2.X, p2.Y)
+        End Using
 
         p1.X = 0
         p2.X = PictureBox1.Width
@@ -650,7 +652,7 @@ Public Class DataEntryDialog
             Next i
         ElseIf DispStatus = Deposit Then
             For i = 0 To Cols - 1
-                If e.X >= ColPos(i) And e.X <= ColPos(i + 1) Then
+                If e.X >= ColPos(i) And e.X < ColPos(i + 1) Then
                     xn = i
                     Select Case xn
                         Case 0, 1
@@ -732,7 +734,7 @@ M1:
             Next i
         ElseIf DispStatus = Credit Then
             For i = 0 To Cols - 1
-                If e.X >= ColPos(i) And e.X <= ColPos(i + 1) Then
+                If e.X >= ColPos(i) And e.X < ColPos(i + 1) Then
                     xn = i
                     Select Case xn
                         Case 0, 1
@@ -810,7 +812,7 @@ M2:
             Next i
         ElseIf DispStatus = Cash Then
             For i = 0 To Cols - 1
-                If e.X >= ColPos(i) And e.X <= ColPos(i + 1) Then
+                If e.X >= ColPos(i) And e.X < ColPos(i + 1) Then
                     xn = i
                     Select Case xn
                         Case 0, 1

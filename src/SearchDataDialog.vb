@@ -34,7 +34,7 @@ Public Class SearchDataDialog
 
         '金額について
         If Me.AccountText.Text <> "" Then
-            If IsNumeric(Me.AccountText.Text) Then
+            If IsNumeric(Me.AccountText.Text) AndAlso CDbl(Me.AccountText.Text) <= MaxInteger Then
                 minAcc = CInt(Me.AccountText.Text)
                 ' Zero or negative amounts are rejected; Exit Sub leaves DialogResult unset, so
                 ' the dialog stays open.

@@ -135,9 +135,9 @@ Public Class ShowDataDialog
         P2.Y = LineHeight * 1.3
         '1行目
         Label1.Text = "伝票番号 " & Format(tData.No, "") & "    " & Format(ToMonth, "") & "月 " & Format(tData.Day, "") & "日"
-        ' A new voucher (ShowPosition below zero) shows only the column titles and the header
-        ' line.
-        If ShowPosition >= 0 Then
+        ' A new voucher (ShowPosition out of the record range, as in Load) shows only the column
+        ' titles and the header line.
+        If ShowPosition >= 0 And ShowPosition < DataCounts Then
             Group = tData.Group1
             GroupName = ""
             Select Case Group
@@ -164,6 +164,7 @@ Public Class ShowDataDialog
             g.DrawString(DispItem, myFont, Brushes.Black, P2.X, P2.Y)                           'Account
 
             Group = tData.Group2
+            GroupName = ""
             Select Case Group
                 Case 2 : GroupName = "科目"
                 Case 3 : GroupName = "口座"

@@ -1,5 +1,6 @@
 ''' <summary>
-''' The 品名 cell's dialog: what it offers for a code and group, and what its OK hands back.
+''' The 品名 cell's dialog: what it offers for a code and group, and what its OK hands back; and
+''' what the search dialog takes as an amount.
 ''' </summary>
 Public Class EntryDialogTests
 
@@ -54,6 +55,23 @@ Public Class EntryDialogTests
         End Using
         Assert.Equal("牛乳", EntryText)
         Assert.True(EntryData < 0)
+    End Sub
+
+    <Fact>
+    Public Sub SearchAmountBeyondTheIntegerRangeIsRefusedAsInvalid()
+        ToYear = 2026 : ToMonth = 1 : CodeCounts = 0 : ItemCounts = 0
+        Dim refused As Boolean = False
+        Using dialog As New SearchDataDialog
+            Assert.Equal(DialogResult.Cancel, ShowAndDo(dialog, Sub()
+                                                                    OnNextWindow(Sub(box)
+                                                                                     refused = True
+                                                                                     box.Close()
+                                                                                 End Sub)
+                                                                    dialog.AccountText.Text = "3000000000"
+                                                                    dialog.OK_Button.PerformClick()
+                                                                End Sub))
+        End Using
+        Assert.True(refused)
     End Sub
 
 End Class
