@@ -35,7 +35,7 @@ Public Class SetupBankDialog
                 ReDim Preserve Bank(0 To BankCounts)
             End If
         Next
-        ' Yes when an add, edit or delete set Renew; otherwise OK, including when rows were only
+        ' Yes when an add or edit set Renew; otherwise OK, including when rows were only deleted,
         ' moved or restored.
         If Not Renew Then
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -298,6 +298,8 @@ Public Class SetupBankDialog
         MaxBankCounts = MaxBankCounts + 1
 
         VScrollBar.Maximum = MaxBankCounts - bkRows     '再度スクロールバーを生かす
+        VScrollBar.Minimum = 0
+        VScrollBar.Visible = MaxBankCounts > bkRows
         If VScrollBar.Visible Then
             ' Scrolls to the last page so the new row is visible; for example, 12 accounts with
             ' bkRows 10 give TopRow 2, showing accounts 3 to 12.
@@ -330,7 +332,7 @@ Public Class SetupBankDialog
                 Exit Sub
             End If
             C_Str = BankText.Text
-            For i = 0 To BankCounts - 1
+            For i = 0 To MaxBankCounts - 1
                 ' The account's own ID is skipped, so saving an unchanged name is allowed.
                 If C_Str = TotalBanks(i).Name And D_ID <> TotalBanks(i).ID Then
                     MsgBox("「" & C_Str & "」は既に登録済です。", MsgBoxStyle.Exclamation)
@@ -434,6 +436,11 @@ Public Class SetupBankDialog
                     End If
                 Else
                     TotalBanks(s).Defined(ToMonth - 1) = True
+                    For i As Integer = 0 To MaxBankCounts - 1 '削除の取り消し
+                        If ReNewTable(i).oldID = TotalBanks(s).ID Then
+                            ReNewTable(i).newID = TotalBanks(s).ID
+                        End If
+                    Next
                     DeleteButton.Text = "削除"
                     Panel2.Enabled = False
                     Edit.Enabled = False
@@ -441,7 +448,7 @@ Public Class SetupBankDialog
                     BankText.Text = ""
                     DepositText.Text = ""
 
-                    SelRow = -TopRow
+                    SelRow = -1
                     Timer1.Enabled = True
                 End If
             End If

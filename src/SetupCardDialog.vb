@@ -104,7 +104,7 @@ Public Class SetupCardDialog
             If MaxCardCounts > bkRows Then
                 VScrollBar.Visible = True
                 ' LargeChange is 1, so dragging the bar can reach Maximum itself.
-                VScrollBar.Maximum = CardCounts - bkRows + 1
+                VScrollBar.Maximum = MaxCardCounts - bkRows + 1
                 VScrollBar.Minimum = 0
                 VScrollBar.Value = 0
             Else
@@ -337,9 +337,11 @@ Public Class SetupCardDialog
         ReNewTable(MaxCardCounts).newGroup = TotalCards(MaxCardCounts).Bank
         ReNewTable(MaxCardCounts).newValue = TotalCards(MaxCardCounts).InitialResidue(ToMonth - 1)
         MaxCardCounts = MaxCardCounts + 1
-        VScrollBar.Maximum = CardCounts - cdRows
+        VScrollBar.Maximum = MaxCardCounts - cdRows
+        VScrollBar.Minimum = 0
+        VScrollBar.Visible = MaxCardCounts > cdRows
         If VScrollBar.Visible = True Then
-            TopRow = CardCounts - cdRows
+            TopRow = MaxCardCounts - cdRows
             VScrollBar.Value = TopRow
         Else
             TopRow = 0
@@ -374,6 +376,14 @@ Public Class SetupCardDialog
                 Exit Sub
 
             Else
+                For i = 0 To MaxCardCounts - 1
+                    ' The card's own ID is skipped, so saving an unchanged name is allowed.
+                    If CardText.Text = TotalCards(i).Name And n1 <> TotalCards(i).ID Then
+                        MsgBox("「" & CardText.Text & "」は既に登録済です。", 48)
+                        Timer1.Enabled = True
+                        Exit Sub
+                    End If
+                Next i
                 oldName = TotalCards(TopRow + SelRow).Name
                 oldBankName = GetBankName(TotalCards((TopRow + SelRow)).Bank)
                 ' A card that CheckUsedCodes reports as in use keeps its bank. Its name and
@@ -498,6 +508,10 @@ Public Class SetupCardDialog
             Timer1.Enabled = True
         Else
             TotalCards(RowNumb).Defined(ToMonth - 1) = True
+            For i = 0 To MaxCardCounts - 1
+                ' The restored card maps to itself again.
+                If ReNewTable(i).oldID = TotalCards(RowNumb).ID Then ReNewTable(i).newID = TotalCards(RowNumb).ID
+            Next i
             DeleteButton.Text = "削除"
             Panel2.Enabled = False
             Edit.Enabled = False
@@ -505,7 +519,7 @@ Public Class SetupCardDialog
             CardText.Text = ""
             CreditText.Text = ""
             BankCombo.Text = ""
-            SelRow = 0 - TopRow
+            SelRow = -1
             Timer1.Enabled = True
         End If
 
@@ -563,7 +577,7 @@ Public Class SetupCardDialog
     Private Sub DownButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownButton.Click
         Dim CurrRow As Integer
         CurrRow = TopRow + SelRow
-        If SelRow < 0 Or CurrRow >= (MaxCardCounts - 1) Or TotalCards(TopRow + SelRow).Defined(ToMonth - 1) = False Then Exit Sub
+        If SelRow < 0 OrElse CurrRow >= (MaxCardCounts - 1) OrElse TotalCards(TopRow + SelRow).Defined(ToMonth - 1) = False Then Exit Sub
         ReDim NewTotalCards(0 To 1)
         NewTotalCards(0).ID = TotalCards(CurrRow).ID
         NewTotalCards(0).Name = TotalCards(CurrRow).Name
@@ -671,7 +685,7 @@ Public Class SetupCardDialog
         ' gives Int(2.25) - 1 = 1, the second data row. A click on the title gives -1 and is
         ' ignored.
         RowClick = Int(e.Y / RowHeight) - 1
-        If RowClick >= 0 And RowClick < MaxCardCounts Then
+        If RowClick >= 0 And TopRow + RowClick < MaxCardCounts Then
             ' Clicking the highlighted row again clears the selection.
             If RowClick = SelRow Then
                 SelRow = 0 - MaxCardCounts
