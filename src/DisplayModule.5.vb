@@ -206,7 +206,7 @@ Partial Module DisplayModule
 
         Call InitTable(TotalDiffer)
         LineCounter = 0
-        For Lng1 = 0 To TotalBudgetLines - 1
+        For Lng1 = 0 To TotalSettleLines - 1
             ' Rows above TotalBudgetTopPos are skipped, and LineCounter is the screen row, so
             ' table row TotalBudgetTopPos draws on screen row 0. A TopPos of -1 draws every row
             ' from the first.

@@ -556,9 +556,6 @@ Partial Public Class FormMain
                     mData(J).Account = Data(K).Account
                     mData(J).Comment = Data(K).Comment
                     J += 1
-                    ' Exit For keeps only the first entry with a given No. A second entry sharing
-                    ' that number is not copied.
-                    Exit For
                 End If
             Next K
         Next L

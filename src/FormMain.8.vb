@@ -192,9 +192,7 @@ Partial Public Class FormMain
                         '  欄位置の計算
                         PrintPos(0) = LeftMargin
                         For I = 1 To stCols
-                            ' Positions here use stColSize, while PrintSize was copied from
-                            ' stpColSize.
-                            PrintPos(I) = PrintPos(I - 1) + PixelCount(PrtFontSize, stColSize(I - 1))
+                            PrintPos(I) = PrintPos(I - 1) + PixelCount(PrtFontSize, stpColSize(I - 1))
                         Next I
                         PrintLineHeight = PixelCount(PrtFont.Size, 1.8)
                         PrintLines = Int(PrintHeight / PrintLineHeight) - 1
@@ -344,7 +342,7 @@ ReCoo3:
                         ' The column count, characters and sizes come from the yp set, while the
                         ' arrays are sized by yspCols.
                         PrintCols = ypCols
-                        PrintRows = TotalBudgetLines
+                        PrintRows = TotalSettleLines
                         PrintChars = ypChars
                         PrintSize = ypColSize.Clone
                         '印刷されるサイズを計算する
@@ -355,9 +353,8 @@ ReCoo4:
                         For I = 1 To ypCols - 1
                             PrintPos(I) = PrintPos(I - 1) + PixelCount(PrtFontSize, ypColSize(I - 1))
                         Next I
-                        ' The edge is measured from the start of column yCols - 1 plus the width
-                        ' stored at ysCols - 1.
-                        PrintLeft = PrintPos(yCols - 1) + PixelCount(PrtFontSize, ypColSize(ysCols - 1))
+                        ' The edge is the start of the total column yCols - 1 plus its width.
+                        PrintLeft = PrintPos(yCols - 1) + PixelCount(PrtFontSize, ypColSize(yCols - 1))
                         If PrintLeft > PaperWidth - RightMargin Then
                             PrtFontSize = PrtFontSize - 0.01 '0.01ポイントずつ小さくしてみる
                             PrtFont = New Font(myFontName, PrtFontSize) '小さいサイズのフォントに変更する
@@ -376,10 +373,9 @@ ReCoo4:
                         Next I
                         PrintLineHeight = PixelCount(PrtFont.Size, 2)
                         PrintLines = Int(PrintHeight / PrintLineHeight) - 1
-                        ' The page count uses TotalBudgetLines, the same row count as the budget
-                        ' table.
-                        PrintPages = Int(TotalBudgetLines / PrintLines)
-                        If (TotalBudgetLines Mod PrintLines) > 0 Then
+                        ' The rows are those of YearSettleTotals, which the differences replace.
+                        PrintPages = Int(TotalSettleLines / PrintLines)
+                        If (TotalSettleLines Mod PrintLines) > 0 Then
                             PrintPages = PrintPages + 1
                         End If
                 End Select

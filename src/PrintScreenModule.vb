@@ -672,7 +672,7 @@ Module PrintScreenModule
 
         PrintRow = 0
         'データの印刷
-        Do While PrintRow < PrintLines - 1 And dNo < TotalBudgetLines
+        Do While PrintRow < PrintLines - 1 And dNo < TotalSettleLines
             WriteDifferTotalLine(dNo, PrintRow, sender, e)
             dNo = dNo + 1
             PrintRow = PrintRow + 1

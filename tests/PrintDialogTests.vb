@@ -151,4 +151,34 @@ Public Class PrintDialogTests
         Assert.Equal(60, codesOnPage.Sum())
     End Sub
 
+    <Fact>
+    Public Sub DifferTablePrintsEveryRow()
+        Dim main As 家計簿.FormMain = 家計簿.My.MyProject.Forms.FormMain
+        main.Show()
+        main.Timer0.Enabled = False
+        ' 食費 in January and 光熱費 in February: the year has two expense codes, no month more
+        ' than one, so the table has more rows than the budget table.
+        UseProgramVersion()
+        Dim folder As String = NewFolder()
+        Assert.Equal(1, ReadDataFile(MakeBook(folder, 2026)))
+        WriteMonth(folder, 1, {"1,給与,1,300000", "2,食費,2,50000"}, {"1,25,0,1,給料,1,2,280000,"})
+        WriteMonth(folder, 2, {"1,給与,1,300000", "3,光熱費,2,20000"}, {"1,20,3,2,電気,0,1,18000,"})
+        ToMonth = 1
+        Assert.True(ReadMonthlyFile(1, DataFileName(0)))
+        Run("ViewTableDifferMenu_Click", Nothing, EventArgs.Empty)
+        TotalDDirection = False
+        LeftMargin = 79 : RightMargin = 79 : TopMargin = 79 : BottomMargin = 79
+        main.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController
+        Dim t As Timer = Answer(家計簿.My.MyProject.Forms.PageFormDialog, True, True)
+        Try
+            Run("FilePrintTableMenu_Click", Nothing, EventArgs.Empty)
+        Finally
+            t.Stop()
+            main.Timer1.Enabled = False
+            main.Close()
+        End Try
+        ' 給与, 収入合計, 食費, 光熱費, 支出合計: the print ends after the last of them.
+        Assert.Equal(5, PrintDataNo)
+    End Sub
+
 End Class

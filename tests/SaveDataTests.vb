@@ -99,4 +99,27 @@ Public Class SaveDataTests
         Assert.Empty(Directory.GetFiles(folder))
     End Sub
 
+    <Fact>
+    Public Sub SortByNumberKeepsEntriesThatShareANumber()
+        UseProgramVersion()
+        Dim folder As String = NewFolder()
+        Assert.Equal(1, ReadDataFile(MakeBook(folder, 2026)))
+        WriteMonth(folder, 1, {"1,食費,2,0"},
+                   {"2,10,1,2,米,0,1,2500,", "1,5,1,2,昼食,0,1,800,", "1,7,1,2,夕食,0,1,1200,"})
+        ToMonth = 1
+        Assert.True(ReadMonthlyFile(1, DataFileName(0)))
+        ' Closes the question MakeTables asks about a blank entry, should the sort leave one.
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub() Application.OpenForms(Application.OpenForms.Count - 1).Close()
+        t.Start()
+        Try
+            Run("ToolsOrderingNumberMenu_Click", Nothing, EventArgs.Empty)
+        Finally
+            t.Stop()
+            家計簿.My.MyProject.Forms.FormMain.Timer1.Enabled = False
+        End Try
+        Assert.True(ReadMonthlyFile(1, DataFileName(0)))
+        Assert.Equal({"昼食", "夕食", "米"}, CommonModule.Data.Take(DataCounts).Select(Function(d) d.Item))
+    End Sub
+
 End Class
