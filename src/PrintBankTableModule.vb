@@ -35,12 +35,14 @@ Module PrintBankTableModule
             strBuf = FormMain.LabelTitle.Text
             Dim YPos As Integer = e.Graphics.MeasureString(strBuf, pFont).Height
             e.Graphics.DrawString(strBuf, pFont, Brushes.Black, LeftMargin, TopMargin - YPos * 1.2)
+            pFont.Dispose()
 
             If AddCurrentDate Then
                 pFont = New Font(myFont.Name, PrtFontSize + 1)
                 strBuf = DateStrings(CurrentYear, CurrentMonth, CurrentDay)
                 Xpos = LeftMargin + PrintWidth - e.Graphics.MeasureString(strBuf, pFont).Width
                 e.Graphics.DrawString(strBuf, pFont, Brushes.Black, Xpos, TopMargin - e.Graphics.MeasureString(strBuf, pFont).Height * 1.5)
+                pFont.Dispose()
             End If
 
         End If
@@ -385,8 +387,8 @@ Module PrintBankTableModule
         strBuf = "　合　　　　計"
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
 
-        ' A total of zero or less leaves its cell blank.
-        If PrintItemsTables(ItemsCount).InTotals > 0 Then
+        ' A total of zero leaves its cell blank.
+        If PrintItemsTables(ItemsCount).InTotals <> 0 Then
             strBuf = RSet(Format(PrintItemsTables(ItemsCount).InTotals, "#,##0"), _
                        CType(tColSize(4) * 2, Integer))
             Xpos = CType(tColPos(4) - fourPixel, Integer)
@@ -397,7 +399,7 @@ Module PrintBankTableModule
             End If
         End If
 
-        If PrintItemsTables(ItemsCount).OutTotals > 0 Then
+        If PrintItemsTables(ItemsCount).OutTotals <> 0 Then
             strBuf = RSet(Format(PrintItemsTables(ItemsCount).OutTotals, "#,##0"), _
                        CType(tColSize(5) * 2, Integer))
             Xpos = CType(tColPos(5) - fourPixel, Integer)

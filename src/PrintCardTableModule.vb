@@ -35,12 +35,14 @@ Module PrintCardTableModule
             dsp = FormMain.LabelTitle.Text
             wLen = e.Graphics.MeasureString(dsp, wFnt).Height
             e.Graphics.DrawString(dsp, wFnt, Brushes.Black, LeftMargin, TopMargin - wLen * 1.2)
+            wFnt.Dispose()
 
             If AddCurrentDate = True Then
                 wFnt = New System.Drawing.Font(myFont.Name, PrtFontSize + 1)
                 dsp = DateStrings(CurrentYear, CurrentMonth, CurrentDay)
                 Left = (LeftMargin + PrintWidth) - e.Graphics.MeasureString(dsp, wFnt).Width
                 e.Graphics.DrawString(dsp, wFnt, Brushes.Black, Left, TopMargin - e.Graphics.MeasureString(dsp, wFnt).Height * 1.5)
+                wFnt.Dispose()
             End If
 
         End If
@@ -376,7 +378,7 @@ Module PrintCardTableModule
 
 
         ' A total of zero leaves its cell blank.
-        If PrintItemsTables(ItemsCount).InTotals > 0 Then
+        If PrintItemsTables(ItemsCount).InTotals <> 0 Then
             dsp = RSet(Format(PrintItemsTables(ItemsCount).InTotals, "#,##0"), tColSize(4) * 2)
             spx = tColPos(4) - xoffset
             If PrintItemsTables(ItemsCount).InTotals >= 0 Then
@@ -386,7 +388,7 @@ Module PrintCardTableModule
             End If
         End If
 
-        If PrintItemsTables(ItemsCount).OutTotals > 0 Then
+        If PrintItemsTables(ItemsCount).OutTotals <> 0 Then
             dsp = RSet(Format(PrintItemsTables(ItemsCount).OutTotals, "#,##0"), tColSize(5) * 2)
             spx = tColPos(5) - xoffset
             If PrintItemsTables(ItemsCount).OutTotals >= 0 Then

@@ -28,6 +28,7 @@ Module PrintCodeTableModule
             ' The title is drawn above TopMargin, 1.2 of its own line heights higher, so it does
             ' not overlap the table name.
             e.Graphics.DrawString(strTitle, titleFont, Brushes.Black, LeftMargin, TopMargin - lgHeight * 1.2)
+            titleFont.Dispose()
 
             'カレントデータ（追加印刷）
             If AddCurrentDate = True Then
@@ -39,6 +40,7 @@ Module PrintCodeTableModule
                                   e.Graphics.MeasureString(strTitle, titleFont).Width
                 e.Graphics.DrawString(strTitle, titleFont, Brushes.Black, _
                                          lgWidth, TopMargin - e.Graphics.MeasureString(strTitle, titleFont).Height * 1.5)
+                titleFont.Dispose()
             End If
 
         End If
@@ -438,8 +440,8 @@ Module PrintCodeTableModule
         e.Graphics.DrawString(Txt, PrtFont, Brushes.Black, lgLeft, lgTop)
 
         'InTotals
-        If PrintItemsTables(ItemsCount).InTotals > 0 Then
-            ' A total is drawn only when it is above zero; a zero total leaves its cell blank.
+        If PrintItemsTables(ItemsCount).InTotals <> 0 Then
+            ' A zero total leaves its cell blank; a negative one is drawn in red.
             Txt = RSet(Format(PrintItemsTables(ItemsCount).InTotals, "#,##0"), tColSize(4) * 2)
             lgLeft = tColPos(4) - lgAdd
             If PrintItemsTables(ItemsCount).InTotals >= 0 Then
@@ -450,7 +452,7 @@ Module PrintCodeTableModule
         End If
 
         'OutTotals
-        If PrintItemsTables(ItemsCount).OutTotals > 0 Then
+        If PrintItemsTables(ItemsCount).OutTotals <> 0 Then
             Txt = RSet(Format(PrintItemsTables(ItemsCount).OutTotals, "#,##0"), tColSize(5) * 2)
             lgLeft = tColPos(5) - lgAdd
             If PrintItemsTables(ItemsCount).OutTotals >= 0 Then

@@ -30,12 +30,14 @@ Module PrintDataTableModule
             myChar = FormMain.LabelTitle.Text
             work = CInt(e.Graphics.MeasureString(myChar, myFont).Height)
             e.Graphics.DrawString(myChar, myFont, Brushes.Black, CSng(LeftMargin), CSng(TopMargin - work * 1.2))
+            myFont.Dispose()
             '枠外右側に印刷日付を表示
             If AddCurrentDate Then
                 myFont = New Font(CommonModule.myFont.Name, PrtFontSize + 1)
                 myChar = DateStrings(CurrentYear, CurrentMonth, CurrentDay)
                 work = CInt(LeftMargin + PrintWidth - e.Graphics.MeasureString(myChar, myFont).Width)
                 e.Graphics.DrawString(myChar, myFont, Brushes.Black, CSng(work), CSng(TopMargin - e.Graphics.MeasureString(myChar, myFont).Height * 1.5))
+                myFont.Dispose()
             End If
         End If
 
