@@ -517,7 +517,7 @@ Public Class SetupBudgetDialog
                     IDText.Text = ""
                     CodeText.Text = ""
                     BudgetText.Text = ""
-                    SelRow = 0 - TopRow
+                    SelRow = -1
                 Else
                     TotalCodes(I).Defined(ToMonth - 1) = True
                     For J = 0 To MaxCodeCounts - 1
@@ -531,7 +531,7 @@ Public Class SetupBudgetDialog
                     IDText.Text = ""
                     CodeText.Text = ""
                     BudgetText.Text = ""
-                    SelRow = 0 - TopRow
+                    SelRow = -1
                 End If
                 Timer1.Enabled = True
             End If

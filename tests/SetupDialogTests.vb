@@ -109,16 +109,20 @@ Public Class SetupDialogTests
 
     <Fact>
     Public Sub BudgetCodeDeletedAndRestoredIsRenamedInTheOtherMonths()
+        Dim idAfterRestore As String = Nothing
         Dim folder As String = UseBudgetDialog({"1,給与,1,300000", "2,食費,2,50000"}, Sub(dialog)
                                                                                         ClickRow(dialog, 1)
                                                                                         dialog.DeleteButton.PerformClick()
                                                                                         ClickRow(dialog, 1)
                                                                                         dialog.DeleteButton.PerformClick()  ' 復元
+                                                                                        Raise(dialog, "Timer1_Tick", dialog.Timer1, EventArgs.Empty)
+                                                                                        idAfterRestore = dialog.IDText.Text
                                                                                         ClickRow(dialog, 1)
                                                                                         dialog.CodeText.Text = "食料費"
                                                                                         dialog.Edit.PerformClick()
                                                                                         dialog.OK_Button.PerformClick()
                                                                                     End Sub)
+        Assert.Equal("", idAfterRestore)
         Assert.True(ReadMonthlyFile(2, folder & "\book202602.txt"))
         Assert.Equal({"1 給与", "2 食料費"}, {Code(0).ID & " " & Code(0).Name, Code(1).ID & " " & Code(1).Name})
     End Sub
