@@ -57,6 +57,30 @@ Partial Public Class FormMain
 
     End Sub
     ''' <summary>
+    ''' Keeps a deleted entry and its row for 元に戻す. The undo list keeps at most 20 deletions.
+    ''' When it is full, the oldest is shifted out and the newest goes into the last slot, so
+    ''' UndoCounts stays at 20.
+    ''' </summary>
+    Private Sub AddUndo(ByVal entry As DataType, ByVal row As Integer)
+        Dim k As Integer
+
+        If UndoCounts < 20 Then
+            ReDim Preserve UndoData(UndoCounts)
+            ReDim Preserve UndoRow(UndoCounts)
+            UndoData(UndoCounts) = entry
+            UndoRow(UndoCounts) = row
+            UndoCounts = UndoCounts + 1
+            ToolsUndoMenu.Enabled = True
+        Else
+            For k = 0 To UndoCounts - 2
+                UndoData(k) = UndoData(k + 1)
+                UndoRow(k) = UndoRow(k + 1)
+            Next
+            UndoData(UndoCounts - 1) = entry
+            UndoRow(UndoCounts - 1) = row
+        End If
+    End Sub
+    ''' <summary>
     ''' While the scroll bar is shown it takes focus on hover, so wheel and arrow-key input, which
     ''' go to the focused control, reach the scroll bar instead of the picture box.
     ''' </summary>
@@ -91,7 +115,6 @@ Partial Public Class FormMain
         Dim lDataNo As Integer
         Dim i As Integer
         Dim r As Integer
-        Dim k As Integer
 
         ' With no catalog file open, clicks do nothing.
         If CatalogFileName <> "" Then
@@ -224,27 +247,9 @@ Partial Public Class FormMain
                                                 RowDataCopy(i) = Data(r)
                                                 i += 1
                                             Else
-                                                ' The undo list keeps at most 20 deletions. When it
-                                                ' is full, the oldest is shifted out and the newest
-                                                ' goes into the last slot, so UndoCounts stays at
-                                                ' 20.
-                                                If UndoCounts < 20 Then
-                                                    ReDim Preserve UndoData(UndoCounts)
-                                                    ReDim Preserve UndoRow(UndoCounts)
-                                                    UndoData(UndoCounts) = Data(r)
-                                                    ' GetDataRow is called while Data still holds the
-                                                    ' entry, before Data is replaced after the loop.
-                                                    UndoRow(UndoCounts) = GetDataRow(lDataNo)
-                                                    UndoCounts = UndoCounts + 1
-                                                    ToolsUndoMenu.Enabled = True
-                                                Else
-                                                    For k = 0 To UndoCounts - 2
-                                                        UndoData(k) = UndoData(k + 1)
-                                                        UndoRow(k) = UndoRow(k + 1)
-                                                    Next
-                                                    UndoData(UndoCounts - 1) = Data(r)
-                                                    UndoRow(UndoCounts - 1) = GetDataRow(lDataNo)
-                                                End If
+                                                ' GetDataRow is called while Data still holds the
+                                                ' entry, before Data is replaced after the loop.
+                                                AddUndo(Data(r), GetDataRow(lDataNo))
                                             End If
                                         Next r
                                         Data = RowDataCopy.Clone
@@ -362,8 +367,8 @@ Partial Public Class FormMain
 
                                 If NewData.Item = "" And NewData.Code1 = -1 And NewData.Code2 = -1 Then
 
-                                    ' The deletion marker, the copy sizing and the undo list of at
-                                    ' most 20 deletions are the same as in the entry views.
+                                    ' The deletion marker, the copy sizing and the undo list are
+                                    ' the same as in the entry views.
                                     ReDim RowDataCopy(DataCounts - 2)
                                     i = 0
 
@@ -371,20 +376,8 @@ Partial Public Class FormMain
                                         If Data(r).No <> lDataNo Then
                                             RowDataCopy(i) = Data(r)
                                             i += 1
-                                        ElseIf UndoCounts < 20 Then
-                                            ReDim Preserve UndoData(UndoCounts)
-                                            ReDim Preserve UndoRow(UndoCounts)
-                                            UndoData(UndoCounts) = Data(r)
-                                            UndoRow(UndoCounts) = GetDataRow(lDataNo)
-                                            UndoCounts = UndoCounts + 1
-                                            ToolsUndoMenu.Enabled = True
                                         Else
-                                            For k = 0 To UndoCounts - 2
-                                                UndoData(k) = UndoData(k + 1)
-                                                UndoRow(k) = UndoRow(k + 1)
-                                            Next
-                                            UndoData(UndoCounts - 1) = Data(r)
-                                            UndoRow(UndoCounts - 1) = GetDataRow(lDataNo)
+                                            AddUndo(Data(r), GetDataRow(lDataNo))
                                         End If
                                     Next r
 

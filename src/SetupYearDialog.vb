@@ -76,25 +76,15 @@ End Sub
 ''' キャンセルボタンクリック時の処理
 ''' </summary>
 Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
-    Dim i As Integer
-
-    ' Cancel restores the copy taken on Load and throws away any adds, changes or deletes made
-    ' in between.
-    ReDim YearName(yCounts - 1)
-    ReDim YearBegin(yCounts - 1)
-    For i = 0 To yCounts - 1
-        YearName(i) = yName(i)
-        YearBegin(i) = yBegin(i)
-    Next i
-    YearCounts = yCounts
-
+    ' Closing with Cancel restores the copy taken on Load (see FormClosing) and throws away any
+    ' adds, changes or deletes made in between.
     Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     Me.Close()
 End Sub
 
 ''' <summary>
-''' Closing the window by its close box or Alt+F4 puts the copy back as Cancel does; only OK
-''' keeps the changes.
+''' Closing the window other than by OK (Cancel, its close box or Alt+F4) puts the copy back;
+''' only OK keeps the changes.
 ''' </summary>
 Private Sub SetupYearDialog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
     Dim i As Integer
