@@ -5,20 +5,6 @@
 Public Class SetupBankCardTests
 
     ''' <summary>
-    ''' Writes one month file of a MakeBook book for 2026 with the given banks (ID,Name,Initial,
-    ''' Current), cards (ID,Name,Bank,Initial,Current) and entries, and no codes or items.
-    ''' </summary>
-    Private Sub WriteBanksAndCards(ByVal folder As String, ByVal month As Integer, ByVal banks As String(), ByVal cards As String(), ByVal entries As String())
-        Dim lines As New List(Of String) From {"家計簿V" & MajorVersion, "Create = " & Date.Now, "Update = " & Date.Now, CStr(month), "0", CStr(banks.Length)}
-        lines.AddRange(banks)
-        lines.Add(CStr(cards.Length))
-        lines.AddRange(cards)
-        lines.AddRange({"0", CStr(entries.Length)})
-        lines.AddRange(entries)
-        File.WriteAllLines(folder & "\book2026" & Format(month, "00") & ".txt", lines)
-    End Sub
-
-    ''' <summary>
     ''' Cards "C" & ID with the given IDs, all of bank 1.
     ''' </summary>
     Private Function CardLines(ByVal first As Integer, ByVal last As Integer) As String()
@@ -28,38 +14,6 @@ Public Class SetupBankCardTests
         Next
         Return list.ToArray()
     End Function
-
-    ''' <summary>
-    ''' With the main window up and month 1 of the book in folder open, runs the menu handler;
-    ''' once its dialog is up, runs act in it and then closes it if act left it open. What act
-    ''' threw is thrown here.
-    ''' </summary>
-    Private Sub FromMenu(ByVal folder As String, ByVal handler As String, ByVal dialog As Form, ByVal act As Action)
-        IniFileName = NewFolder() & "\家計簿.ini"
-        Dim main As 家計簿.FormMain = 家計簿.My.MyProject.Forms.FormMain
-        main.Show()
-        main.Timer0.Enabled = False
-        Dim thrown As Exception = Nothing
-        Try
-            Assert.Equal(1, ReadDataFile(folder & "\book.bhk"))
-            ToMonth = 1
-            Assert.True(ReadMonthlyFile(1, DataFileName(0)))
-            MakeTables()
-            OnNextWindow(Sub(f)
-                             Try
-                                 act()
-                             Catch ex As Exception
-                                 thrown = ex
-                             End Try
-                             If dialog.Visible Then dialog.Close()
-                         End Sub)
-            Run(handler, Nothing, EventArgs.Empty)
-        Finally
-            main.Timer1.Enabled = False
-            main.Close()
-        End Try
-        If thrown IsNot Nothing Then Throw New Exception("the dialog threw", thrown)
-    End Sub
 
     ''' <summary>
     ''' Lets the redraw that the dialog asked for (through its timer) run.

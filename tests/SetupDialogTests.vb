@@ -59,28 +59,14 @@ Public Class SetupDialogTests
     ''' act on it once it is up. Returns the book's folder.
     ''' </summary>
     Private Function UseBudgetDialog(ByVal codes As String(), ByVal act As Action(Of SetupBudgetDialog)) As String
-        Dim main As 家計簿.FormMain = 家計簿.My.MyProject.Forms.FormMain
-        main.Show()
-        main.Timer0.Enabled = False
-        Try
-            UseProgramVersion()
-            Dim folder As String = NewFolder()
-            Dim catalog As String = MakeBook(folder, 2026)
-            WriteMonth(folder, 1, codes, {})
-            WriteMonth(folder, 2, codes, {})
-            Assert.Equal(1, ReadDataFile(catalog))
-            ToMonth = 1
-            Assert.True(ReadMonthlyFile(1, DataFileName(0)))
-            OnNextWindow(Sub(dialog)
-                             act(DirectCast(dialog, SetupBudgetDialog))
-                             If dialog.Visible Then dialog.Close()
-                         End Sub)
-            Run("SetupBudgetMenu_Click", main.SetupBudgetMenu, EventArgs.Empty)
-            Return folder
-        Finally
-            main.Timer1.Enabled = False
-            main.Close()
-        End Try
+        UseProgramVersion()
+        Dim folder As String = NewFolder()
+        MakeBook(folder, 2026)
+        WriteMonth(folder, 1, codes, {})
+        WriteMonth(folder, 2, codes, {})
+        Dim dialog As SetupBudgetDialog = 家計簿.My.MyProject.Forms.SetupBudgetDialog
+        FromMenu(folder, "SetupBudgetMenu_Click", dialog, Sub() act(dialog))
+        Return folder
     End Function
 
     <Fact>

@@ -54,6 +54,20 @@ Public Module TestSupport
     End Sub
 
     ''' <summary>
+    ''' Writes one month file of a MakeBook book for 2026 with the given banks (ID,Name,Initial,
+    ''' Current), cards (ID,Name,Bank,Initial,Current) and entries, and no codes or items.
+    ''' </summary>
+    Public Sub WriteBanksAndCards(ByVal folder As String, ByVal month As Integer, ByVal banks As String(), ByVal cards As String(), ByVal entries As String())
+        Dim lines As New List(Of String) From {"家計簿V" & MajorVersion, "Create = " & Date.Now, "Update = " & Date.Now, CStr(month), "0", CStr(banks.Length)}
+        lines.AddRange(banks)
+        lines.Add(CStr(cards.Length))
+        lines.AddRange(cards)
+        lines.AddRange({"0", CStr(entries.Length)})
+        lines.AddRange(entries)
+        File.WriteAllLines(folder & "\book2026" & Format(month, "00") & ".txt", lines)
+    End Sub
+
+    ''' <summary>
     ''' Once the next window is up (a file dialog or a message), runs act on it. A WinForms timer
     ''' keeps ticking inside the modal loop, so the code under test does not block.
     ''' </summary>
@@ -89,6 +103,38 @@ Public Module TestSupport
     ''' </summary>
     Public Sub Run(ByVal name As String, ByVal ParamArray args As Object())
         GetType(家計簿.FormMain).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(家計簿.My.MyProject.Forms.FormMain, args)
+    End Sub
+
+    ''' <summary>
+    ''' With the main window up and month 1 of the book in folder open, runs the menu handler;
+    ''' once its dialog is up, runs act in it and then closes it if act left it open. What act
+    ''' threw is thrown here.
+    ''' </summary>
+    Public Sub FromMenu(ByVal folder As String, ByVal handler As String, ByVal dialog As Form, ByVal act As Action)
+        IniFileName = NewFolder() & "\家計簿.ini"
+        Dim main As 家計簿.FormMain = 家計簿.My.MyProject.Forms.FormMain
+        main.Show()
+        main.Timer0.Enabled = False
+        Dim thrown As Exception = Nothing
+        Try
+            Assert.Equal(1, ReadDataFile(folder & "\book.bhk"))
+            ToMonth = 1
+            Assert.True(ReadMonthlyFile(1, DataFileName(0)))
+            MakeTables()
+            OnNextWindow(Sub(f)
+                             Try
+                                 act()
+                             Catch ex As Exception
+                                 thrown = ex
+                             End Try
+                             If dialog.Visible Then dialog.Close()
+                         End Sub)
+            Run(handler, Nothing, EventArgs.Empty)
+        Finally
+            main.Timer1.Enabled = False
+            main.Close()
+        End Try
+        If thrown IsNot Nothing Then Throw New Exception("the dialog threw", thrown)
     End Sub
 
     ''' <summary>

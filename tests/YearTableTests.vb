@@ -11,8 +11,8 @@ Public Class YearTableTests
         Dim folder As String = NewFolder()
         Dim catalog As String = MakeBook(folder, 2026)
         ' The January account is closed and another one opened in February.
-        WriteBankMonth(folder, 1, {"1,A銀行,100000,100000"})
-        WriteBankMonth(folder, 2, {"2,B銀行,50000,50000"})
+        WriteBanksAndCards(folder, 1, {"1,A銀行,100000,100000"}, {}, {})
+        WriteBanksAndCards(folder, 2, {"2,B銀行,50000,50000"}, {}, {})
         Assert.Equal(1, ReadDataFile(catalog))
         Assert.True(ReadMonthlyFile(1, DataFileName(0)))
 
@@ -53,17 +53,6 @@ Public Class YearTableTests
         Next
         Assert.Equal({"給与 -20000 0 -20000", "　収　入　合　計 -20000 0 -20000",
                       "食費 8000 0 8000", "光熱費 0 2000 2000", "　支　出　合　計 8000 2000 10000"}, rows.ToArray())
-    End Sub
-
-    ''' <summary>
-    ''' Writes one month file of a MakeBook book for 2026 with the given banks
-    ''' (ID,Name,InitialAccount,CurrentAccount) and no codes, cards, items or entries.
-    ''' </summary>
-    Private Sub WriteBankMonth(ByVal folder As String, ByVal month As Integer, ByVal banks As String())
-        Dim lines As New List(Of String) From {"家計簿V" & MajorVersion, "Create = " & Date.Now, "Update = " & Date.Now, CStr(month), "0", CStr(banks.Length)}
-        lines.AddRange(banks)
-        lines.AddRange({"0", "0", "0"})
-        File.WriteAllLines(folder & "\book2026" & Format(month, "00") & ".txt", lines)
     End Sub
 
 End Class
