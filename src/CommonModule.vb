@@ -272,7 +272,7 @@ Module CommonModule
     ''' <summary>
     ''' Same value as Integer.MaxValue.
     ''' </summary>
-    Public MaxInteger As Integer = 2147483647
+    Public MaxInteger As Integer = Integer.MaxValue
     Public BookTable() As TableType
     Public NoteTable() As TableType
     Public CardTable() As TableType
