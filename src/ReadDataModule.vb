@@ -381,7 +381,7 @@ Module ReadDataModule
             PaymentCounts = 0
             For Ptr = 0 To CodeCounts - 1
                 ' Group 1 counts as income. Every other group value counts as payment.
-                If Code(Ptr).Group = 1 Then
+                If Code(Ptr).Group = IncomeGroup Then
                     IncomeCounts = IncomeCounts + 1
                 Else
                     PaymentCounts = PaymentCounts + 1
