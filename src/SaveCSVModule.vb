@@ -40,7 +40,7 @@ Module SaveCSVModule
 
         K = 0
         For I = 0 To NoteLines - 1
-            If (NoteTable(I).Group = 3 And NoteTable(I).Code = DispCode) Or (NoteTable(I).PayGrp = 3 And NoteTable(I).PayCode = DispCode) Or BankCombo = 0 Then
+            If (NoteTable(I).Group = clBank And NoteTable(I).Code = DispCode) Or (NoteTable(I).PayGrp = clBank And NoteTable(I).PayCode = DispCode) Or BankCombo = 0 Then
                 WriteTableLine(cWriter, K + 1, NoteTable(I), GetGroupCodeName(clBank, NoteTable(I).Code), _
                     GetGroupCodeName(NoteTable(I).PayGrp, NoteTable(I).PayCode), NoteTable(I).Item)
                 K = K + 1
@@ -61,7 +61,7 @@ Module SaveCSVModule
 
         K = 0
         For I = 0 To CardLines - 1
-            If (CardTable(I).Group = 4 And CardTable(I).Code = DispCode) Or (CardTable(I).PayGrp = 4 And CardTable(I).PayCode = DispCode) Or CardCombo = 0 Then
+            If (CardTable(I).Group = clCard And CardTable(I).Code = DispCode) Or (CardTable(I).PayGrp = clCard And CardTable(I).PayCode = DispCode) Or CardCombo = 0 Then
                 WriteTableLine(cWriter, K + 1, CardTable(I), GetGroupCodeName(clCard, CardTable(I).Code), _
                     GetGroupCodeName(CardTable(I).PayGrp, CardTable(I).PayCode), CardTable(I).Item)
                 K = K + 1
@@ -84,7 +84,7 @@ Module SaveCSVModule
         cWriter.WriteLine(",,,,,現金繰り越し,,," & InitialCash & ",")
         K = 0
         For I = 0 To CashLines - 1
-            If (CashTable(I).Group = 2 And CashTable(I).Code = DispCode) Or CashCombo = 0 Then
+            If (CashTable(I).Group = clItem And CashTable(I).Code = DispCode) Or CashCombo = 0 Then
                 WriteTableLine(cWriter, K + 1, CashTable(I), _
                     GetGroupCodeName(CashTable(I).Group, CashTable(I).Code), CashTable(I).Item)
                 K = K + 1
