@@ -211,7 +211,7 @@ Module ReadDataModule
                 CodeCounts = CInt(str)
                 ' A count of 0 gives Code(0 To -1), an empty array, and the loop below does not
                 ' run.
-                ReDim Code(0 To CInt(CodeCounts) - 1)
+                ReDim Code(0 To CodeCounts - 1)
             Else
                 MsgBox("家計簿ファイルが不正です。", MsgBoxStyle.Exclamation)
                 Return False
@@ -238,7 +238,7 @@ Module ReadDataModule
             str = InputMonthData(Ptr)
             If IsNumeric(str) Then
                 BankCounts = CInt(str)
-                ReDim Bank(0 To CInt(BankCounts) - 1)
+                ReDim Bank(0 To BankCounts - 1)
             Else
                 MsgBox("家計簿ファイルが不正です。", MsgBoxStyle.Exclamation)
                 Return False
@@ -260,7 +260,7 @@ Module ReadDataModule
             str = InputMonthData(Ptr)
             If IsNumeric(str) Then
                 CardCounts = CInt(str)
-                ReDim Card(0 To CInt(CardCounts) - 1)
+                ReDim Card(0 To CardCounts - 1)
             Else
                 MsgBox("家計簿ファイルが不正です。", MsgBoxStyle.Exclamation)
                 Return False
@@ -283,7 +283,7 @@ Module ReadDataModule
             str = InputMonthData(Ptr)
             If IsNumeric(str) Then
                 ItemCounts = CInt(str)
-                ReDim Item(0 To CInt(ItemCounts) - 1)
+                ReDim Item(0 To ItemCounts - 1)
             Else
                 MsgBox("家計簿ファイルが不正です。", MsgBoxStyle.Exclamation)
                 Return False
@@ -321,7 +321,7 @@ Module ReadDataModule
             str = InputMonthData(Ptr)
             If IsNumeric(str) Then
                 DataCounts = CInt(str)
-                ReDim Data(0 To CInt(DataCounts) - 1)
+                ReDim Data(0 To DataCounts - 1)
             Else
                 MsgBox("家計簿ファイルが不正です。", MsgBoxStyle.Exclamation)
                 Return False
