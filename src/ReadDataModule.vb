@@ -409,7 +409,7 @@ Module ReadDataModule
         Dim SetMonth As Integer
         Dim Count As Integer
         Dim Num As Integer
-        Dim dataCntChk As Integer
+        Dim dataGroup2 As Integer
         Dim dataGroup As Integer
         Dim dataCode As Integer
         Dim CheckGroup As Integer
@@ -537,12 +537,12 @@ Module ReadDataModule
             chkID = CInt(sLine(2))
             dataGroup = CInt(sLine(3))
             dataCode = CInt(sLine(5))
-            dataCntChk = CInt(sLine(6))
+            dataGroup2 = CInt(sLine(6))
             ' cID is a string and is converted for comparison with the integer code.
             If dataGroup = Group And chkID = cID Then
                 Return True
             End If
-            If dataCntChk = Group And dataCode = cID Then
+            If dataGroup2 = Group And dataCode = cID Then
                 Return True
             End If
             Ptr += 1
