@@ -1896,7 +1896,6 @@ Module CommonModule
     Function SetColor(ByVal Value As Double, ByVal Dimm As Double) As System.Drawing.Color
         Dim Red, Green, Blue As Integer
         Dim Hue As Double
-        Dim colorCode As Drawing.Color
 
         If Value > 1 Then
             Value = 1
@@ -1965,8 +1964,7 @@ Module CommonModule
         If Blue > 255 Then
             Blue = 255
         End If
-        colorCode = Color.FromArgb(Red, Green, Blue)
-        Return colorCode
+        Return Color.FromArgb(Red, Green, Blue)
     End Function
 
     ''' <summary>
