@@ -86,7 +86,7 @@ Module DataHandlingModule
             ' Group1 gives the kind of the Code1 side and Group2 the kind of the Code2 side. Each
             ' pair below decides which ledgers get a row.
             Select Case Data(lp).Group1
-                Case 1
+                Case clCash
 
                     '支払区分は現金
                     '現金テーブルを設定
@@ -124,7 +124,7 @@ Module DataHandlingModule
                         ' The cash row for this entry has already been appended, so stepping
                         ' CashLines back and shrinking the table drops it again. If the user
                         ' answers No, the row stays in the table.
-                        Case 1
+                        Case clCash
                             '受取区分が現金の場合のエラー処理　　　
                             If MsgBox("Illegal Data at MakeTables" & " Number = " & Format$(Data(lp).No) & vbLf & "削除しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 'データを１件削除
@@ -138,7 +138,7 @@ Module DataHandlingModule
 
                         ' Writes one book row for the Code2 category, because the cash row was
                         ' already added above.
-                        Case 2
+                        Case clItem
                             '受取区分が手帳の場合
                             '科目テーブルのインデックスを取得　
                             chkcode1 = GetCodeTable(Data(lp).Code2)
@@ -169,7 +169,7 @@ Module DataHandlingModule
                             ' A negative index means the code is not in the category master.
                             If chkcode1 >= 0 Then
                                 '科目マスター区分 = (1:収入 2:支出）
-                                If Code(chkcode1).Group = 1 Then
+                                If Code(chkcode1).Group = IncomeGroup Then
                                     Code(chkcode1).Account += Data(lp).Account
                                     ' For an income category the residual is how far the total is
                                     ' from its budget. Example: Budget 200000 and Account 0, then
@@ -193,7 +193,7 @@ Module DataHandlingModule
 
                             ReDim Preserve BookTable(BookLines)
                             'ループの最初へ
-                        Case 3
+                        Case clBank
 
                             '受取区分が預金(Case 3)
                             '預金テーブルを設定（fm3単位）
@@ -239,7 +239,7 @@ Module DataHandlingModule
 
                             ReDim Preserve NoteTable(NoteLines)
                             'ループの最初へ
-                        Case 4
+                        Case clCard
 
                             'カード
                             'カードテーブルを設定（fm4単位）
@@ -299,12 +299,12 @@ Module DataHandlingModule
                     End Select
                 ' Here the category is on the Code1 side, so book rows use Code1 as Code and Code2
                 ' as PayCode.
-                Case 2
+                Case clItem
                     '手帳（支払区分:Case2）
                     Select Case Data(lp).Group2
                         ' Writes one cash row with the cash balance reduced, and one book row for
                         ' the Code1 category.
-                        Case 1
+                        Case clCash
 
                             '支払区分は手帳 受取区分は現金
                             CashTable(CashLines).Index = lp
@@ -348,7 +348,7 @@ Module DataHandlingModule
                             ' reversed.
                             If chkcode1 >= 0 Then
                                 '科目区分
-                                If Code(chkcode1).Group = 1 Then
+                                If Code(chkcode1).Group = IncomeGroup Then
                                     Code(chkcode1).Account -= Data(lp).Account
                                     BookTable(BookLines).Residual = Code(chkcode1).Account - Code(chkcode1).Budget
                                 Else
@@ -372,7 +372,7 @@ Module DataHandlingModule
 
                         ' Category-to-category entries are placed in no ledger and are offered for
                         ' deletion.
-                        Case 2
+                        Case clItem
                             If MsgBox("Illegal Data at MakeTables" & " Number = " & Format$(Data(lp).No) & vbLf & "削除しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 Delete_Data(lp)
                                 lp -= 1
@@ -380,7 +380,7 @@ Module DataHandlingModule
 
                         ' Writes a book row for the Code1 category and a bank row that takes the
                         ' amount from the Code2 bank.
-                        Case 3
+                        Case clBank
                             '受取区分が預金(Case 3)
                             '科目テーブルのインデックスを取得　
                             chkcode1 = GetCodeTable(Data(lp).Code1)
@@ -409,7 +409,7 @@ Module DataHandlingModule
 
                             If chkcode1 >= 0 Then
                                 '科目マスター区分 = (1:収入 2:支出）
-                                If Code(chkcode1).Group = 1 Then
+                                If Code(chkcode1).Group = IncomeGroup Then
                                     Code(chkcode1).Account -= Data(lp).Account
                                     BookTable(BookLines).Residual = Code(chkcode1).Account - Code(chkcode1).Budget
                                 Else
@@ -468,7 +468,7 @@ Module DataHandlingModule
 
                         ' Writes a book row for the Code1 category and a card row that adds the
                         ' amount to the Code2 card's unpaid balance.
-                        Case 4
+                        Case clCard
                             '手帳科目からカードへの支払い
                             '支払区分が手帳 手帳テーブルを設定
                             chkcode1 = GetCodeTable(Data(lp).Code1)
@@ -486,7 +486,7 @@ Module DataHandlingModule
                             BookTable(BookLines).InOut = 2 '支出
 
                             If chkcode1 >= 0 Then
-                                If Code(chkcode1).Group = 1 Then
+                                If Code(chkcode1).Group = IncomeGroup Then
                                     Code(chkcode1).Account -= Data(lp).Account
                                     '残額
                                     BookTable(BookLines).Residual = Code(chkcode1).Account - Code(chkcode1).Budget
@@ -544,12 +544,12 @@ Module DataHandlingModule
                     End Select
                 ' The bank is on the Code1 side here, so every bank row in this branch raises that
                 ' bank's balance.
-                Case 3
+                Case clBank
 
                     Select Case Data(lp).Group2
                         ' Writes a cash row with the cash balance reduced, and a bank row for the
                         ' Code1 bank.
-                        Case 1
+                        Case clCash
                             '支払区分が預金 受取区分は現金
                             CashTable(CashLines).Index = lp
                             CashTable(CashLines).No = Data(lp).No
@@ -595,7 +595,7 @@ Module DataHandlingModule
 
                             ReDim Preserve NoteTable(NoteLines)
                             '受取り区分が手帳（支払区分が預金）
-                        Case 2
+                        Case clItem
                             NoteTable(NoteLines).Index = lp
                             NoteTable(NoteLines).No = Data(lp).No
                             NoteTable(NoteLines).Day = Data(lp).Day
@@ -638,7 +638,7 @@ Module DataHandlingModule
                             BookTable(BookLines).PayGrp = Data(lp).Group1
 
                             If chkcode1 >= 0 Then
-                                If Code(chkcode1).Group = 1 Then
+                                If Code(chkcode1).Group = IncomeGroup Then
                                     Code(chkcode1).Account += Data(lp).Account
                                     BookTable(BookLines).Residual = Code(chkcode1).Account - Code(chkcode1).Budget
                                 Else
@@ -657,7 +657,7 @@ Module DataHandlingModule
                         ' Bank-to-bank entries add two bank rows. The Code1 bank gains the amount
                         ' and the Code2 bank loses it, so the sum of the two balances is unchanged
                         ' when both codes are found.
-                        Case 3
+                        Case clBank
                             '預金から預金の手帳はない
                             NoteTable(NoteLines).Index = lp
                             NoteTable(NoteLines).No = Data(lp).No
@@ -713,7 +713,7 @@ Module DataHandlingModule
 
                         ' Writes a bank row raising the Code1 bank and a card row raising the
                         ' Code2 card's unpaid balance.
-                        Case 4
+                        Case clCard
                             NoteTable(NoteLines).Index = lp
                             NoteTable(NoteLines).No = Data(lp).No
                             NoteTable(NoteLines).Day = Data(lp).Day
@@ -776,12 +776,12 @@ Module DataHandlingModule
 
                     End Select
 
-                Case 4
+                Case clCard
                     'カード
                     Select Case Data(lp).Group2
                         ' The cash row takes its code from the Code1 card, and the card row lowers
                         ' that card's unpaid balance.
-                        Case 1
+                        Case clCash
                             '支払区分がカードで、受取区分が現金
                             CashTable(CashLines).Index = lp
                             CashTable(CashLines).No = Data(lp).No
@@ -830,7 +830,7 @@ Module DataHandlingModule
 
                         ' Writes a card row lowering the Code1 card's balance and a book row for
                         ' the Code2 category.
-                        Case 2
+                        Case clItem
                             CardTable(CardLines).Index = lp
                             CardTable(CardLines).No = Data(lp).No
                             CardTable(CardLines).Day = Data(lp).Day
@@ -872,7 +872,7 @@ Module DataHandlingModule
 
                             If chkcode1 >= 0 Then
                                 '科目区分
-                                If Code(chkcode1).Group = 1 Then
+                                If Code(chkcode1).Group = IncomeGroup Then
                                     Code(chkcode1).Account += Data(lp).Account
                                     BookTable(BookLines).Residual = Code(chkcode1).Account - Code(chkcode1).Budget
                                 Else
@@ -892,7 +892,7 @@ Module DataHandlingModule
 
                         ' Writes a card row lowering the Code1 card's balance and a bank row
                         ' taking the amount from the Code2 bank.
-                        Case 3
+                        Case clBank
                             CardTable(CardLines).Index = lp
                             CardTable(CardLines).No = Data(lp).No
                             CardTable(CardLines).Day = Data(lp).Day
@@ -948,7 +948,7 @@ Module DataHandlingModule
 
                         ' Card-to-card entries are placed in no ledger and are offered for
                         ' deletion.
-                        Case 4
+                        Case clCard
                             If MsgBox("Illegal Data at MakeTables" & " Number = " & Format$(Data(lp).No) & vbLf & "削除しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 Delete_Data(lp)
                                 lp -= 1
