@@ -130,7 +130,7 @@ Partial Module DisplayModule
                         WriteDate(g1, J, BookTable(I).Day)
                         ' A name is looked up only for Group 2 entries; any other group, or an
                         ' unknown code, shows "未定義科目".
-                        If BookTable(I).Group = 2 Then
+                        If BookTable(I).Group = clItem Then
                             Name = GetCodeName(BookTable(I).Code)
                             If Name = "" Then Name = "未定義科目"
                         Else
@@ -160,9 +160,9 @@ Partial Module DisplayModule
                         Grp = GetCodeGroup(BookTable(I).Code)
                         ' Every group uses the same rule: a negative Residual is red and zero or
                         ' more is black.
-                        If Grp = 1 Then
+                        If Grp = IncomeGroup Then
                             If BookTable(I).Residual >= 0 Then Color = Color.Black Else Color = Color.Red
-                        ElseIf Grp = 2 Then
+                        ElseIf Grp = PaymentGroup Then
                             If BookTable(I).Residual >= 0 Then Color = Color.Black Else Color = Color.Red
                         Else 'Grp = 0 and Grp = 3
                             If BookTable(I).Residual >= 0 Then Color = Color.Black Else Color = Color.Red
@@ -223,7 +223,7 @@ Partial Module DisplayModule
             DispCode = GetBankID(BankName)
             DispLines = 0
             For J = 0 To NoteLines - 1
-                If (NoteTable(J).Group = 3 And NoteTable(J).Code = DispCode) Or (NoteTable(J).PayGrp = 3 And NoteTable(J).PayCode = DispCode) Then DispLines = DispLines + 1
+                If (NoteTable(J).Group = clBank And NoteTable(J).Code = DispCode) Or (NoteTable(J).PayGrp = clBank And NoteTable(J).PayCode = DispCode) Then DispLines = DispLines + 1
             Next
         End If
         ' Same opening position rule as the expense view: the end of the list, or -1 when it fits
@@ -284,7 +284,7 @@ Partial Module DisplayModule
         For I = 0 To NoteLines - 1
             ' A note line matches when its Code side is Group 3 with the chosen ID, or its PayCode
             ' side is PayGrp 3 with it, or when all banks are shown.
-            If (NoteTable(I).Group = 3 And NoteTable(I).Code = DispCode) Or (NoteTable(I).PayGrp = 3 And NoteTable(I).PayCode = DispCode) Or BankCombo = 0 Then
+            If (NoteTable(I).Group = clBank And NoteTable(I).Code = DispCode) Or (NoteTable(I).PayGrp = clBank And NoteTable(I).PayCode = DispCode) Or BankCombo = 0 Then
                 DispIndex(K) = NoteTable(I).Index
                 If K >= BankTopPos Then
                     If J < LinesInPage Then
@@ -369,7 +369,7 @@ Partial Module DisplayModule
             DispCode = GetCardID(CardName)
             DispLines = 0
             For J = 0 To CardLines - 1
-                If (CardTable(J).Group = 4 And CardTable(J).Code = DispCode) Or (CardTable(J).PayGrp = 4 And CardTable(J).PayCode = DispCode) Then DispLines = DispLines + 1
+                If (CardTable(J).Group = clCard And CardTable(J).Code = DispCode) Or (CardTable(J).PayGrp = clCard And CardTable(J).PayCode = DispCode) Then DispLines = DispLines + 1
             Next
         End If
         If Pos < 0 Then
@@ -427,7 +427,7 @@ Partial Module DisplayModule
         For I = 0 To CardLines - 1
             ' A card line matches on Group 4 or PayGrp 4 with the chosen ID, or when all cards are
             ' shown.
-            If (CardTable(I).Group = 4 And CardTable(I).Code = DispCode) Or (CardTable(I).PayGrp = 4 And CardTable(I).PayCode = DispCode) Or CardCombo = 0 Then
+            If (CardTable(I).Group = clCard And CardTable(I).Code = DispCode) Or (CardTable(I).PayGrp = clCard And CardTable(I).PayCode = DispCode) Or CardCombo = 0 Then
                 DispIndex(K) = CardTable(I).Index
                 If K >= CardTopPos Then
                     If J < LinesInPage Then

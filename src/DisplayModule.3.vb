@@ -45,7 +45,7 @@ Partial Module DisplayModule
             ' A row counts once, on the test that DisplayCash draws it by. DispLines sizes DispIndex
             ' and the scroll range used by DisplayCash.
             For TopPos = 0 To CashLines - 1
-                If CashTable(TopPos).Group = 2 And CashTable(TopPos).Code = DispCode Then
+                If CashTable(TopPos).Group = clItem And CashTable(TopPos).Code = DispCode Then
                     DispLines = DispLines + 1
                 End If
             Next TopPos
@@ -160,7 +160,7 @@ Partial Module DisplayModule
 
             ' Only rows passing this test get a DispIndex slot and a running number. Rows failing
             ' it keep whatever Display value they had before.
-            If (CashTable(TopPos).Group = 2 And CashTable(TopPos).Code = DispCode) Or CashCombo = 0 Then
+            If (CashTable(TopPos).Group = clItem And CashTable(TopPos).Code = DispCode) Or CashCombo = 0 Then
 
                 DispIndex(lPos) = CashTable(TopPos).Index '表示行とデータとの対応づけ
 
@@ -402,7 +402,7 @@ Partial Module DisplayModule
         PaymentCounts = 0
 
         For iPos = 0 To CodeCounts - 1
-            If Code(iPos).Group = 1 Then '収入の項目
+            If Code(iPos).Group = IncomeGroup Then '収入の項目
                 IncomeCounts = IncomeCounts + 1
             Else '支出の項目
                 ' Every code whose Group is not 1 is counted as a payment. The filling loop below
@@ -471,7 +471,7 @@ Partial Module DisplayModule
         LineB = 0
 
         For iPos = 0 To CodeCounts - 1
-            If Code(iPos).Group = 1 Then '収入の項目
+            If Code(iPos).Group = IncomeGroup Then '収入の項目
                 IncomeData(LineA).ID = Code(iPos).ID
                 IncomeData(LineA).Code = Code(iPos).Name
                 IncomeData(LineA).Budget = Code(iPos).Budget
@@ -484,7 +484,7 @@ Partial Module DisplayModule
                 InBudgetTotal = InBudgetTotal + Code(iPos).Budget
                 InComeTotal = InComeTotal + Code(iPos).Account
             Else
-                If Code(iPos).Group = 2 Then '支出の項目
+                If Code(iPos).Group = PaymentGroup Then '支出の項目
                     PaymentData(LineB).ID = Code(iPos).ID
                     PaymentData(LineB).Code = Code(iPos).Name
                     PaymentData(LineB).Budget = Code(iPos).Budget

@@ -34,7 +34,7 @@ Partial Module DisplayModule
         TotalGroupCnt = 0
         Cnt = 0
         For i = 0 To (MaxCodeCounts - 1)
-            If TotalCodes(i).Group = 1 Then
+            If TotalCodes(i).Group = IncomeGroup Then
                 TotalGroupCnt = TotalGroupCnt + 1
             Else
                 Cnt = Cnt + 1
@@ -53,7 +53,7 @@ Partial Module DisplayModule
 
         TotalGroupCnt = 0 : Cnt = 0
         For i = 0 To (MaxCodeCounts - 1)
-            If TotalCodes(i).Group = 1 Then
+            If TotalCodes(i).Group = IncomeGroup Then
                 GroupName1(TotalGroupCnt) = TotalCodes(i).Name
                 GroupID1(TotalGroupCnt) = TotalCodes(i).ID
                 TotalGroupCnt = TotalGroupCnt + 1
@@ -139,7 +139,7 @@ Partial Module DisplayModule
                 ' Amounts come from Code(i).Account after MakeTables has run for the month.
                 ' Munth(m) takes the month's amount, while Total adds it into the yearly column.
                 For i = 0 To (CodeCounts - 1)
-                    If Code(i).Group = 1 Then
+                    If Code(i).Group = IncomeGroup Then
                         j = Code(i).Account
                         For d = 0 To (TotalGroupCnt - 1)
                             ' 収入項目のみの金額を集計する
@@ -158,7 +158,7 @@ Partial Module DisplayModule
                 Total = 0
 
                 For i = 0 To (CodeCounts - 1)
-                    If Code(i).Group = 2 Then
+                    If Code(i).Group = PaymentGroup Then
                         j = Code(i).Account
                         For d = 0 To (Cnt - 1)
                             ' 支出項目のみの金額を集計する
@@ -471,8 +471,8 @@ Partial Module DisplayModule
         For m = 0 To 11
             If ReadMonthlyFile(m + 1, DataFileName(m)) Then
                 For i = 0 To (CodeCounts - 1)
-                    If Code(i).Group = 1 And Not InNames.Contains(Code(i).Name) Then InNames.Add(Code(i).Name)
-                    If Code(i).Group = 2 And Not OutNames.Contains(Code(i).Name) Then OutNames.Add(Code(i).Name)
+                    If Code(i).Group = IncomeGroup And Not InNames.Contains(Code(i).Name) Then InNames.Add(Code(i).Name)
+                    If Code(i).Group = PaymentGroup And Not OutNames.Contains(Code(i).Name) Then OutNames.Add(Code(i).Name)
                 Next
                 TotalInCnt = InNames.Count : TotalOutCnt = OutNames.Count
             Else
@@ -503,7 +503,7 @@ Partial Module DisplayModule
             TotalIn = 0 : TotalOut = 0
             If ReadMonthlyFile(m + 1, DataFileName(m)) Then
                 For i = 0 To (CodeCounts - 1)
-                    If Code(i).Group = 1 Then
+                    If Code(i).Group = IncomeGroup Then
                         MatchFlag = False
                         For j = 0 To (TotalInCnt - 1)
                             If InTotal(j).Name = Code(i).Name Then

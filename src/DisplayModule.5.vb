@@ -30,8 +30,8 @@ Partial Module DisplayModule
         For j = 0 To 11
             If ReadMonthlyFile(j + 1, DataFileName(j)) = True Then
                 For k = 0 To CodeCounts - 1
-                    If Code(k).Group = 1 And Not InNames.Contains(Code(k).Name) Then InNames.Add(Code(k).Name)
-                    If Code(k).Group = 2 And Not OutNames.Contains(Code(k).Name) Then OutNames.Add(Code(k).Name)
+                    If Code(k).Group = IncomeGroup And Not InNames.Contains(Code(k).Name) Then InNames.Add(Code(k).Name)
+                    If Code(k).Group = PaymentGroup And Not OutNames.Contains(Code(k).Name) Then OutNames.Add(Code(k).Name)
                 Next k
                 TempInc = InNames.Count : TempExp = OutNames.Count
             Else
@@ -62,7 +62,7 @@ Partial Module DisplayModule
             total = 0 : gtotal = 0
             If ReadMonthlyFile(j + 1, DataFileName(j)) = True Then
                 For k = 0 To CodeCounts - 1
-                    If Code(k).Group = 1 Then
+                    If Code(k).Group = IncomeGroup Then
                         TempSw = False
                         For i = 0 To TempInc - 1
                             If b1(i).Name = Code(k).Name Then
