@@ -11,7 +11,6 @@ Module DataHandlingModule
     ''' bank and 4 card, and each entry adds one row to the ledger of each side that has one.
     ''' </summary>
     Sub MakeTables()
-        Dim c4 As Integer
         Dim chkbnk1 As Integer
         Dim chkcode1 As Integer
 
@@ -928,7 +927,6 @@ Module DataHandlingModule
                             NoteTable(NoteLines).Code = Data(lp).Code2
                             NoteTable(NoteLines).Group = Data(lp).Group2
                             NoteTable(NoteLines).InOut = 2 '出金
-                            c4 = 1
                             NoteTable(NoteLines).PayCode = Data(lp).Code1
                             NoteTable(NoteLines).PayGrp = Data(lp).Group1
 

@@ -181,7 +181,7 @@ Partial Module DisplayModule
 		f = New System.Drawing.Font(myFontName, myFontSize, System.Drawing.FontStyle.Regular)
 		
 		Dim t As String
-		Dim i, d, Start, Length, shift, w, adj, sft, dif As Integer
+		Dim i, Start, Length, shift, w, adj, sft, dif As Integer
 		Dim ClsColor As System.Drawing.Color
 		
 		adj = PixelCount(myFontSize, 0.2)
@@ -206,7 +206,6 @@ Partial Module DisplayModule
 		Length = PixelCount(myFontSize, stColSize(1)) - 1
 		i = LineHeight - 2
 		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), Start, shift, Length, i)
-		d = PixelCount(myFontSize, Len(t)) / 2
 		Start = stColPos(1) + adj
 		shift = LineHeight * (Row + 1) - dif
 		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
@@ -253,7 +252,7 @@ Partial Module DisplayModule
 		f = New System.Drawing.Font(myFontName, myFontSize, System.Drawing.FontStyle.Regular)
 		
 		Dim t As String
-		Dim i, d, Start, Length, shift, w, adj, sft, dif As Integer
+		Dim i, Start, Length, shift, w, adj, sft, dif As Integer
 		Dim ClsColor As System.Drawing.Color
 		
 		adj = PixelCount(myFontSize, 0.2)
@@ -277,7 +276,6 @@ Partial Module DisplayModule
 		Length = PixelCount(myFontSize, stColSize(1)) - 1
 		i = LineHeight - 2
 		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), Start, shift, Length, i)
-		d = PixelCount(myFontSize, Len(t)) / 2
 		Start = stColPos(1) + adj
 		shift = LineHeight * (Row + 1) - dif
 		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
@@ -323,7 +321,7 @@ Partial Module DisplayModule
 		f = New System.Drawing.Font(myFontName, myFontSize, System.Drawing.FontStyle.Regular)
 		
 		Dim t As String
-		Dim i, d, Start, Length, shift, w, adj, dif As Integer
+		Dim i, Start, Length, shift, w, adj, dif As Integer
 		Dim ClsColor As System.Drawing.Color
 		
 		adj = PixelCount(myFontSize, 0.2)
@@ -346,7 +344,6 @@ Partial Module DisplayModule
 		Length = PixelCount(myFontSize, stColSize(1)) - 1
 		i = LineHeight - 2
 		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), Start, shift, Length, i)
-		d = PixelCount(myFontSize, Len(t)) / 2
 		Start = stColPos(1) + adj
 		shift = LineHeight * (Row + 1) - dif
 		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
@@ -389,7 +386,7 @@ Partial Module DisplayModule
 		f = New System.Drawing.Font(myFontName, myFontSize, System.Drawing.FontStyle.Regular)
 		
 		Dim t As String
-		Dim i, d, Start, Length, shift, w, adj, dif As Integer
+		Dim i, Start, Length, shift, w, adj, dif As Integer
 		Dim ClsColor As System.Drawing.Color
 		
 		adj = PixelCount(myFontSize, 0.2)
@@ -411,7 +408,6 @@ Partial Module DisplayModule
 		Length = PixelCount(myFontSize, stColSize(1)) - 1
 		i = LineHeight - 2
 		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), Start, shift, Length, i)
-		d = PixelCount(myFontSize, Len(t)) / 2
 		Start = stColPos(1) + adj
 		shift = LineHeight * (Row + 1) - dif
 		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
@@ -457,7 +453,7 @@ Partial Module DisplayModule
 		f = New System.Drawing.Font(myFontName, myFontSize, System.Drawing.FontStyle.Regular)
 		
 		Dim t As String
-		Dim i, d, Start, Length, shift, w, adj, sft As Integer
+		Dim i, Start, Length, shift, w, adj, sft As Integer
 		Dim ClsColor As System.Drawing.Color
 		Dim dif As Integer
 		
@@ -489,7 +485,6 @@ Partial Module DisplayModule
 		Length = PixelCount(myFontSize, stColSize(1)) - 1
 		i = LineHeight - 2
 		g.FillRectangle(New System.Drawing.SolidBrush(AssetsColor), Start, shift, Length, i)
-		d = PixelCount(myFontSize, Len(t)) / 2
 		Start = stColPos(1) + adj
 		shift = LineHeight * (Row + 1) - dif
 		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)

@@ -9,7 +9,6 @@ Partial Module DisplayModule
     Private Sub WriteDebt(ByVal g As Graphics, ByVal Row As Integer, ByVal ID As Integer)
         Dim DispFont As Font
         Dim Text As String
-        Dim pos As Integer
         Dim tbl As Integer
         Dim x As Integer, y As Integer
         Dim w As Integer, h As Integer
@@ -64,7 +63,6 @@ Partial Module DisplayModule
         h = LineHeight - 2
         g.FillRectangle(New SolidBrush(DebtColor), x, y, w, h)
 
-        pos = CInt(PixelCount(myFontSize, Len(Text)) / 2)
         x = stColPos(1) + w4p
         y = LineHeight * (Row + 1) - h1p25
         g.DrawString(Text, DispFont, New SolidBrush(c), x, y)
@@ -118,7 +116,6 @@ Partial Module DisplayModule
     Private Sub WriteAssetTotal(ByVal g As Graphics, ByVal Row As Integer, ByVal Initial As Integer, ByVal Current As Integer)
         Dim DispFont As Font
         Dim Text As String
-        Dim pos As Integer
         Dim x As Integer, y As Integer
         Dim w As Integer, h As Integer
         Dim c As Color
@@ -159,7 +156,6 @@ Partial Module DisplayModule
         h = LineHeight - 2
         g.FillRectangle(New SolidBrush(AssetsColor), x, y, w, h)
 
-        pos = CInt(PixelCount(myFontSize, Len(Text)) / 2)
         x = stColPos(1) + w4p
         y = LineHeight * (Row + 1) - h1p25
         g.DrawString(Text, DispFont, New SolidBrush(c), x, y)
@@ -214,7 +210,6 @@ Partial Module DisplayModule
     Private Sub WriteDebtTotal(ByVal g As Graphics, ByVal Row As Integer, ByVal Initial As Integer, ByVal Current As Integer)
         Dim DispFont As Font
         Dim Text As String
-        Dim pos As Integer
         Dim x As Integer, y As Integer
         Dim w As Integer, h As Integer
         Dim c As Color
@@ -255,7 +250,6 @@ Partial Module DisplayModule
         h = LineHeight - 2
         g.FillRectangle(New SolidBrush(DebtColor), x, y, w, h)
 
-        pos = CInt(PixelCount(myFontSize, Len(Text)) / 2)
         x = stColPos(1) + w4p
         y = LineHeight * (Row + 1) - h1p25
         g.DrawString(Text, DispFont, New SolidBrush(c), x, y)

@@ -3,7 +3,6 @@ Option Explicit On
 Partial Module DisplayModule
     Public Sub InitTable(ByVal TableName As String)
         Dim aFontStyle As New Font(myFontName, myFontSize, FontStyle.Regular)
-        Dim aColor As Color = Color.White
         ' All three buttons start disabled and each branch re-enables only its own. The
         ' TotalSettle, TotalBudgets and TotalDiffer branches leave Budget off, TotalAssets leaves
         ' Deposit and Credit off, and an unrecognised name leaves all three off.
@@ -24,7 +23,6 @@ Partial Module DisplayModule
             FormMain.ButtonCredit.Enabled = True
             FormMain.PictureBox1.BackColor = AccountColor
             FormMain.TitleBox1.BackColor = AccountTitleColor
-            aColor = AccountTitleColor
             Cols = aCols
             ' Clone keeps later edits to the per-call arrays, such as replacing a title, from
             ' reaching the shared per-table arrays.
@@ -42,7 +40,6 @@ Partial Module DisplayModule
             FormMain.ButtonCredit.Enabled = True
             FormMain.PictureBox1.BackColor = BankColor
             FormMain.TitleBox1.BackColor = BankTitleColor
-            aColor = BankTitleColor
             Cols = bCols
             ColPos = bColPos.Clone
             curColTitle = bColTitle.Clone
@@ -58,7 +55,6 @@ Partial Module DisplayModule
             FormMain.ButtonCredit.Enabled = True
             FormMain.PictureBox1.BackColor = CardColor
             FormMain.TitleBox1.BackColor = CardTitleColor
-            aColor = CardTitleColor
             Cols = cCols
             ColPos = cColPos.Clone
             curColTitle = cColTitle.Clone
@@ -73,7 +69,6 @@ Partial Module DisplayModule
             FormMain.ButtonCredit.Enabled = True
             FormMain.PictureBox1.BackColor = CashColor
             FormMain.TitleBox1.BackColor = CashTitleColor
-            aColor = CashTitleColor
             Cols = csCols
             ColPos = csColPos.Clone
             curColTitle = csColTitle.Clone
@@ -88,7 +83,6 @@ Partial Module DisplayModule
             FormMain.ButtonCredit.Enabled = True
             FormMain.PictureBox1.BackColor = DataColor
             FormMain.TitleBox1.BackColor = DataTitleColor
-            aColor = DataTitleColor
             Cols = ddCols
             ColPos = ddColPos.Clone
             curColTitle = dColTitle.Clone
