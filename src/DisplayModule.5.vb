@@ -312,14 +312,14 @@ Partial Module DisplayModule
         '> 領域外かどうかをチェック
         If Row >= LinesInPage Then Exit Sub
         str = DayName(ToYear, ToMonth, dd)
-        ' bClr here is the text colour for both the day number and the weekday name: red for 日,
-        ' blue for 土, black otherwise. Clr is the cell background of the current view.
+        ' Clr here is the text colour for both the day number and the weekday name: red for 日,
+        ' blue for 土, black otherwise. bClr is the cell background of the current view.
         If str = "日" Then
-            bClr = Color.Red
+            Clr = Color.Red
         ElseIf str = "土" Then
-            bClr = Color.Blue
+            Clr = Color.Blue
         Else
-            bClr = Color.Black
+            Clr = Color.Black
         End If
         X_OFF = PixelCount(myFontSize, 0.2)
         Y_OFF = PixelCount(myFontSize, 1.25)
@@ -329,8 +329,8 @@ Partial Module DisplayModule
                 y = LineHeight * Row + 1
                 W_OFF = PixelCount(myFontSize, aColSize(2)) - 1
                 H_OFF = LineHeight - 2
-                Clr = AccountColor
-                g.FillRectangle(New SolidBrush(Clr), x, y, W_OFF, H_OFF)
+                bClr = AccountColor
+                g.FillRectangle(New SolidBrush(bClr), x, y, W_OFF, H_OFF)
                 x = aColPos(2) + X_OFF
                 y = LineHeight * (Row + 1) - Y_OFF
             Case Deposit
@@ -338,8 +338,8 @@ Partial Module DisplayModule
                 y = LineHeight * Row + 1
                 W_OFF = PixelCount(myFontSize, bColSize(2)) - 1
                 H_OFF = LineHeight - 2
-                Clr = BankColor
-                g.FillRectangle(New SolidBrush(Clr), x, y, W_OFF, H_OFF)
+                bClr = BankColor
+                g.FillRectangle(New SolidBrush(bClr), x, y, W_OFF, H_OFF)
                 x = bColPos(2) + X_OFF
                 y = LineHeight * (Row + 1) - Y_OFF
             Case Credit
@@ -347,8 +347,8 @@ Partial Module DisplayModule
                 y = LineHeight * Row + 1
                 W_OFF = PixelCount(myFontSize, cColSize(2)) - 1
                 H_OFF = LineHeight - 2
-                Clr = CardColor
-                g.FillRectangle(New SolidBrush(Clr), x, y, W_OFF, H_OFF)
+                bClr = CardColor
+                g.FillRectangle(New SolidBrush(bClr), x, y, W_OFF, H_OFF)
                 x = cColPos(2) + X_OFF
                 y = LineHeight * (Row + 1) - Y_OFF
             Case Cash
@@ -356,8 +356,8 @@ Partial Module DisplayModule
                 y = LineHeight * Row + 1
                 W_OFF = PixelCount(myFontSize, csColSize(2)) - 1
                 H_OFF = LineHeight - 2
-                Clr = CashColor
-                g.FillRectangle(New SolidBrush(Clr), x, y, W_OFF, H_OFF)
+                bClr = CashColor
+                g.FillRectangle(New SolidBrush(bClr), x, y, W_OFF, H_OFF)
                 x = csColPos(2) + X_OFF
                 y = LineHeight * (Row + 1) - Y_OFF
             Case DataTable
@@ -365,8 +365,8 @@ Partial Module DisplayModule
                 y = LineHeight * Row + 1
                 W_OFF = PixelCount(myFontSize, ddColSize(2)) - 1
                 H_OFF = LineHeight - 2
-                Clr = DataColor
-                g.FillRectangle(New SolidBrush(Clr), x, y, W_OFF, H_OFF)
+                bClr = DataColor
+                g.FillRectangle(New SolidBrush(bClr), x, y, W_OFF, H_OFF)
                 x = ddColPos(2) + X_OFF
                 y = LineHeight * (Row + 1) - Y_OFF
         End Select
@@ -378,7 +378,7 @@ Partial Module DisplayModule
         ElseIf dd < 100 Then
             x = x + X_OFF
         End If
-        g.DrawString(w, fnt, New SolidBrush(bClr), x, y)
+        g.DrawString(w, fnt, New SolidBrush(Clr), x, y)
 
         ' The weekday column uses a wider left margin of 0.5, while Y_OFF from above is kept.
         X_OFF = PixelCount(myFontSize, 0.5)
@@ -388,8 +388,8 @@ Partial Module DisplayModule
                 y = LineHeight * Row + 1
                 W_OFF = PixelCount(myFontSize, aColSize(3)) - 1
                 H_OFF = LineHeight - 2
-                Clr = AccountColor
-                g.FillRectangle(New SolidBrush(Clr), x, y, W_OFF, H_OFF)
+                bClr = AccountColor
+                g.FillRectangle(New SolidBrush(bClr), x, y, W_OFF, H_OFF)
                 x = aColPos(3) + X_OFF
                 y = LineHeight * (Row + 1) - Y_OFF
             Case Deposit
@@ -397,8 +397,8 @@ Partial Module DisplayModule
                 y = LineHeight * Row + 1
                 W_OFF = PixelCount(myFontSize, bColSize(3)) - 1
                 H_OFF = LineHeight - 2
-                Clr = BankColor
-                g.FillRectangle(New SolidBrush(Clr), x, y, W_OFF, H_OFF)
+                bClr = BankColor
+                g.FillRectangle(New SolidBrush(bClr), x, y, W_OFF, H_OFF)
                 x = bColPos(3) + X_OFF
                 y = LineHeight * (Row + 1) - Y_OFF
             Case Credit
@@ -406,8 +406,8 @@ Partial Module DisplayModule
                 y = LineHeight * Row + 1
                 W_OFF = PixelCount(myFontSize, cColSize(3)) - 1
                 H_OFF = LineHeight - 2
-                Clr = CardColor
-                g.FillRectangle(New SolidBrush(Clr), x, y, W_OFF, H_OFF)
+                bClr = CardColor
+                g.FillRectangle(New SolidBrush(bClr), x, y, W_OFF, H_OFF)
                 x = cColPos(3) + X_OFF
                 y = LineHeight * (Row + 1) - Y_OFF
             Case Cash
@@ -415,8 +415,8 @@ Partial Module DisplayModule
                 y = LineHeight * Row + 1
                 W_OFF = PixelCount(myFontSize, csColSize(3)) - 1
                 H_OFF = LineHeight - 2
-                Clr = CashColor
-                g.FillRectangle(New SolidBrush(Clr), x, y, W_OFF, H_OFF)
+                bClr = CashColor
+                g.FillRectangle(New SolidBrush(bClr), x, y, W_OFF, H_OFF)
                 x = csColPos(3) + X_OFF
                 y = LineHeight * (Row + 1) - Y_OFF
             Case DataTable
@@ -424,12 +424,12 @@ Partial Module DisplayModule
                 y = LineHeight * Row + 1
                 W_OFF = PixelCount(myFontSize, ddColSize(3)) - 1
                 H_OFF = LineHeight - 2
-                Clr = DataColor
-                g.FillRectangle(New SolidBrush(Clr), x, y, W_OFF, H_OFF)
+                bClr = DataColor
+                g.FillRectangle(New SolidBrush(bClr), x, y, W_OFF, H_OFF)
                 x = ddColPos(3) + X_OFF
                 y = LineHeight * (Row + 1) - Y_OFF
         End Select
-        g.DrawString(str, fnt, New SolidBrush(bClr), x, y)
+        g.DrawString(str, fnt, New SolidBrush(Clr), x, y)
 
     End Sub
 
