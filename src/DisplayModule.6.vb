@@ -12,7 +12,7 @@ Partial Module DisplayModule
 		f = New System.Drawing.Font(myFontName, myFontSize, System.Drawing.FontStyle.Regular)
 		
 		Dim s As String
-		Dim i, Start, Length, shift As Integer
+		Dim h, x, Length, y As Integer
 		Dim adj, dif As Integer
 		
 		' Rows at or past LinesInPage are skipped entirely, so nothing is drawn below the visible
@@ -31,59 +31,59 @@ Partial Module DisplayModule
 				Case Account
 					' The fill is inset one pixel from the left and top and is one pixel narrower
 					' than the column, so the grid lines stay visible.
-					Start = aColPos(Col) + 1
-					shift = LineHeight * Row + 1
+					x = aColPos(Col) + 1
+					y = LineHeight * Row + 1
 					Length = PixelCount(myFontSize, aColSize(Col)) - 1
-					i = LineHeight - 2
-					g.FillRectangle(New System.Drawing.SolidBrush(AccountColor), Start, shift, Length, i)
+					h = LineHeight - 2
+					g.FillRectangle(New System.Drawing.SolidBrush(AccountColor), x, y, Length, h)
 					' From here on, Length counts characters for RSet instead of pixels: the
 					' column size times two.
 					Length = aColSize(Col) * 2
-					Start = aColPos(Col) + adj
+					x = aColPos(Col) + adj
 					' The text top sits dif pixels above the top of the next row.
-					shift = LineHeight * (Row + 1) - dif
+					y = LineHeight * (Row + 1) - dif
 				Case Deposit
-					Start = bColPos(Col) + 1
-					shift = LineHeight * Row + 1
+					x = bColPos(Col) + 1
+					y = LineHeight * Row + 1
 					Length = PixelCount(myFontSize, bColSize(Col)) - 1
-					i = LineHeight - 2
-					g.FillRectangle(New System.Drawing.SolidBrush(BankColor), Start, shift, Length, i)
+					h = LineHeight - 2
+					g.FillRectangle(New System.Drawing.SolidBrush(BankColor), x, y, Length, h)
 					Length = bColSize(Col) * 2
-					Start = bColPos(Col) + adj
-					shift = LineHeight * (Row + 1) - dif
+					x = bColPos(Col) + adj
+					y = LineHeight * (Row + 1) - dif
 				Case Credit
-					Start = cColPos(Col) + 1
-					shift = LineHeight * Row + 1
+					x = cColPos(Col) + 1
+					y = LineHeight * Row + 1
 					Length = PixelCount(myFontSize, cColSize(Col)) - 1
-					i = LineHeight - 2
-					g.FillRectangle(New System.Drawing.SolidBrush(CardColor), Start, shift, Length, i)
+					h = LineHeight - 2
+					g.FillRectangle(New System.Drawing.SolidBrush(CardColor), x, y, Length, h)
 					Length = cColSize(Col) * 2
-					Start = cColPos(Col) + adj
-					shift = LineHeight * (Row + 1) - dif
+					x = cColPos(Col) + adj
+					y = LineHeight * (Row + 1) - dif
 				Case Cash
-					Start = csColPos(Col) + 1
-					shift = LineHeight * Row + 1
+					x = csColPos(Col) + 1
+					y = LineHeight * Row + 1
 					Length = PixelCount(myFontSize, csColSize(Col)) - 1
-					i = LineHeight - 2
-					g.FillRectangle(New System.Drawing.SolidBrush(CashColor), Start, shift, Length, i)
+					h = LineHeight - 2
+					g.FillRectangle(New System.Drawing.SolidBrush(CashColor), x, y, Length, h)
 					Length = csColSize(Col) * 2
-					Start = csColPos(Col) + adj
-					shift = LineHeight * (Row + 1) - dif
+					x = csColPos(Col) + adj
+					y = LineHeight * (Row + 1) - dif
 				Case DataTable
-					Start = ddColPos(Col) + 1
-					shift = LineHeight * Row + 1
+					x = ddColPos(Col) + 1
+					y = LineHeight * Row + 1
 					Length = PixelCount(myFontSize, ddColSize(Col)) - 1
-					i = LineHeight - 2
-					g.FillRectangle(New System.Drawing.SolidBrush(DataColor), Start, shift, Length, i)
+					h = LineHeight - 2
+					g.FillRectangle(New System.Drawing.SolidBrush(DataColor), x, y, Length, h)
 					Length = ddColSize(Col) * 2
-					Start = ddColPos(Col) + adj
-					shift = LineHeight * (Row + 1) - dif
+					x = ddColPos(Col) + adj
+					y = LineHeight * (Row + 1) - dif
 			End Select
 			
 			' RSet pads on the left to Length characters, which right-aligns the number. A longer
 			' string keeps only its leftmost characters.
 			s = RSet(s, Length)
-			g.DrawString(s, f, New System.Drawing.SolidBrush(Clr), Start, shift)
+			g.DrawString(s, f, New System.Drawing.SolidBrush(Clr), x, y)
 		End If
 		f.Dispose()
 		
@@ -98,7 +98,7 @@ Partial Module DisplayModule
 		Dim P(14) As Integer
 		Dim S(14) As Double
 		Dim c As Integer
-		Dim i, Start, shift, Length As Integer
+		Dim h, x, y, Length As Integer
 		Dim BackColor, TitleColor As System.Drawing.Color
 		
 		Select Case DispStatus
@@ -144,30 +144,30 @@ Partial Module DisplayModule
 		End Select
 		
 		If Col = 0 Then
-			Start = P(0) + 1
-			shift = LineHeight * Row + 1
+			x = P(0) + 1
+			y = LineHeight * Row + 1
 			Length = PixelCount(myFontSize, S(0)) - 1
 			' The height is one pixel taller than the fill in the Write routines. With LineHeight
 			' 20 and Row 2, this clears y 41 to 59, while the writers fill y 41 to 58.
-			i = LineHeight - 1
-			g.FillRectangle(New System.Drawing.SolidBrush(TitleColor), Start, shift, Length, i)
+			h = LineHeight - 1
+			g.FillRectangle(New System.Drawing.SolidBrush(TitleColor), x, y, Length, h)
 			' Col is reused as the loop counter. It is ByVal, so the caller's value does not
 			' change. Columns 1 through c-1 are painted.
 			For Col = 1 To c - 1
-				Start = P(Col) + 1
-				shift = LineHeight * Row + 1
+				x = P(Col) + 1
+				y = LineHeight * Row + 1
 				Length = PixelCount(myFontSize, S(Col)) - 1
-				i = LineHeight - 1
-				g.FillRectangle(New System.Drawing.SolidBrush(BackColor), Start, shift, Length, i)
+				h = LineHeight - 1
+				g.FillRectangle(New System.Drawing.SolidBrush(BackColor), x, y, Length, h)
 			Next Col
 		Else
 			' Col must be a valid index into the cloned position and size arrays for the current
 			' table.
-			Start = P(Col) + 1
-			shift = LineHeight * Row + 1
+			x = P(Col) + 1
+			y = LineHeight * Row + 1
 			Length = PixelCount(myFontSize, S(Col)) - 1
-			i = LineHeight - 1
-			g.FillRectangle(New System.Drawing.SolidBrush(BackColor), Start, shift, Length, i)
+			h = LineHeight - 1
+			g.FillRectangle(New System.Drawing.SolidBrush(BackColor), x, y, Length, h)
 		End If
 		
 	End Sub
@@ -181,48 +181,48 @@ Partial Module DisplayModule
 		f = New System.Drawing.Font(myFontName, myFontSize, System.Drawing.FontStyle.Regular)
 		
 		Dim t As String
-		Dim i, Start, Length, shift, w, adj, sft, dif As Integer
+		Dim h, x, Length, y, w, adj, tbl, dif As Integer
 		Dim ClsColor As System.Drawing.Color
 		
 		adj = PixelCount(myFontSize, 0.2)
 		dif = PixelCount(myFontSize, 1.25)
 		
 		t = GetCodeName(ID)
-		Start = stColPos(0) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(0) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(0)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), Start, shift, Length, i)
-		Start = stColPos(0) + adj
-		shift = LineHeight * (Row + 1) - dif
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), x, y, Length, h)
+		x = stColPos(0) + adj
+		y = LineHeight * (Row + 1) - dif
 		t = CripString(t, stColSize(0))
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
 		' Code is indexed by the value GetCodeTable returns for ID, not by ID itself.
-		sft = GetCodeTable(ID)
-		t = RSet(Format(Code(sft).Budget, "#,##0"), stColSize(1) * 2)
-		Start = stColPos(1) + 1
-		shift = LineHeight * Row + 1
+		tbl = GetCodeTable(ID)
+		t = RSet(Format(Code(tbl).Budget, "#,##0"), stColSize(1) * 2)
+		x = stColPos(1) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(1)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), Start, shift, Length, i)
-		Start = stColPos(1) + adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), x, y, Length, h)
+		x = stColPos(1) + adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
-		t = RSet(Format(Code(sft).Account, "#,##0"), stColSize(2) * 2)
-		Start = stColPos(2) + 1
-		shift = LineHeight * Row + 1
+		t = RSet(Format(Code(tbl).Account, "#,##0"), stColSize(2) * 2)
+		x = stColPos(2) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(2)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), Start, shift, Length, i)
-		Start = stColPos(2) + adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), x, y, Length, h)
+		x = stColPos(2) + adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
 		' For income, falling short of the budget is negative and shows in red. For example,
 		' budget 50,000 and actual 42,000 gives -8,000.
-		w = Code(sft).Account - Code(sft).Budget
+		w = Code(tbl).Account - Code(tbl).Budget
 		If w >= 0 Then
 			ClsColor = System.Drawing.Color.Black
 		Else
@@ -230,16 +230,16 @@ Partial Module DisplayModule
 		End If
 		
 		t = RSet(Format(w, "#,##0"), stColSize(3) * 2)
-		Start = stColPos(3) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(3) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(3)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), Start, shift, Length, i)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), x, y, Length, h)
 		' The difference column starts adj pixels left of its edge, while the other columns start
 		' adj pixels right of theirs.
-		Start = stColPos(3) - adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)
+		x = stColPos(3) - adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), x, y)
 		f.Dispose()
 		
 	End Sub
@@ -252,47 +252,47 @@ Partial Module DisplayModule
 		f = New System.Drawing.Font(myFontName, myFontSize, System.Drawing.FontStyle.Regular)
 		
 		Dim t As String
-		Dim i, Start, Length, shift, w, adj, sft, dif As Integer
+		Dim h, x, Length, y, w, adj, tbl, dif As Integer
 		Dim ClsColor As System.Drawing.Color
 		
 		adj = PixelCount(myFontSize, 0.2)
 		dif = PixelCount(myFontSize, 1.25)
 		
 		t = GetCodeName(ID)
-		Start = stColPos(0) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(0) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(0)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), Start, shift, Length, i)
-		Start = stColPos(0) + adj
-		shift = LineHeight * (Row + 1) - dif
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), x, y, Length, h)
+		x = stColPos(0) + adj
+		y = LineHeight * (Row + 1) - dif
 		t = CripString(t, stColSize(0))
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
-		sft = GetCodeTable(ID)
-		t = RSet(Format(Code(sft).Budget, "#,##0"), stColSize(1) * 2)
-		Start = stColPos(1) + 1
-		shift = LineHeight * Row + 1
+		tbl = GetCodeTable(ID)
+		t = RSet(Format(Code(tbl).Budget, "#,##0"), stColSize(1) * 2)
+		x = stColPos(1) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(1)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), Start, shift, Length, i)
-		Start = stColPos(1) + adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), x, y, Length, h)
+		x = stColPos(1) + adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
-		t = RSet(Format(Code(sft).Account, "#,##0"), stColSize(2) * 2)
-		Start = stColPos(2) + 1
-		shift = LineHeight * Row + 1
+		t = RSet(Format(Code(tbl).Account, "#,##0"), stColSize(2) * 2)
+		x = stColPos(2) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(2)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), Start, shift, Length, i)
-		Start = stColPos(2) + adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), x, y, Length, h)
+		x = stColPos(2) + adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
 		' The sign is reversed from income, so overspending shows in red. For example, budget
 		' 50,000 and actual 62,000 gives -12,000.
-		w = Code(sft).Budget - Code(sft).Account
+		w = Code(tbl).Budget - Code(tbl).Account
 		If w >= 0 Then
 			ClsColor = System.Drawing.Color.Black
 		Else
@@ -300,14 +300,14 @@ Partial Module DisplayModule
 		End If
 		
 		t = RSet(Format(w, "#,##0"), stColSize(3) * 2)
-		Start = stColPos(3) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(3) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(3)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), Start, shift, Length, i)
-		Start = stColPos(3) - adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), x, y, Length, h)
+		x = stColPos(3) - adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), x, y)
 		f.Dispose()
 		
 	End Sub
@@ -321,7 +321,7 @@ Partial Module DisplayModule
 		f = New System.Drawing.Font(myFontName, myFontSize, System.Drawing.FontStyle.Regular)
 		
 		Dim t As String
-		Dim i, Start, Length, shift, w, adj, dif As Integer
+		Dim h, x, Length, y, w, adj, dif As Integer
 		Dim ClsColor As System.Drawing.Color
 		
 		adj = PixelCount(myFontSize, 0.2)
@@ -329,34 +329,34 @@ Partial Module DisplayModule
 		
 		' This fixed label is drawn as-is, without CripString.
 		t = "合　　計"
-		Start = stColPos(0) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(0) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(0)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), Start, shift, Length, i)
-		Start = stColPos(0) + adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), x, y, Length, h)
+		x = stColPos(0) + adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
 		t = RSet(Format(Bgt, "#,##0"), stColSize(1) * 2)
-		Start = stColPos(1) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(1) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(1)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), Start, shift, Length, i)
-		Start = stColPos(1) + adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), x, y, Length, h)
+		x = stColPos(1) + adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
 		t = RSet(Format(Ttl, "#,##0"), stColSize(2) * 2)
-		Start = stColPos(2) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(2) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(2)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), Start, shift, Length, i)
-		Start = stColPos(2) + adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), x, y, Length, h)
+		x = stColPos(2) + adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
 		w = Ttl - Bgt
 		If w >= 0 Then
@@ -366,14 +366,14 @@ Partial Module DisplayModule
 		End If
 		
 		t = RSet(Format(w, "#,##0"), stColSize(3) * 2)
-		Start = stColPos(3) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(3) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(3)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), Start, shift, Length, i)
-		Start = stColPos(3) - adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(IncomeColor), x, y, Length, h)
+		x = stColPos(3) - adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), x, y)
 		f.Dispose()
 		
 	End Sub
@@ -386,41 +386,41 @@ Partial Module DisplayModule
 		f = New System.Drawing.Font(myFontName, myFontSize, System.Drawing.FontStyle.Regular)
 		
 		Dim t As String
-		Dim i, Start, Length, shift, w, adj, dif As Integer
+		Dim h, x, Length, y, w, adj, dif As Integer
 		Dim ClsColor As System.Drawing.Color
 		
 		adj = PixelCount(myFontSize, 0.2)
 		dif = PixelCount(myFontSize, 1.25)
 		
 		t = "合　　計"
-		Start = stColPos(0) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(0) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(0)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), Start, shift, Length, i)
-		Start = stColPos(0) + adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), x, y, Length, h)
+		x = stColPos(0) + adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
 		t = RSet(Format(Bgt, "#,##0"), stColSize(1) * 2)
-		Start = stColPos(1) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(1) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(1)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), Start, shift, Length, i)
-		Start = stColPos(1) + adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), x, y, Length, h)
+		x = stColPos(1) + adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
 		t = RSet(Format(Ttl, "#,##0"), stColSize(2) * 2)
-		Start = stColPos(2) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(2) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(2)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), Start, shift, Length, i)
-		Start = stColPos(2) + adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), x, y, Length, h)
+		x = stColPos(2) + adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
 		' A positive result means spending stayed under budget. For example, Bgt 300,000 and Ttl
 		' 280,000 gives 20,000 in black.
@@ -432,14 +432,14 @@ Partial Module DisplayModule
 		End If
 		
 		t = RSet(Format(w, "#,##0"), stColSize(3) * 2)
-		Start = stColPos(3) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(3) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(3)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), Start, shift, Length, i)
-		Start = stColPos(3) - adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(PaymentColor), x, y, Length, h)
+		x = stColPos(3) - adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), x, y)
 		f.Dispose()
 		
 	End Sub
@@ -453,7 +453,7 @@ Partial Module DisplayModule
 		f = New System.Drawing.Font(myFontName, myFontSize, System.Drawing.FontStyle.Regular)
 		
 		Dim t As String
-		Dim i, Start, Length, shift, w, adj, sft As Integer
+		Dim h, x, Length, y, w, adj, tbl As Integer
 		Dim ClsColor As System.Drawing.Color
 		Dim dif As Integer
 		
@@ -461,37 +461,37 @@ Partial Module DisplayModule
 		dif = PixelCount(myFontSize, 1.25)
 		
 		t = GetBankName(ID)
-		Start = stColPos(0) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(0) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(0)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(AssetsColor), Start, shift, Length, i)
-		Start = stColPos(0) + adj
-		shift = LineHeight * (Row + 1) - dif
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(AssetsColor), x, y, Length, h)
+		x = stColPos(0) + adj
+		y = LineHeight * (Row + 1) - dif
 		t = CripString(t, stColSize(0))
-		g.DrawString(t, f, System.Drawing.Brushes.Black, Start, shift)
+		g.DrawString(t, f, System.Drawing.Brushes.Black, x, y)
 		
 		' Bank is indexed by the value GetBankTable returns for ID, not by ID itself.
-		sft = GetBankTable(ID)
-		If Bank(sft).InitialAccount >= 0 Then
+		tbl = GetBankTable(ID)
+		If Bank(tbl).InitialAccount >= 0 Then
 			ClsColor = System.Drawing.Color.Black
 		Else
 			ClsColor = System.Drawing.Color.Red
 		End If
 		
-		t = RSet(Format(Bank(sft).InitialAccount, "#,##0"), stColSize(1) * 2)
-		Start = stColPos(1) + 1
-		shift = LineHeight * Row + 1
+		t = RSet(Format(Bank(tbl).InitialAccount, "#,##0"), stColSize(1) * 2)
+		x = stColPos(1) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(1)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(AssetsColor), Start, shift, Length, i)
-		Start = stColPos(1) + adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(AssetsColor), x, y, Length, h)
+		x = stColPos(1) + adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), x, y)
 		
 		' For example, initial 100,000 and current 80,000 gives a change of -20,000 in red, while
 		' both balances stay black.
-		w = (Bank(sft).CurrentAccount - Bank(sft).InitialAccount)
+		w = (Bank(tbl).CurrentAccount - Bank(tbl).InitialAccount)
 		If w >= 0 Then
 			ClsColor = System.Drawing.Color.Black
 		Else
@@ -499,30 +499,30 @@ Partial Module DisplayModule
 		End If
 		
 		t = RSet(Format(w, "#,##0"), stColSize(2) * 2)
-		Start = stColPos(2) + 1
-		shift = LineHeight * Row + 1
+		x = stColPos(2) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(2)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(AssetsColor), Start, shift, Length, i)
-		Start = stColPos(2) + adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(AssetsColor), x, y, Length, h)
+		x = stColPos(2) + adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), x, y)
 		
-		If Bank(sft).CurrentAccount >= 0 Then
+		If Bank(tbl).CurrentAccount >= 0 Then
 			ClsColor = System.Drawing.Color.Black
 		Else
 			ClsColor = System.Drawing.Color.Red
 		End If
 		
-		t = RSet(Format(Bank(sft).CurrentAccount, "#,##0"), stColSize(3) * 2)
-		Start = stColPos(3) + 1
-		shift = LineHeight * Row + 1
+		t = RSet(Format(Bank(tbl).CurrentAccount, "#,##0"), stColSize(3) * 2)
+		x = stColPos(3) + 1
+		y = LineHeight * Row + 1
 		Length = PixelCount(myFontSize, stColSize(3)) - 1
-		i = LineHeight - 2
-		g.FillRectangle(New System.Drawing.SolidBrush(AssetsColor), Start, shift, Length, i)
-		Start = stColPos(3) - adj
-		shift = LineHeight * (Row + 1) - dif
-		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), Start, shift)
+		h = LineHeight - 2
+		g.FillRectangle(New System.Drawing.SolidBrush(AssetsColor), x, y, Length, h)
+		x = stColPos(3) - adj
+		y = LineHeight * (Row + 1) - dif
+		g.DrawString(t, f, New System.Drawing.SolidBrush(ClsColor), x, y)
 		f.Dispose()
 		
 	End Sub
