@@ -5,10 +5,10 @@ Partial Module DisplayModule
 
     '--- コード別合計表をセットアップする
     Public Sub SetupDifferTable(ByVal Pos As Integer)
-        Dim Lng1 As Integer
-        Dim TempSw As Boolean
-        Dim TempInc As Integer
-        Dim TempExp As Integer
+        Dim Cnt As Integer
+        Dim MatchFlag As Boolean
+        Dim TotalInCnt As Integer
+        Dim TotalOutCnt As Integer
         Dim i, j, k As Integer
         Dim total, gtotal As Long
         Dim InNames As New System.Collections.Generic.List(Of String)
@@ -22,8 +22,8 @@ Partial Module DisplayModule
         ' makes that call, including both failure exits.
         Call SaveBook()
 
-        TempInc = 0
-        TempExp = 0
+        TotalInCnt = 0
+        TotalOutCnt = 0
         ' The first pass only collects the names of the year to size the arrays, and the files are
         ' read again below to fill them. A bad file in either pass ends the routine before
         ' YearBudgetTotals is touched.
@@ -33,7 +33,7 @@ Partial Module DisplayModule
                     If Code(k).Group = IncomeGroup And Not InNames.Contains(Code(k).Name) Then InNames.Add(Code(k).Name)
                     If Code(k).Group = PaymentGroup And Not OutNames.Contains(Code(k).Name) Then OutNames.Add(Code(k).Name)
                 Next k
-                TempInc = InNames.Count : TempExp = OutNames.Count
+                TotalInCnt = InNames.Count : TotalOutCnt = OutNames.Count
             Else
                 MsgBox(Format(j + 1, "") & "月ファイルが不正です。", MsgBoxStyle.Exclamation)
                 Call RestoreBook(True)
@@ -41,20 +41,20 @@ Partial Module DisplayModule
             End If
         Next j
         ' Each group gets one slot per name used in any month, plus a last slot at index
-        ' TempInc or TempExp reserved for the monthly total row. If no month has income codes,
-        ' TempInc is 0 and the income section is just its total row.
-        ReDim b1(0 To TempInc)
-        ReDim b2(0 To TempExp)
-        For i = 0 To TempInc
+        ' TotalInCnt or TotalOutCnt reserved for the monthly total row. If no month has income
+        ' codes, TotalInCnt is 0 and the income section is just its total row.
+        ReDim b1(0 To TotalInCnt)
+        ReDim b2(0 To TotalOutCnt)
+        For i = 0 To TotalInCnt
             ReDim b1(i).Budget(0 To 11)
         Next i
-        For i = 0 To TempExp
+        For i = 0 To TotalOutCnt
             ReDim b2(i).Budget(0 To 11)
         Next i
-        b1(TempInc).Name = "　収　入　合　計"
-        b1(TempInc).Type = 1
-        b2(TempExp).Name = "　支　出　合　計"
-        b2(TempExp).Type = 2
+        b1(TotalInCnt).Name = "　収　入　合　計"
+        b1(TotalInCnt).Type = 1
+        b2(TotalOutCnt).Name = "　支　出　合　計"
+        b2(TotalOutCnt).Type = 2
 
         For j = 0 To 11
             ' total and gtotal are Long sums of one month's income and expense budgets. They are
@@ -63,17 +63,17 @@ Partial Module DisplayModule
             If ReadMonthlyFile(j + 1, DataFileName(j)) = True Then
                 For k = 0 To CodeCounts - 1
                     If Code(k).Group = IncomeGroup Then
-                        TempSw = False
-                        For i = 0 To TempInc - 1
+                        MatchFlag = False
+                        For i = 0 To TotalInCnt - 1
                             If b1(i).Name = Code(k).Name Then
                                 b1(i).Budget(j) = Code(k).Budget
                                 total = total + Code(k).Budget
-                                TempSw = True
+                                MatchFlag = True
                                 Exit For
                             End If
                         Next i
-                        If TempSw = False Then
-                            For i = 0 To TempInc - 1
+                        If MatchFlag = False Then
+                            For i = 0 To TotalInCnt - 1
                                 ' An empty Name marks a slot not yet taken. A name first seen in a
                                 ' later month fills the next free slot, so row order follows first
                                 ' appearance across the year.
@@ -88,17 +88,17 @@ Partial Module DisplayModule
                         End If
                     Else
                         ' Every code whose Group is not 1 is placed in the expense rows.
-                        TempSw = False
-                        For i = 0 To TempExp - 1
+                        MatchFlag = False
+                        For i = 0 To TotalOutCnt - 1
                             If b2(i).Name = Code(k).Name Then
                                 b2(i).Budget(j) = Code(k).Budget
                                 gtotal = gtotal + Code(k).Budget
-                                TempSw = True
+                                MatchFlag = True
                                 Exit For
                             End If
                         Next i
-                        If TempSw = False Then
-                            For i = 0 To TempExp - 1
+                        If MatchFlag = False Then
+                            For i = 0 To TotalOutCnt - 1
                                 If b2(i).Name = "" Then
                                     b2(i).Name = Code(k).Name
                                     b2(i).Type = 2
@@ -115,31 +115,31 @@ Partial Module DisplayModule
                 Call RestoreBook(True)
                 Exit Sub
             End If
-            b1(TempInc).Budget(j) = total
-            b2(TempExp).Budget(j) = gtotal
+            b1(TotalInCnt).Budget(j) = total
+            b2(TotalOutCnt).Budget(j) = gtotal
         Next j
 
         ' The yearly table is laid out as income rows, then the income total, then expense rows,
         ' then the expense total. With 3 income and 4 expense slots there are 9 lines: DivLine1 =
         ' 3 marks the income total and DivLine2 = 8 marks the expense total.
-        ReDim YearBudgetTotals(0 To TempInc + TempExp + 1)
-        Lng1 = 0
-        For i = 0 To TempInc + TempExp + 1
+        ReDim YearBudgetTotals(0 To TotalInCnt + TotalOutCnt + 1)
+        Cnt = 0
+        For i = 0 To TotalInCnt + TotalOutCnt + 1
             ReDim YearBudgetTotals(i).Budget(0 To 11)
         Next i
 
-        For j = 0 To TempInc
-            YearBudgetTotals(Lng1) = b1(j)
-            Lng1 = Lng1 + 1
+        For j = 0 To TotalInCnt
+            YearBudgetTotals(Cnt) = b1(j)
+            Cnt = Cnt + 1
         Next j
-        For j = 0 To TempExp
-            YearBudgetTotals(Lng1) = b2(j)
-            Lng1 = Lng1 + 1
+        For j = 0 To TotalOutCnt
+            YearBudgetTotals(Cnt) = b2(j)
+            Cnt = Cnt + 1
         Next j
 
-        TotalBudgetLines = TempInc + TempExp + 2
-        DivLine1 = TempInc
-        DivLine2 = TempInc + TempExp + 1
+        TotalBudgetLines = TotalInCnt + TotalOutCnt + 2
+        DivLine1 = TotalInCnt
+        DivLine2 = TotalInCnt + TotalOutCnt + 1
 
         ' A negative Pos recalculates scrolling; otherwise the current scroll position and bar are
         ' kept.
@@ -201,20 +201,20 @@ Partial Module DisplayModule
 
     Public Sub DisplayDifferTotals()
         Dim LineCounter As Integer
-        Dim Lng1 As Integer
+        Dim Cnt As Integer
 
         Call InitTable(TotalDiffer)
         LineCounter = 0
-        For Lng1 = 0 To TotalSettleLines - 1
+        For Cnt = 0 To TotalSettleLines - 1
             ' Rows above TotalBudgetTopPos are skipped, and LineCounter is the screen row, so
             ' table row TotalBudgetTopPos draws on screen row 0. A TopPos of -1 draws every row
             ' from the first.
-            If Lng1 < TotalBudgetTopPos Then
+            If Cnt < TotalBudgetTopPos Then
             Else
-                Call WriteDifferTotal(g1, Lng1, LineCounter)
+                Call WriteDifferTotal(g1, Cnt, LineCounter)
                 LineCounter = LineCounter + 1
             End If
-        Next Lng1
+        Next Cnt
     End Sub
 
     Public Sub WriteNumber(ByVal g As Graphics, ByVal Col As Integer, ByVal Row As Integer, ByVal No As Integer, ByVal Clr As Color, ByVal bClr As Color, Optional ByVal CenterAlign As Boolean = True)
