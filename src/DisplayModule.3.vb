@@ -8,7 +8,7 @@ Partial Module DisplayModule
         ' Relation  : 
         ' note      : 
         '----------------------------------------------------------------------------
-		Dim TopPos As Integer
+		Dim i As Integer
 		
 		' DispReady stays False until every control below is set. Assigning SelectedIndex and
 		' Value can raise the controls' change events before the new counts are in place.
@@ -19,8 +19,8 @@ Partial Module DisplayModule
         ' Item 0 is "全て", so item i + 1 shows Code(i) and CashCombo = 0 means no filter. The list
         ' holds CodeCounts + 1 items, which is why CashCombo may equal CodeCounts.
         FormMain.ComboBox1.Items.Add("全て")
-        For TopPos = 0 To CodeCounts - 1
-            FormMain.ComboBox1.Items.Add(Code(TopPos).Name)
+        For i = 0 To CodeCounts - 1
+            FormMain.ComboBox1.Items.Add(Code(i).Name)
         Next
 		
 		If CashCombo <= CodeCounts Then
@@ -44,11 +44,11 @@ Partial Module DisplayModule
 			DispLines = 0
             ' A row counts once, on the test that DisplayCash draws it by. DispLines sizes DispIndex
             ' and the scroll range used by DisplayCash.
-            For TopPos = 0 To CashLines - 1
-                If CashTable(TopPos).Group = clItem And CashTable(TopPos).Code = DispCode Then
+            For i = 0 To CashLines - 1
+                If CashTable(i).Group = clItem And CashTable(i).Code = DispCode Then
                     DispLines = DispLines + 1
                 End If
-            Next TopPos
+            Next i
 
         End If
 
@@ -131,7 +131,7 @@ Partial Module DisplayModule
         Dim Code As Integer
         Dim StartLine As Integer
 		
-		Dim TopPos As Integer
+		Dim i As Integer
 		Dim lPos As Integer
 
         ' ReDim gives DispLines + 1 slots, indices 0 to DispLines.
@@ -156,70 +156,70 @@ Partial Module DisplayModule
 
         lPos = 0
 
-        For TopPos = 0 To CashLines - 1
+        For i = 0 To CashLines - 1
 
             ' Only rows passing this test get a DispIndex slot and a running number. Rows failing
             ' it keep whatever Display value they had before.
-            If (CashTable(TopPos).Group = clItem And CashTable(TopPos).Code = DispCode) Or CashCombo = 0 Then
+            If (CashTable(i).Group = clItem And CashTable(i).Code = DispCode) Or CashCombo = 0 Then
 
-                DispIndex(lPos) = CashTable(TopPos).Index '表示行とデータとの対応づけ
+                DispIndex(lPos) = CashTable(i).Index '表示行とデータとの対応づけ
 
                 ' Rows above CashTopPos are still counted in lPos, so the number in column 0 is
                 ' the row's place in the filtered list, not its screen line.
                 If lPos >= CashTopPos Then
                     If StartLine < LinesInPage Then
-                        CashTable(TopPos).Display = 1 '表示された項目
+                        CashTable(i).Display = 1 '表示された項目
 
-                        If CashTable(TopPos).No = SelectedData Then
+                        If CashTable(i).No = SelectedData Then
                             WriteNumber(g1, 0, StartLine, lPos + 1, System.Drawing.Color.White, System.Drawing.Color.Blue, True)
                         Else
                             WriteNumber(g1, 0, StartLine, lPos + 1, System.Drawing.Color.Black, CashTitleColor, True)
                         End If
 
-                        WriteNumber(g1, 1, StartLine, CashTable(TopPos).No, System.Drawing.Color.Black, CashColor, True)
-                        WriteDate(g1, StartLine, CashTable(TopPos).Day) '日付
+                        WriteNumber(g1, 1, StartLine, CashTable(i).No, System.Drawing.Color.Black, CashColor, True)
+                        WriteDate(g1, StartLine, CashTable(i).Day) '日付
 
-                        GroupNo = CashTable(TopPos).Group '科目取得
-                        Code = CashTable(TopPos).Code
+                        GroupNo = CashTable(i).Group '科目取得
+                        Code = CashTable(i).Code
                         TempText = GetGroupCodeName(GroupNo, Code)
                         ' An empty subject name shows a message and leaves the column blank;
                         ' drawing carries on.
                         If TempText = "" Then
-                            MsgBox("Prodram Error 01 at DispCash. DataNo = " & Format(CashTable(TopPos).No, ""), MsgBoxStyle.Exclamation)
+                            MsgBox("Prodram Error 01 at DispCash. DataNo = " & Format(CashTable(i).No, ""), MsgBoxStyle.Exclamation)
                             TempText = ""
                         End If
 
                         WriteText(g1, 4, StartLine, TempText, System.Drawing.Color.Black)
-                        WriteText(g1, 5, StartLine, CashTable(TopPos).Item, System.Drawing.Color.Black) '項目
+                        WriteText(g1, 5, StartLine, CashTable(i).Item, System.Drawing.Color.Black) '項目
 
                         ' InOut = 1 puts the amount in column 6 and clears column 7. Any other
                         ' value puts it in column 7 and clears column 6.
-                        If CashTable(TopPos).InOut = 1 Then
-                            WriteCurrency(g1, 6, StartLine, CashTable(TopPos).Account, System.Drawing.Color.Black)
+                        If CashTable(i).InOut = 1 Then
+                            WriteCurrency(g1, 6, StartLine, CashTable(i).Account, System.Drawing.Color.Black)
                             ClearLine(g1, StartLine, 7)
                         Else
                             ClearLine(g1, StartLine, 6)
-                            WriteCurrency(g1, 7, StartLine, CashTable(TopPos).Account, System.Drawing.Color.Black) '支出
+                            WriteCurrency(g1, 7, StartLine, CashTable(i).Account, System.Drawing.Color.Black) '支出
                         End If
 
-                        If CashTable(TopPos).Residual >= 0 Then '残額
+                        If CashTable(i).Residual >= 0 Then '残額
                             DispColor = System.Drawing.Color.Black
                         Else
                             DispColor = System.Drawing.Color.Red
                         End If
 
-                        WriteCurrency(g1, 8, StartLine, CashTable(TopPos).Residual, DispColor)
-                        WriteText(g1, 9, StartLine, CashTable(TopPos).Comment, System.Drawing.Color.Black) 'コメント
+                        WriteCurrency(g1, 8, StartLine, CashTable(i).Residual, DispColor)
+                        WriteText(g1, 9, StartLine, CashTable(i).Comment, System.Drawing.Color.Black) 'コメント
                         StartLine = StartLine + 1
                     Else
-                        CashTable(TopPos).Display = 0
+                        CashTable(i).Display = 0
                     End If
                 Else
-                    CashTable(TopPos).Display = 0
+                    CashTable(i).Display = 0
                 End If
                 lPos = lPos + 1
             End If
-        Next TopPos
+        Next i
 
         ' Clear the lines below the last row so a shorter list leaves no old rows on the screen.
         If StartLine < LinesInPage Then
