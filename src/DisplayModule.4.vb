@@ -410,21 +410,21 @@ Partial Module DisplayModule
     Public Sub SortIds(ByRef Names() As String, ByRef IDs() As Integer)
         Dim BackID() As Integer
         Dim Num, Id, i, j As Integer
-        Dim GroupName1() As String
+        Dim SortedNames() As String
 
         BackID = DirectCast(IDs.Clone(), Integer())
         Num = IDs.Length
         Array.Sort(IDs)
-        ReDim GroupName1(Num - 1)
+        ReDim SortedNames(Num - 1)
         For i = 0 To (Num - 1)
             Id = IDs(i)
             For j = 0 To (Num - 1)
                 If Id = BackID(j) Then
-                    GroupName1(i) = Names(j)
+                    SortedNames(i) = Names(j)
                 End If
             Next
         Next
-        Names = DirectCast(GroupName1.Clone(), String())
+        Names = DirectCast(SortedNames.Clone(), String())
     End Sub
 
     '======================================================================================

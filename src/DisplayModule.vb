@@ -2,7 +2,7 @@ Option Explicit On
 
 Partial Module DisplayModule
     Public Sub InitTable(ByVal TableName As String)
-        Dim aFontStyle As New Font(myFontName, myFontSize, FontStyle.Regular)
+        Dim TitleFont As New Font(myFontName, myFontSize, FontStyle.Regular)
         ' All three buttons start disabled and each branch re-enables only its own. The
         ' TotalSettle, TotalBudgets and TotalDiffer branches leave Budget off, TotalAssets leaves
         ' Deposit and Credit off, and an unrecognised name leaves all three off.
@@ -260,8 +260,8 @@ Partial Module DisplayModule
             ' column.
             Pt.Y = CInt(FormMain.TitleBox1.Height * 0.25)
             For cnt = 0 To Cols - 1
-                Pt.X = ColPos(cnt) + PixelCount(aFontStyle.Size, 0.5)
-                g3.DrawString(curColTitle(cnt), aFontStyle, Brushes.Black, CSng(Pt.X), CSng(Pt.Y))
+                Pt.X = ColPos(cnt) + PixelCount(TitleFont.Size, 0.5)
+                g3.DrawString(curColTitle(cnt), TitleFont, Brushes.Black, CSng(Pt.X), CSng(Pt.Y))
             Next
 
             For cnt = 0 To LinesInPage - 1
@@ -378,13 +378,13 @@ Partial Module DisplayModule
                 For cnt = 0 To stCols - 1
                     ' Each title is drawn 9 px inside its column before X moves on to the next
                     ' column.
-                    g3.DrawString(inColTitle(cnt), aFontStyle, Brushes.Black, CSng(Pt.X + 9), CSng(Pt.Y))
+                    g3.DrawString(inColTitle(cnt), TitleFont, Brushes.Black, CSng(Pt.X + 9), CSng(Pt.Y))
                     Pt.X = Pt.X + PixelCount(myFontSize, stColSize(cnt))
                 Next
                 Pt.Y = CInt(FormMain.TitleBox2.Height * 0.25)
                 Pt.X = 0
                 For cnt = 0 To stCols - 1
-                    g4.DrawString(outColTitle(cnt), aFontStyle, Brushes.Black, CSng(Pt.X + 9), CSng(Pt.Y))
+                    g4.DrawString(outColTitle(cnt), TitleFont, Brushes.Black, CSng(Pt.X + 9), CSng(Pt.Y))
                     Pt.X = Pt.X + PixelCount(myFontSize, stColSize(cnt))
                 Next
             ElseIf TableName = Assets Then
@@ -393,19 +393,19 @@ Partial Module DisplayModule
                 Pt.Y = CInt(FormMain.TitleBox1.Height * 0.25)
                 Pt.X = 0
                 For cnt = 0 To stCols - 1
-                    g3.DrawString(stColTitle(cnt), aFontStyle, Brushes.Black, CSng(Pt.X + 9), CSng(Pt.Y))
+                    g3.DrawString(stColTitle(cnt), TitleFont, Brushes.Black, CSng(Pt.X + 9), CSng(Pt.Y))
                     Pt.X = Pt.X + PixelCount(myFontSize, stColSize(cnt))
                 Next
                 Pt.Y = CInt(FormMain.TitleBox2.Height * 0.25)
                 Pt.X = 0
                 For cnt = 0 To stCols - 1
-                    g4.DrawString(dbColTitle(cnt), aFontStyle, Brushes.Black, CSng(Pt.X + 9), CSng(Pt.Y))
+                    g4.DrawString(dbColTitle(cnt), TitleFont, Brushes.Black, CSng(Pt.X + 9), CSng(Pt.Y))
                     Pt.X = Pt.X + PixelCount(myFontSize, stColSize(cnt))
                 Next
             End If
         End If
         ' Records the name as given, including names no branch recognised.
         DispStatus = TableName
-        aFontStyle.Dispose()
+        TitleFont.Dispose()
     End Sub
 End Module
