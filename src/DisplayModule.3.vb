@@ -38,9 +38,9 @@ Partial Module DisplayModule
 			DispLines = CashLines
 		Else
 			'絞込みがのとき
-			Dim TempCode As String
-            TempCode = FormMain.ComboBox1.Text
-            DispCode = GetCodeID(TempCode)
+			Dim CodeName As String
+            CodeName = FormMain.ComboBox1.Text
+            DispCode = GetCodeID(CodeName)
 			DispLines = 0
             ' A row counts once, on the test that DisplayCash draws it by. DispLines sizes DispIndex
             ' and the scroll range used by DisplayCash.
