@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System.Drawing.Printing
-
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
