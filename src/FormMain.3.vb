@@ -429,7 +429,7 @@ Partial Public Class FormMain
                 ' are taken.
                 strCode = Code(cnt1).Name
                 For cnt2 = 0 To BookLines - 1
-                    If BookTable(cnt2).Group = 2 Then
+                    If BookTable(cnt2).Group = clItem Then
                         strName1 = GetCodeName(BookTable(cnt2).Code)
                         If strName1 = strCode Then cnt3 = cnt3 + 1
                     End If
@@ -453,7 +453,7 @@ Partial Public Class FormMain
                 '書込み
                 cnt3 = 0
                 For cnt2 = 0 To BookLines - 1
-                    If BookTable(cnt2).Group = 2 Then
+                    If BookTable(cnt2).Group = clItem Then
                         strName1 = GetCodeName(BookTable(cnt2).Code)
                         If strName1 = strCode Then
                             PrintItemsTables(cnt1).Day(cnt3) = BookTable(cnt2).Day
