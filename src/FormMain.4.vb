@@ -444,18 +444,18 @@ Partial Public Class FormMain
             Data = mData.Clone
             ' Each top position moves back by one and never goes below -1. The card check uses
             ' ElseIf, so the cash position is adjusted only when neither group is 4.
-            If UndoData(UndoCounts - 1).Group1 = 2 Or UndoData(UndoCounts - 1).Group2 = 2 Then
+            If UndoData(UndoCounts - 1).Group1 = clItem Or UndoData(UndoCounts - 1).Group2 = clItem Then
                 AccountTopPos -= 1
                 If AccountTopPos < 0 Then AccountTopPos = -1
             End If
-            If UndoData(UndoCounts - 1).Group1 = 3 Or UndoData(UndoCounts - 1).Group2 = 3 Then
+            If UndoData(UndoCounts - 1).Group1 = clBank Or UndoData(UndoCounts - 1).Group2 = clBank Then
                 BankTopPos -= 1
                 If BankTopPos < 0 Then BankTopPos = -1
             End If
-            If UndoData(UndoCounts - 1).Group1 = 4 Or UndoData(UndoCounts - 1).Group2 = 4 Then
+            If UndoData(UndoCounts - 1).Group1 = clCard Or UndoData(UndoCounts - 1).Group2 = clCard Then
                 CardTopPos -= 1
                 If CardTopPos < 0 Then CardTopPos = -1
-            ElseIf UndoData(UndoCounts - 1).Group1 = 1 Or UndoData(UndoCounts - 1).Group2 = 1 Then
+            ElseIf UndoData(UndoCounts - 1).Group1 = clCash Or UndoData(UndoCounts - 1).Group2 = clCash Then
                 CashTopPos -= 1
                 If CashTopPos < 0 Then CashTopPos = -1
             End If
