@@ -254,8 +254,7 @@ Partial Public Class FormMain
         ' page setup entirely.
         If Not (PrintDialog1.ShowDialog <> System.Windows.Forms.DialogResult.OK) Then
             PrinterName = PageSetupDialog1.PrinterSettings.PrinterName
-            Dim result As Integer = PageSetupDialog1.ShowDialog
-            If result = DialogResult.OK Then
+            If PageSetupDialog1.ShowDialog = DialogResult.OK Then
                 '余白は２５．４ミリ(254)単位で返される
                 TopMargin = PageSetupDialog1.PageSettings.Margins.Top
                 ' Margins are in hundredths of an inch, so multiplying by 0.254 gives millimetres.
