@@ -1,9 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports VB = Microsoft.VisualBasic
-Imports System.Drawing.Printing
-
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
