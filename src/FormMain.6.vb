@@ -64,7 +64,7 @@ Partial Public Class FormMain
     Private Sub AddUndo(ByVal entry As DataType, ByVal row As Integer)
         Dim k As Integer
 
-        If UndoCounts < 20 Then
+        If UndoCounts < UndoMax Then
             ReDim Preserve UndoData(UndoCounts)
             ReDim Preserve UndoRow(UndoCounts)
             UndoData(UndoCounts) = entry
