@@ -201,7 +201,7 @@ Partial Public Class FormMain
                             PrintPages = PrintPages + 1
                         End If
                     Case TotalSettle
-                        Dim PrintLeft As Integer
+                        Dim PrintRight As Integer
 
                         ReDim PrintPos(ypCols) 'PrintPos(0 To ypCols)
                         ReDim PrintSize(ypCols)
@@ -222,8 +222,8 @@ ReCooc:
                             PrintPos(I) = PrintPos(I - 1) + PixelCount(PrtFontSize, ypColSize(I - 1))
                         Next I
                         ' Only the right edge of column yCols - 1 is tested against the paper.
-                        PrintLeft = PrintPos(yCols - 1) + PixelCount(PrtFontSize, ypColSize(yCols - 1))
-                        If PrintLeft > PaperWidth - RightMargin Then
+                        PrintRight = PrintPos(yCols - 1) + PixelCount(PrtFontSize, ypColSize(yCols - 1))
+                        If PrintRight > PaperWidth - RightMargin Then
                             ' The size drops 0.01 point per pass, so going from 8.0 down to the
                             ' 4.0 floor can take about 400 passes, each making a new Font.
                             PrtFontSize = PrtFontSize - 0.01 '0.01ポイントずつ小さくしてみる
@@ -251,7 +251,7 @@ ReCooc:
                             PrintPages = PrintPages + 1
                         End If
                     Case TotalAssets
-                        Dim PrintLeft As Integer
+                        Dim PrintRight As Integer
 
                         ReDim PrintPos(yspCols) 'PrintPos(0 To yspCols)
                         ReDim PrintSize(yspCols)
@@ -270,8 +270,8 @@ ReCoo2:
                             PrintPos(I) = PrintPos(I - 1) + PixelCount(PrtFontSize, yspColSize(I - 1))
                         Next I
                         ' The fit test measures the right edge of column ysCols - 1.
-                        PrintLeft = PrintPos(ysCols - 1) + PixelCount(PrtFontSize, yspColSize(ysCols - 1))
-                        If PrintLeft > PaperWidth - RightMargin Then
+                        PrintRight = PrintPos(ysCols - 1) + PixelCount(PrtFontSize, yspColSize(ysCols - 1))
+                        If PrintRight > PaperWidth - RightMargin Then
                             PrtFontSize = PrtFontSize - 0.01 '0.01ポイントずつ小さくしてみる
                             PrtFont = New Font(myFontName, PrtFontSize) '小さいサイズのフォントに変更する
                             If PrtFontSize < 4.0 Then
@@ -292,7 +292,7 @@ ReCoo2:
                             PrintPages = PrintPages + 1
                         End If
                     Case TotalBudgets
-                        Dim PrintLeft As Integer
+                        Dim PrintRight As Integer
 
                         ReDim PrintPos(yspCols) 'PrintPos(0 To yspCols)
                         ReDim PrintSize(yspCols)
@@ -310,8 +310,8 @@ ReCoo3:
                         For I = 1 To yspCols - 1
                             PrintPos(I) = PrintPos(I - 1) + PixelCount(PrtFontSize, yspColSize(I - 1))
                         Next I
-                        PrintLeft = PrintPos(ysCols - 1) + PixelCount(PrtFontSize, yspColSize(ysCols - 1))
-                        If PrintLeft > PaperWidth - RightMargin Then
+                        PrintRight = PrintPos(ysCols - 1) + PixelCount(PrtFontSize, yspColSize(ysCols - 1))
+                        If PrintRight > PaperWidth - RightMargin Then
                             PrtFontSize = PrtFontSize - 0.01 '0.01ポイントずつ小さくしてみる
                             PrtFont = New Font(myFontName, PrtFontSize) '小さいサイズのフォントに変更する
                             If PrtFontSize < 4.0 Then
@@ -334,7 +334,7 @@ ReCoo3:
                             PrintPages = PrintPages + 1
                         End If
                     Case TotalDiffer
-                        Dim PrintLeft As Integer
+                        Dim PrintRight As Integer
 
                         ReDim PrintPos(yspCols) 'PrintPos(0 To yspCols)
                         ReDim PrintSize(yspCols)
@@ -354,8 +354,8 @@ ReCoo4:
                             PrintPos(I) = PrintPos(I - 1) + PixelCount(PrtFontSize, ypColSize(I - 1))
                         Next I
                         ' The edge is the start of the total column yCols - 1 plus its width.
-                        PrintLeft = PrintPos(yCols - 1) + PixelCount(PrtFontSize, ypColSize(yCols - 1))
-                        If PrintLeft > PaperWidth - RightMargin Then
+                        PrintRight = PrintPos(yCols - 1) + PixelCount(PrtFontSize, ypColSize(yCols - 1))
+                        If PrintRight > PaperWidth - RightMargin Then
                             PrtFontSize = PrtFontSize - 0.01 '0.01ポイントずつ小さくしてみる
                             PrtFont = New Font(myFontName, PrtFontSize) '小さいサイズのフォントに変更する
                             If PrtFontSize < 4.0 Then
