@@ -241,13 +241,13 @@ Partial Public Class FormMain
                 ' When a SearchCode is given, the entry must also carry that code in Code1 or
                 ' Code2 under group 2, the group that Renewal's Account case renumbers.
                 If SearchCode > 0 Then
-                    If Data(i).Group1 = 2 Then
+                    If Data(i).Group1 = clItem Then
                         If Data(i).Code1 = SearchCode AndAlso (Data(i).Item = SearchItem Or SearchItem = "") AndAlso (Data(i).Account >= SearchMinAccount And Data(i).Account <= SearchMaxAccount) Then
                             '項目名とコードが一致する場合
                             Return i
                         End If
                     End If
-                    If Data(i).Group2 = 2 Then
+                    If Data(i).Group2 = clItem Then
                         If Data(i).Code2 = SearchCode AndAlso (Data(i).Item = SearchItem Or SearchItem = "") AndAlso (Data(i).Account >= SearchMinAccount And Data(i).Account <= SearchMaxAccount) Then
                             '項目名とコードが一致する場合
                             Return i
@@ -326,7 +326,7 @@ Partial Public Class FormMain
                         For i = 0 To ItemCounts - 1
                             ' Account renumbering touches only group 2. Banks use group 3 and
                             ' cards use group 4 in the cases below.
-                            If Item(i).LinkGroup = 2 Then
+                            If Item(i).LinkGroup = clItem Then
                                 For j = 0 To MaxCodeCounts - 1
                                     If Item(i).LinkID = ReNewTable(j).oldID Then
                                         Item(i).LinkID = ReNewTable(j).newID
@@ -337,7 +337,7 @@ Partial Public Class FormMain
                         Next
                         'データテーブルの紐付けを変更する
                         For i = 0 To DataCounts - 1
-                            If Data(i).Group1 = 2 Then
+                            If Data(i).Group1 = clItem Then
                                 oldID = Data(i).Code1
                                 For j = 0 To MaxCodeCounts - 1
                                     If ReNewTable(j).oldID = oldID Then
@@ -346,7 +346,7 @@ Partial Public Class FormMain
                                     End If
                                 Next
                             End If
-                            If Data(i).Group2 = 2 Then
+                            If Data(i).Group2 = clItem Then
                                 oldID = Data(i).Code2
                                 For j = 0 To MaxCodeCounts - 1
                                     If ReNewTable(j).oldID = oldID Then
@@ -403,7 +403,7 @@ Partial Public Class FormMain
 
                         '項目テーブルの紐付けを変更する
                         For i = 0 To ItemCounts - 1
-                            If Item(i).LinkGroup = 3 Then
+                            If Item(i).LinkGroup = clBank Then
                                 For j = 0 To MaxBankCounts - 1
                                     If Item(i).LinkID = ReNewTable(j).oldID Then
                                         Item(i).LinkID = ReNewTable(j).newID
@@ -415,7 +415,7 @@ Partial Public Class FormMain
                         Next
                         'データテーブルの紐付けを変更する
                         For i = 0 To DataCounts - 1
-                            If Data(i).Group1 = 3 Then
+                            If Data(i).Group1 = clBank Then
                                 oldID = Data(i).Code1
                                 For j = 0 To MaxBankCounts - 1
                                     If ReNewTable(j).oldID = oldID Then
@@ -424,7 +424,7 @@ Partial Public Class FormMain
                                     End If
                                 Next
                             End If
-                            If Data(i).Group2 = 3 Then
+                            If Data(i).Group2 = clBank Then
                                 oldID = Data(i).Code2
                                 For j = 0 To MaxBankCounts - 1
                                     If ReNewTable(j).oldID = oldID Then
@@ -483,7 +483,7 @@ Partial Public Class FormMain
 
                         '項目テーブルの紐付けを変更する
                         For i = 0 To ItemCounts - 1
-                            If Item(i).LinkGroup = 4 Then
+                            If Item(i).LinkGroup = clCard Then
                                 For j = 0 To MaxCardCounts - 1
                                     If Item(i).LinkID = ReNewTable(j).oldID Then
                                         Item(i).LinkID = ReNewTable(j).newID
@@ -494,7 +494,7 @@ Partial Public Class FormMain
                         Next
                         'データテーブルの紐付けを変更する
                         For i = 0 To DataCounts - 1
-                            If Data(i).Group1 = 4 Then
+                            If Data(i).Group1 = clCard Then
                                 oldID = Data(i).Code1
                                 For j = 0 To MaxCardCounts - 1
                                     If ReNewTable(j).oldID = oldID Then
@@ -503,7 +503,7 @@ Partial Public Class FormMain
                                     End If
                                 Next
                             End If
-                            If Data(i).Group2 = 4 Then
+                            If Data(i).Group2 = clCard Then
                                 oldID = Data(i).Code2
                                 For j = 0 To MaxCardCounts - 1
                                     If ReNewTable(j).oldID = oldID Then
