@@ -266,7 +266,7 @@ Partial Public Class FormMain
 
     Private Sub Renewal(ByVal group As String)
         Dim oldID As Integer
-        Dim template As String
+        Dim cFolder As String
         Dim mNo As Integer
         Dim startMonth As Integer
 
@@ -276,7 +276,7 @@ Partial Public Class FormMain
         ' The catalog file and all twelve monthly files are copied before any file is rewritten.
         ' If any save fails, every file is put back from this copy, so months that were already
         ' saved are undone as well.
-        template = MakeDataCopy()
+        cFolder = MakeDataCopy()
         Select Case group
             Case Account
                 For mNo = 0 To 11
@@ -362,13 +362,13 @@ Partial Public Class FormMain
                     ' RestoreDataCopy also deletes the copy folder. On failure the method returns
                     ' here, before the month button and the timer are set.
                     If SaveMonthlyData(mNo + 1, DataFileName(mNo)) = False Then
-                        RestoreDataCopy(template)
+                        RestoreDataCopy(cFolder)
                         RestoreBook(True)
                         Return       'エラー
                     End If
                 Next
                 ' Every save succeeded, so the copy is no longer needed.
-                My.Computer.FileSystem.DeleteDirectory(template, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                My.Computer.FileSystem.DeleteDirectory(cFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
                 ToMonth = startMonth
                 ReadMonthlyFile(ToMonth, DataFileName(ToMonth - 1))
             Case Deposit
@@ -437,12 +437,12 @@ Partial Public Class FormMain
                         Next
                     End If
                     If SaveMonthlyData(mNo + 1, DataFileName(mNo)) = False Then
-                        RestoreDataCopy(template)
+                        RestoreDataCopy(cFolder)
                         RestoreBook(True)
                         Return
                     End If
                 Next
-                My.Computer.FileSystem.DeleteDirectory(template, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                My.Computer.FileSystem.DeleteDirectory(cFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
                 ToMonth = startMonth
                 ReadMonthlyFile(ToMonth, DataFileName(ToMonth - 1))
 
@@ -516,12 +516,12 @@ Partial Public Class FormMain
                         Next
                     End If
                     If SaveMonthlyData(mNo + 1, DataFileName(mNo)) = False Then
-                        RestoreDataCopy(template)
+                        RestoreDataCopy(cFolder)
                         RestoreBook(True)
                         Return
                     End If
                 Next
-                My.Computer.FileSystem.DeleteDirectory(template, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                My.Computer.FileSystem.DeleteDirectory(cFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
                 ToMonth = startMonth
                 ReadMonthlyFile(ToMonth, DataFileName(ToMonth - 1))
         End Select
