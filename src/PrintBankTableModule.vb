@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6
 Module PrintBankTableModule
     '
     Public Function PrintBankPage(dNo As Integer, Counts As Integer, sender As Object, e As System.Drawing.Printing.PrintPageEventArgs) As Integer
