@@ -1,9 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports Microsoft.VisualBasic.PowerPacks
-Imports System.Drawing.Printing
-
 Module PrintScreenModule
 
     ''' <summary>
