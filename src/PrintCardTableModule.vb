@@ -8,7 +8,6 @@ Module PrintCardTableModule
     ''' printing should stop. A dNo of 0 means the card starts on this page.
     ''' </summary>
     Public Function PrintCardPage(ByVal dNo As Integer, ByVal Counts As Integer, ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) As Integer
-        Dim i As Integer
         Dim dsp As String
         Dim wFnt As System.Drawing.Font
         Dim wLen As Integer
