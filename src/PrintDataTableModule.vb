@@ -10,7 +10,6 @@ Module PrintDataTableModule
     Public Function PrintDataPage(ByVal dNo As Integer, ByVal Counts As Integer, ByVal sender As Object, ByVal e As PrintPageEventArgs) As Integer
 
         'プリンタで印刷
-        Dim y As Integer
         Dim work As Integer
         Dim x As Integer
         Dim myChar As String
