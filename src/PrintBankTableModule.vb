@@ -124,7 +124,7 @@ Module PrintBankTableModule
     Private Sub PrintTopLine(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
         ' Rule line along PrintTop. tColPos must hold tCols + 1 entries, the last being the
         ' table's right edge.
-        e.Graphics.DrawLine(Pens.Black, LeftMargin, CType(PrintTop, Integer), tColPos(tCols), PrintTop)
+        e.Graphics.DrawLine(Pens.Black, LeftMargin, PrintTop, tColPos(tCols), PrintTop)
     End Sub
 
     Private Sub PrintTableHeader(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
@@ -141,37 +141,37 @@ Module PrintBankTableModule
         Dim sixPixel As Integer
 
         '   タイトル・白抜き用黒枠 用枠線座標計算
-        Ypos = CType(PrintLineHeight * (PrintRow - 1) + PrintTop, Integer)
-        Ypos2 = Ypos + CType(PrintLineHeight, Integer)
+        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop
+        Ypos2 = Ypos + PrintLineHeight
 
         '   タイトル・白抜き用黒枠 の描画
         For i = 0 To tCols - 1
-            Xpos = tColPos(CType(i, Integer))
-            e.Graphics.DrawLine(Pens.Black, Xpos, CType(Ypos, Integer), Xpos, Ypos2)
+            Xpos = tColPos(i)
+            e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos, Ypos2)
         Next i
 
         '   タイトル用 左右端線引き
-        Ypos = CType(PrintLineHeight * (PrintRow - 1) + PrintTop, Integer)
-        Ypos2 = Ypos + CType(PrintLineHeight, Integer)
+        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop
+        Ypos2 = Ypos + PrintLineHeight
         Xpos = tColPos(0)
-        e.Graphics.DrawLine(Pens.Black, Xpos, CType(Ypos, Integer), Xpos, Ypos2)
+        e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos, Ypos2)
 
         Xpos = tColPos(tCols)
-        e.Graphics.DrawLine(Pens.Black, Xpos, CType(Ypos, Integer), Xpos, Ypos2)
+        e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos, Ypos2)
 
         '   タイトル・白抜き用黒枠 上線の描画
-        Xpos = CType(LeftMargin, Integer)
-        Xpos2 = CType(tColPos(tCols), Integer)
-        Ypos = CType(PrintLineHeight * PrintRow + PrintTop, Integer)
+        Xpos = LeftMargin
+        Xpos2 = tColPos(tCols)
+        Ypos = PrintLineHeight * PrintRow + PrintTop
         Ypos2 = Ypos
-        e.Graphics.DrawLine(Pens.Black, Xpos, CType(Ypos, Integer), Xpos2, Ypos2)
+        e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos2, Ypos2)
 
         fourPixel = PixelCount(PrtFont.Size, 0.3)
         sixPixel = PixelCount(PrtFont.Size, 0.5)
 
-        Ypos = CType(PrintLineHeight * (PrintRow - 1) + PrintTop + sixPixel, Integer)
+        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop + sixPixel
         For i = 0 To tCols - 1
-            Xpos = CType(tColPos(CType(i, Integer)) + fourPixel, Integer)
+            Xpos = tColPos(i) + fourPixel
             strBuf = btColTitle(i)
             e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
         Next i
@@ -236,30 +236,30 @@ Module PrintBankTableModule
         Dim sixPixel As Integer
 
         '   枠線座標計算
-        Ypos = CType(PrintLineHeight * (PrintRow - 1) + PrintTop, Integer)
-        Ypos2 = Ypos + CType(PrintLineHeight, Integer)
+        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop
+        Ypos2 = Ypos + PrintLineHeight
 
         '   枠線の描画
         For i = 0 To tCols - 1
-            Xpos = tColPos(CType(i, Integer))
-            e.Graphics.DrawLine(Pens.Black, Xpos, CType(Ypos, Integer), Xpos, Ypos2)
+            Xpos = tColPos(i)
+            e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos, Ypos2)
         Next i
 
         '   左右端線引き
-        Ypos = CType(PrintLineHeight * (PrintRow - 1) + PrintTop, Integer)
-        Ypos2 = Ypos + CType(PrintLineHeight, Integer)
+        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop
+        Ypos2 = Ypos + PrintLineHeight
         Xpos = tColPos(0)
-        e.Graphics.DrawLine(Pens.Black, Xpos, CType(Ypos, Integer), Xpos, Ypos2)
+        e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos, Ypos2)
 
         Xpos = tColPos(tCols)
-        e.Graphics.DrawLine(Pens.Black, Xpos, CType(Ypos, Integer), Xpos, Ypos2)
+        e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos, Ypos2)
 
         '   上線の描画
-        Xpos = CType(LeftMargin, Integer)
-        Xpos2 = CType(tColPos(tCols), Integer)
-        Ypos = CType(PrintLineHeight * PrintRow + PrintTop, Integer)
+        Xpos = LeftMargin
+        Xpos2 = tColPos(tCols)
+        Ypos = PrintLineHeight * PrintRow + PrintTop
         Ypos2 = Ypos
-        e.Graphics.DrawLine(Pens.Black, Xpos, CType(Ypos, Integer), Xpos2, Ypos2)
+        e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos2, Ypos2)
 
         '文字列取り出し
         fourPixel = PixelCount(PrtFont.Size, 0.1)
@@ -267,7 +267,7 @@ Module PrintBankTableModule
 
         strBuf = Format(PrintItemsTables(ItemsCount).Day(No), "")
 
-        Ypos = CType(PrintLineHeight * (PrintRow - 1) + PrintTop + sixPixel, Integer)
+        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop + sixPixel
         Xpos = CType(tColPos(0) + (tColSize(0) * 2 - e.Graphics.MeasureString(strBuf, PrtFont).Width) / 2 _
                              + PixelCount(PrtFont.Size, 0.8), Integer)
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
@@ -275,7 +275,7 @@ Module PrintBankTableModule
         ' The weekday uses ToYear and ToMonth, so every entry's Day is taken as a day of that
         ' month.
         Xname = DayName(ToYear, ToMonth, PrintItemsTables(ItemsCount).Day(No))
-        Xpos = CType(tColPos(1) + PixelCount(PrtFont.Size, 0.25), Integer)
+        Xpos = tColPos(1) + PixelCount(PrtFont.Size, 0.25)
         e.Graphics.DrawString(Xname, PrtFont, Brushes.Black, Xpos, Ypos)
 
         GrpID = PrintItemsTables(ItemsCount).PayGrp(No)
@@ -296,11 +296,11 @@ Module PrintBankTableModule
         Else
             strBuf = "未定義科目"
         End If
-        Xpos = CType(tColPos(2) + fourPixel, Integer)
+        Xpos = tColPos(2) + fourPixel
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
 
         strBuf = PrintItemsTables(ItemsCount).Item(No)
-        Xpos = CType(tColPos(3) + fourPixel, Integer)
+        Xpos = tColPos(3) + fourPixel
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
 
         ' InOut 1 goes in column 4, and any other value goes in column 5.
@@ -308,16 +308,16 @@ Module PrintBankTableModule
             ' RSet pads on the left to tColSize * 2 characters. A longer string keeps only its
             ' leftmost characters.
             strBuf = RSet(Format(PrintItemsTables(ItemsCount).Account(No), "#,##0"), CType(tColSize(4) * 2, Integer))
-            Xpos = CType(tColPos(4) - fourPixel, Integer)
+            Xpos = tColPos(4) - fourPixel
             e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
         Else
             strBuf = RSet(Format(PrintItemsTables(ItemsCount).Account(No), "#,##0"), CType(tColSize(5) * 2, Integer))
-            Xpos = CType(tColPos(5) - fourPixel, Integer)
+            Xpos = tColPos(5) - fourPixel
             e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
         End If
 
         strBuf = RSet(Format(PrintItemsTables(ItemsCount).Residual(No), "#,##0"), CType(tColSize(6) * 2, Integer))
-        Xpos = CType(tColPos(6) - fourPixel, Integer)
+        Xpos = tColPos(6) - fourPixel
 
         If PrintItemsTables(ItemsCount).Residual(No) >= 0 Then
             e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
@@ -326,7 +326,7 @@ Module PrintBankTableModule
         End If
 
         strBuf = PrintItemsTables(ItemsCount).Comment(No)
-        Xpos = CType(tColPos(7) + fourPixel, Integer)
+        Xpos = tColPos(7) + fourPixel
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
 
         '      現在行数計算
@@ -352,37 +352,37 @@ Module PrintBankTableModule
         Dim sixPixel As Integer
 
         '   枠線座標計算
-        Ypos = CType(PrintLineHeight * (PrintRow - 1) + PrintTop, Integer)
-        Ypos2 = Ypos + CType(PrintLineHeight, Integer)
+        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop
+        Ypos2 = Ypos + PrintLineHeight
 
         '   枠線の描画
         For i = 3 To 6
-            Xpos = tColPos(CType(i, Integer))
-            e.Graphics.DrawLine(Pens.Black, Xpos, CType(Ypos, Integer), Xpos, Ypos2)
+            Xpos = tColPos(i)
+            e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos, Ypos2)
         Next i
 
         '   左右端線引き
-        Ypos = CType(PrintLineHeight * (PrintRow - 1) + PrintTop, Integer)
-        Ypos2 = Ypos + CType(PrintLineHeight, Integer)
+        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop
+        Ypos2 = Ypos + PrintLineHeight
         Xpos = tColPos(0)
-        e.Graphics.DrawLine(Pens.Black, Xpos, CType(Ypos, Integer), Xpos, Ypos2)
+        e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos, Ypos2)
 
         Xpos = tColPos(tCols)
-        e.Graphics.DrawLine(Pens.Black, Xpos, CType(Ypos, Integer), Xpos, Ypos2)
+        e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos, Ypos2)
 
         '   上線の描画
-        Xpos = CType(LeftMargin, Integer)
-        Xpos2 = CType(tColPos(tCols), Integer)
-        Ypos = CType(PrintLineHeight * PrintRow + PrintTop, Integer)
+        Xpos = LeftMargin
+        Xpos2 = tColPos(tCols)
+        Ypos = PrintLineHeight * PrintRow + PrintTop
         Ypos2 = Ypos
-        e.Graphics.DrawLine(Pens.Black, Xpos, CType(Ypos, Integer), Xpos2, Ypos2)
+        e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos2, Ypos2)
 
         '文字列取り出し
         fourPixel = PixelCount(PrtFont.Size, 0.1)
         sixPixel = PixelCount(PrtFont.Size, 0.5)
 
-        Ypos = CType(PrintLineHeight * (PrintRow - 1) + PrintTop + sixPixel, Integer)
-        Xpos = CType(tColPos(3) + fourPixel, Integer)
+        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop + sixPixel
+        Xpos = tColPos(3) + fourPixel
         strBuf = "　合　　　　計"
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
 
@@ -390,7 +390,7 @@ Module PrintBankTableModule
         If PrintItemsTables(ItemsCount).InTotals <> 0 Then
             strBuf = RSet(Format(PrintItemsTables(ItemsCount).InTotals, "#,##0"), _
                        CType(tColSize(4) * 2, Integer))
-            Xpos = CType(tColPos(4) - fourPixel, Integer)
+            Xpos = tColPos(4) - fourPixel
             If PrintItemsTables(ItemsCount).InTotals >= 0 Then
                 e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
             Else
@@ -401,7 +401,7 @@ Module PrintBankTableModule
         If PrintItemsTables(ItemsCount).OutTotals <> 0 Then
             strBuf = RSet(Format(PrintItemsTables(ItemsCount).OutTotals, "#,##0"), _
                        CType(tColSize(5) * 2, Integer))
-            Xpos = CType(tColPos(5) - fourPixel, Integer)
+            Xpos = tColPos(5) - fourPixel
             If PrintItemsTables(ItemsCount).OutTotals >= 0 Then
                 e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
             Else
