@@ -35,8 +35,8 @@ Module PrintCodeTableModule
                 titleFont = New Font(myFont.Name, PrtFontSize + 1)
                 strTitle = DateStrings(CurrentYear, CurrentMonth, CurrentDay)
                 ' The date is right-aligned: its x is the table's right edge minus the text width.
-                ' The edge sum passes through CShort, so it must stay within the Short range.
-                Dim lgWidth As Integer = CShort(LeftMargin + PrintWidth) - _
+                ' The edge sum is a Short, so it must stay within the Short range.
+                Dim lgWidth As Integer = (LeftMargin + PrintWidth) - _
                                   e.Graphics.MeasureString(strTitle, titleFont).Width
                 e.Graphics.DrawString(strTitle, titleFont, Brushes.Black, _
                                          lgWidth, TopMargin - e.Graphics.MeasureString(strTitle, titleFont).Height * 1.5)
@@ -54,7 +54,7 @@ Module PrintCodeTableModule
         Dim strPage As String = "Page " & Format(PageNumber)
         ' The page number is right-aligned the same way as the date and sits on the same line as
         ' the table name.
-        lgLeft = CShort(LeftMargin + PrintWidth) - e.Graphics.MeasureString(strPage, PrtFont).Width
+        lgLeft = (LeftMargin + PrintWidth) - e.Graphics.MeasureString(strPage, PrtFont).Width
         e.Graphics.DrawString(strPage, PrtFont, Brushes.Black, lgLeft, TopMargin)
 
         '位置変更
