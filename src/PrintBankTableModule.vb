@@ -282,15 +282,15 @@ Module PrintBankTableModule
         Code = PrintItemsTables(ItemsCount).PayCode(No)
         ' The counterpart depends on PayGrp: 1 is cash, 2 a category, 3 a bank, 4 a card. A
         ' missing name or an unknown group prints an undefined label rather than a blank.
-        If GrpID = 1 Then
+        If GrpID = clCash Then
             strBuf = "現金"
-        ElseIf GrpID = 2 Then
+        ElseIf GrpID = clItem Then
             strBuf = GetCodeName(Code)
             If strBuf = "" Then strBuf = "未定義科目"
-        ElseIf GrpID = 3 Then
+        ElseIf GrpID = clBank Then
             strBuf = GetBankName(Code)
             If strBuf = "" Then strBuf = "未定義口座"
-        ElseIf GrpID = 4 Then
+        ElseIf GrpID = clCard Then
             strBuf = GetCardName(Code)
             If strBuf = "" Then strBuf = "未定義カード"
         Else

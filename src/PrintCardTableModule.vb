@@ -278,19 +278,19 @@ Module PrintCardTableModule
         pno = PrintItemsTables(ItemsCount).PayCode(No)
         ' Group 1 is cash. Groups 2 to 4 look up an item, bank or card name, and show a
         ' placeholder when the name is empty. Any other group also shows the item placeholder.
-        If pgrp = 1 Then
+        If pgrp = clCash Then
             dsp = "現金"
-        ElseIf pgrp = 2 Then
+        ElseIf pgrp = clItem Then
             dsp = GetCodeName(pno)
             If dsp = "" Then
                 dsp = "未定義科目"
             End If
-        ElseIf pgrp = 3 Then
+        ElseIf pgrp = clBank Then
             dsp = GetBankName(pno)
             If dsp = "" Then
                 dsp = "未定義口座"
             End If
-        ElseIf pgrp = 4 Then
+        ElseIf pgrp = clCard Then
             dsp = GetCardName(pno)
             If dsp = "" Then
                 dsp = "未定義カード"

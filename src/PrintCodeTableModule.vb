@@ -324,20 +324,20 @@ Module PrintCodeTableModule
 
         ' PayGrp 1 to 4 means cash, category, bank or card. Any other value, or a lookup that
         ' returns an empty name, prints a placeholder so the cell is never blank.
-        If MansGrp = 1 Then         '現金の場合
+        If MansGrp = clCash Then         '現金の場合
             Mans = "現金"
 
-        ElseIf MansGrp = 2 Then         '科目の場合
+        ElseIf MansGrp = clItem Then         '科目の場合
 
             Mans = GetCodeName(MansCode)            '科目名取得
             If Mans = "" Then Mans = "未定義科目"
 
-        ElseIf MansGrp = 3 Then     '銀行の場合
+        ElseIf MansGrp = clBank Then     '銀行の場合
 
             Mans = GetBankName(MansCode)            '銀行名取得
             If Mans = "" Then Mans = "未定義口座"
 
-        ElseIf MansGrp = 4 Then     'カードの場合
+        ElseIf MansGrp = clCard Then     'カードの場合
 
             Mans = GetCardName(MansCode)            'カード名取得
             If Mans = "" Then Mans = "未定義カード"

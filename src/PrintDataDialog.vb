@@ -90,20 +90,20 @@ Public Class PrintDataDialog
         For j = 0 To CodeCounts - 1
             CodeComboBox.Items.Add(Code(j).Name)
             CodeIDTable(i) = Code(j).ID
-            CodeGroupTable(i) = 2
+            CodeGroupTable(i) = clItem
 
             i = i + 1
         Next
         For j = 0 To BankCounts - 1
             CodeComboBox.Items.Add(Bank(j).Name)
             CodeIDTable(i) = Bank(j).ID
-            CodeGroupTable(i) = 3
+            CodeGroupTable(i) = clBank
             i = i + 1
         Next
         For j = 0 To CardCounts - 1
             CodeComboBox.Items.Add(Card(j).Name)
             CodeIDTable(i) = Card(j).ID
-            CodeGroupTable(i) = 4
+            CodeGroupTable(i) = clCard
             i = i + 1
         Next
         CodeComboBox.SelectedIndex = 0

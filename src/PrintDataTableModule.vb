@@ -222,15 +222,15 @@ Module PrintDataTableModule
             code = Data(No).Code1
             ' Groups 1 to 4 select cash, account item, bank account or card. An unknown group, or
             ' a code with no name, prints a placeholder instead of leaving the cell blank.
-            If group = 1 Then   '現金
+            If group = clCash Then   '現金
                 myChar = "現金"
-            ElseIf group = 2 Then   '科目
+            ElseIf group = clItem Then   '科目
                 myChar = GetCodeName(code)
                 If myChar = "" Then myChar = "未定義科目"
-            ElseIf group = 3 Then   '口座
+            ElseIf group = clBank Then   '口座
                 myChar = GetBankName(code)
                 If myChar = "" Then myChar = "未定義口座"
-            ElseIf group = 4 Then   'カード
+            ElseIf group = clCard Then   'カード
                 myChar = GetCardName(code)
                 If myChar = "" Then myChar = "未定義カード"
             Else
@@ -255,15 +255,15 @@ Module PrintDataTableModule
             '//------業種（払）
             group = Data(No).Group2
             code = Data(No).Code2
-            If group = 1 Then   '現金
+            If group = clCash Then   '現金
                 myChar = "現金"
-            ElseIf group = 2 Then   '科目
+            ElseIf group = clItem Then   '科目
                 myChar = GetCodeName(code)
                 If myChar = "" Then myChar = "未定義科目"
-            ElseIf group = 3 Then   '口座
+            ElseIf group = clBank Then   '口座
                 myChar = GetBankName(code)
                 If myChar = "" Then myChar = "未定義口座"
-            ElseIf group = 4 Then   'カード
+            ElseIf group = clCard Then   'カード
                 myChar = GetCardName(code)
                 If myChar = "" Then myChar = "未定義カード"
             Else

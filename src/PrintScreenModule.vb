@@ -349,7 +349,7 @@ Module PrintScreenModule
                 PrintDate(PrintRow, BookTable(dNo).Day, sender, e)
                 ' Only Group 2 codes are looked up by name. Any other group prints the
                 ' undefined-code label.
-                If BookTable(dNo).Group = 2 Then
+                If BookTable(dNo).Group = clItem Then
                     Str = GetCodeName(BookTable(dNo).Code)
                     If Str = "" Then Str = "未定義科目"
                 Else
@@ -361,15 +361,15 @@ Module PrintScreenModule
                 ' a message box for that row and leaves the column blank without stopping the
                 ' page.
                 Select Case BookTable(dNo).PayGrp
-                    Case 1
+                    Case clCash
                         Str = "現金"
-                    Case 2
+                    Case clItem
                         Str = GetCodeName(BookTable(dNo).PayCode)
                         If Str = "" Then Str = "未定義科目"
-                    Case 3
+                    Case clBank
                         Str = GetBankName(BookTable(dNo).PayCode)
                         If Str = "" Then Str = "未定義口座"
-                    Case 4
+                    Case clCard
                         Str = GetCardName(BookTable(dNo).PayCode)
                         If Str = "" Then Str = "未定義カード"
                     Case Else
@@ -430,21 +430,21 @@ Module PrintScreenModule
         Do While PrintRow < PrintLines - 1 And dNo < PrintRows
             ' A row belongs to the shown account whether the account appears as a Group 3 Code or
             ' as a PayGrp 3 PayCode. BankCombo 0 prints all rows.
-            If (NoteTable(dNo).Group = 3 And NoteTable(dNo).Code = DispCode) Or (NoteTable(dNo).PayGrp = 3 And NoteTable(dNo).PayCode = DispCode) Or BankCombo = 0 Then
+            If (NoteTable(dNo).Group = clBank And NoteTable(dNo).Code = DispCode) Or (NoteTable(dNo).PayGrp = clBank And NoteTable(dNo).PayCode = DispCode) Or BankCombo = 0 Then
                 PrintDate(PrintRow, NoteTable(dNo).Day, sender, e)
                 Str = GetBankName(NoteTable(dNo).Code)
                 If Str = "" Then Str = "未定義口座"
                 PrintText(2, PrintRow, Str, PrintSize(2), Color.Black, sender, e)
                 Select Case NoteTable(dNo).PayGrp
-                    Case 1
+                    Case clCash
                         Str = "現金"
-                    Case 2
+                    Case clItem
                         Str = GetCodeName(NoteTable(dNo).PayCode)
                         If Str = "" Then Str = "未定義科目"
-                    Case 3
+                    Case clBank
                         Str = GetBankName(NoteTable(dNo).PayCode)
                         If Str = "" Then Str = "未定義口座"
-                    Case 4
+                    Case clCard
                         Str = GetCardName(NoteTable(dNo).PayCode)
                         If Str = "" Then Str = "未定義カード"
                     Case Else
@@ -488,21 +488,21 @@ Module PrintScreenModule
         Do While PrintRow < PrintLines - 1 And dNo < PrintRows
             ' A row belongs to the shown card whether the card appears as a Group 4 Code or as a
             ' PayGrp 4 PayCode. CardCombo 0 prints all rows.
-            If (CardTable(dNo).Group = 4 And CardTable(dNo).Code = DispCode) Or (CardTable(dNo).PayGrp = 4 And CardTable(dNo).PayCode = DispCode) Or CardCombo = 0 Then
+            If (CardTable(dNo).Group = clCard And CardTable(dNo).Code = DispCode) Or (CardTable(dNo).PayGrp = clCard And CardTable(dNo).PayCode = DispCode) Or CardCombo = 0 Then
                 PrintDate(PrintRow, CardTable(dNo).Day, sender, e)
                 Str = GetCardName(CardTable(dNo).Code)
                 If Str = "" Then Str = "未定義カード"
                 PrintText(2, PrintRow, Str, PrintSize(2), Color.Black, sender, e)
                 Select Case CardTable(dNo).PayGrp
-                    Case 1
+                    Case clCash
                         Str = "現金"
-                    Case 2
+                    Case clItem
                         Str = GetCodeName(CardTable(dNo).PayCode)
                         If Str = "" Then Str = "未定義科目"
-                    Case 3
+                    Case clBank
                         Str = GetBankName(CardTable(dNo).PayCode)
                         If Str = "" Then Str = "未定義口座"
-                    Case 4
+                    Case clCard
                         Str = GetCardName(CardTable(dNo).PayCode)
                         If Str = "" Then Str = "未定義カード"
                     Case Else
@@ -545,16 +545,16 @@ Module PrintScreenModule
         Do While PrintRow < PrintLines - 1 And dNo < PrintRows
             ' Unless CashCombo is 0, only Group 2 rows with Code equal to DispCode pass. The Group
             ' 3 and 4 branches below are therefore reached only when every row prints.
-            If (CashTable(dNo).Group = 2 And CashTable(dNo).Code = DispCode) Or CashCombo = 0 Then
+            If (CashTable(dNo).Group = clItem And CashTable(dNo).Code = DispCode) Or CashCombo = 0 Then
                 PrintDate(PrintRow, CashTable(dNo).Day, sender, e)
                 Select Case CashTable(dNo).Group
-                    Case 2
+                    Case clItem
                         Str = GetCodeName(CashTable(dNo).Code)
                         If Str = "" Then Str = "未定義科目"
-                    Case 3
+                    Case clBank
                         Str = GetBankName(CashTable(dNo).Code)
                         If Str = "" Then Str = "未定義口座"
-                    Case 4
+                    Case clCard
                         Str = GetCardName(CashTable(dNo).Code)
                         If Str = "" Then Str = "未定義カード"
                     Case Else
