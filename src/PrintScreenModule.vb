@@ -387,13 +387,13 @@ Module PrintScreenModule
                 ' For group 1 codes a positive residual selects red and zero or less selects
                 ' black. Every other group selects red only below zero.
                 Select Case gCode
-                    Case 1
+                    Case IncomeGroup
                         If BookTable(dNo).Residual <= 0 Then
                             Clr = Color.Black
                         Else
                             Clr = Color.Red
                         End If
-                    Case 2
+                    Case PaymentGroup
                         If BookTable(dNo).Residual >= 0 Then
                             Clr = Color.Black
                         Else
