@@ -423,7 +423,6 @@ Module PrintScreenModule
 
         Dim Str As String
         Dim Clr As Color
-        Dim gCode As Integer
 
         'データの印刷
         PrintRow = 0
@@ -458,7 +457,6 @@ Module PrintScreenModule
                 Else
                     PrintCurrency(6, PrintRow, NoteTable(dNo).Account, PrintSize(6), Color.Black, sender, e)
                 End If
-                gCode = GetCodeGroup(NoteTable(dNo).Code)
                 If NoteTable(dNo).Residual >= 0 Then
                     Clr = Color.Black
                 Else
@@ -481,7 +479,6 @@ Module PrintScreenModule
 
         Dim Str As String
         Dim Clr As Color
-        Dim gCode As Integer
 
         'データの印刷
         PrintRow = 0
@@ -516,7 +513,6 @@ Module PrintScreenModule
                 Else
                     PrintCurrency(6, PrintRow, CardTable(dNo).Account, PrintSize(6), Color.Black, sender, e)
                 End If
-                gCode = GetCodeGroup(CardTable(dNo).Code)
                 If CardTable(dNo).Residual >= 0 Then
                     Clr = Color.Black
                 Else
