@@ -137,8 +137,8 @@ Module PrintBankTableModule
         Dim Xpos2 As Integer
         Dim Ypos As Integer
         Dim Ypos2 As Integer
-        Dim fourPixel As Integer
-        Dim sixPixel As Integer
+        Dim xOffset As Integer
+        Dim yOffset As Integer
 
         '   タイトル・白抜き用黒枠 用枠線座標計算
         Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop
@@ -166,12 +166,12 @@ Module PrintBankTableModule
         Ypos2 = Ypos
         e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos2, Ypos2)
 
-        fourPixel = PixelCount(PrtFont.Size, 0.3)
-        sixPixel = PixelCount(PrtFont.Size, 0.5)
+        xOffset = PixelCount(PrtFont.Size, 0.3)
+        yOffset = PixelCount(PrtFont.Size, 0.5)
 
-        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop + sixPixel
+        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop + yOffset
         For i = 0 To tCols - 1
-            Xpos = tColPos(i) + fourPixel
+            Xpos = tColPos(i) + xOffset
             strBuf = btColTitle(i)
             e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
         Next i
@@ -186,8 +186,8 @@ Module PrintBankTableModule
         Dim Xpos As Integer
         Dim Ypos As Integer
         Dim strBuf As String
-        Dim fourPixel As Integer
-        Dim sixPixel As Integer
+        Dim xOffset As Integer
+        Dim yOffset As Integer
 
         '   タイトル・白抜き用黒枠 用枠線座標計算
         Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop
@@ -197,17 +197,17 @@ Module PrintBankTableModule
         Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop
         e.Graphics.DrawRectangle(Pens.Black, LeftMargin, Ypos, tColPos(tCols) - LeftMargin, PrintLineHeight)
 
-        fourPixel = PixelCount(PrtFont.Size, 0.3)
-        sixPixel = PixelCount(PrtFont.Size, 0.5)
+        xOffset = PixelCount(PrtFont.Size, 0.3)
+        yOffset = PixelCount(PrtFont.Size, 0.5)
 
-        Ypos = PrintLineHeight * (PrintRow - 1) + sixPixel + PrintTop
-        Xpos = tColPos(2) + fourPixel
+        Ypos = PrintLineHeight * (PrintRow - 1) + yOffset + PrintTop
+        Xpos = tColPos(2) + xOffset
         ' The account code goes in column 2 and the opening balance in column 3.
         strBuf = PrintItemsTables(iCount).Code
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
 
-        Ypos = PrintLineHeight * (PrintRow - 1) + sixPixel + PrintTop
-        Xpos = tColPos(3) + fourPixel
+        Ypos = PrintLineHeight * (PrintRow - 1) + yOffset + PrintTop
+        Xpos = tColPos(3) + xOffset
         strBuf = "月初資産 : " & Format(PrintItemsTables(iCount).Budget, "")
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
 
@@ -232,8 +232,8 @@ Module PrintBankTableModule
         Dim Ypos2 As Integer
         Dim Xname As String
         Dim strBuf As String
-        Dim fourPixel As Integer
-        Dim sixPixel As Integer
+        Dim xOffset As Integer
+        Dim yOffset As Integer
 
         '   枠線座標計算
         Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop
@@ -262,12 +262,12 @@ Module PrintBankTableModule
         e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos2, Ypos2)
 
         '文字列取り出し
-        fourPixel = PixelCount(PrtFont.Size, 0.1)
-        sixPixel = PixelCount(PrtFont.Size, 0.5)
+        xOffset = PixelCount(PrtFont.Size, 0.1)
+        yOffset = PixelCount(PrtFont.Size, 0.5)
 
         strBuf = Format(PrintItemsTables(ItemsCount).Day(No), "")
 
-        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop + sixPixel
+        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop + yOffset
         Xpos = CType(tColPos(0) + (tColSize(0) * 2 - e.Graphics.MeasureString(strBuf, PrtFont).Width) / 2 _
                              + PixelCount(PrtFont.Size, 0.8), Integer)
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
@@ -296,11 +296,11 @@ Module PrintBankTableModule
         Else
             strBuf = "未定義科目"
         End If
-        Xpos = tColPos(2) + fourPixel
+        Xpos = tColPos(2) + xOffset
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
 
         strBuf = PrintItemsTables(ItemsCount).Item(No)
-        Xpos = tColPos(3) + fourPixel
+        Xpos = tColPos(3) + xOffset
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
 
         ' InOut 1 goes in column 4, and any other value goes in column 5.
@@ -308,16 +308,16 @@ Module PrintBankTableModule
             ' RSet pads on the left to tColSize * 2 characters. A longer string keeps only its
             ' leftmost characters.
             strBuf = RSet(Format(PrintItemsTables(ItemsCount).Account(No), "#,##0"), CType(tColSize(4) * 2, Integer))
-            Xpos = tColPos(4) - fourPixel
+            Xpos = tColPos(4) - xOffset
             e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
         Else
             strBuf = RSet(Format(PrintItemsTables(ItemsCount).Account(No), "#,##0"), CType(tColSize(5) * 2, Integer))
-            Xpos = tColPos(5) - fourPixel
+            Xpos = tColPos(5) - xOffset
             e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
         End If
 
         strBuf = RSet(Format(PrintItemsTables(ItemsCount).Residual(No), "#,##0"), CType(tColSize(6) * 2, Integer))
-        Xpos = tColPos(6) - fourPixel
+        Xpos = tColPos(6) - xOffset
 
         If PrintItemsTables(ItemsCount).Residual(No) >= 0 Then
             e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
@@ -326,7 +326,7 @@ Module PrintBankTableModule
         End If
 
         strBuf = PrintItemsTables(ItemsCount).Comment(No)
-        Xpos = tColPos(7) + fourPixel
+        Xpos = tColPos(7) + xOffset
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
 
         '      現在行数計算
@@ -348,8 +348,8 @@ Module PrintBankTableModule
         Dim Xpos2 As Integer
         Dim Ypos As Integer
         Dim Ypos2 As Integer
-        Dim fourPixel As Integer
-        Dim sixPixel As Integer
+        Dim xOffset As Integer
+        Dim yOffset As Integer
 
         '   枠線座標計算
         Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop
@@ -378,11 +378,11 @@ Module PrintBankTableModule
         e.Graphics.DrawLine(Pens.Black, Xpos, Ypos, Xpos2, Ypos2)
 
         '文字列取り出し
-        fourPixel = PixelCount(PrtFont.Size, 0.1)
-        sixPixel = PixelCount(PrtFont.Size, 0.5)
+        xOffset = PixelCount(PrtFont.Size, 0.1)
+        yOffset = PixelCount(PrtFont.Size, 0.5)
 
-        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop + sixPixel
-        Xpos = tColPos(3) + fourPixel
+        Ypos = PrintLineHeight * (PrintRow - 1) + PrintTop + yOffset
+        Xpos = tColPos(3) + xOffset
         strBuf = "　合　　　　計"
         e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
 
@@ -390,7 +390,7 @@ Module PrintBankTableModule
         If PrintItemsTables(ItemsCount).InTotals <> 0 Then
             strBuf = RSet(Format(PrintItemsTables(ItemsCount).InTotals, "#,##0"), _
                        CType(tColSize(4) * 2, Integer))
-            Xpos = tColPos(4) - fourPixel
+            Xpos = tColPos(4) - xOffset
             If PrintItemsTables(ItemsCount).InTotals >= 0 Then
                 e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
             Else
@@ -401,7 +401,7 @@ Module PrintBankTableModule
         If PrintItemsTables(ItemsCount).OutTotals <> 0 Then
             strBuf = RSet(Format(PrintItemsTables(ItemsCount).OutTotals, "#,##0"), _
                        CType(tColSize(5) * 2, Integer))
-            Xpos = tColPos(5) - fourPixel
+            Xpos = tColPos(5) - xOffset
             If PrintItemsTables(ItemsCount).OutTotals >= 0 Then
                 e.Graphics.DrawString(strBuf, PrtFont, Brushes.Black, Xpos, Ypos)
             Else
