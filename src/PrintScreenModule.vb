@@ -116,7 +116,6 @@ Module PrintScreenModule
     Private Sub PrintFrame(ByVal Top As Integer, ByVal Lines As Integer, ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 
         Dim Str As String
-        Dim myPen As Pen
         Dim Idx As Integer
         Dim xM As Integer
         Dim xG As Integer
@@ -125,7 +124,6 @@ Module PrintScreenModule
         Dim ct As Integer
         Dim vG As Integer
 
-        myPen = New Pen(Color.Black, 1)
         If DispStatus = Account Or DispStatus = Deposit Or DispStatus = Credit Or DispStatus = Cash Then
             ' 取引明細表の枠の印刷
             xM = LeftMargin
@@ -134,7 +132,6 @@ Module PrintScreenModule
             ' The box height covers all Lines rows, heading row included.
             yB = PrintLineHeight * Lines
             e.Graphics.DrawRectangle(Pens.Black, xM, yT, xG, yB)
-            myPen = New Pen(Color.LightGray, 1)
             xM = LeftMargin
             xG = xM + PrintWidth
             ' Starting at 1 skips the top edge, which the box already draws. The Lines - 1 lines
@@ -176,7 +173,6 @@ Module PrintScreenModule
                 xG = PrintWidth / 2 - 5
                 yB = PrintLineHeight * Lines
                 e.Graphics.DrawRectangle(Pens.Black, xM, yT, xG, yB)
-                myPen = New Pen(Color.LightGray, 1)
                 xM = LeftMargin
                 xG = xM + PrintWidth / 2 - 5
                 For Idx = 1 To Lines - 1
@@ -206,7 +202,6 @@ Module PrintScreenModule
                 xG = PrintWidth / 2 - 5
                 yB = PrintLineHeight * Lines
                 e.Graphics.DrawRectangle(Pens.Black, xM, yT, xG, yB)
-                myPen = New Pen(Color.LightGray, 1)
                 xM = LeftMargin + PrintWidth / 2 + 10
                 xG = xM + PrintWidth / 2 - 5
                 For Idx = 1 To Lines - 1
@@ -240,7 +235,6 @@ Module PrintScreenModule
                 xG = PrintWidth / 2 - 5
                 yB = PrintLineHeight * Lines
                 e.Graphics.DrawRectangle(Pens.Black, xM, yT, xG, yB)
-                myPen = New Pen(Color.LightGray, 1)
                 xM = LeftMargin
                 xG = xM + PrintWidth / 2 - 5
                 For Idx = 1 To Lines - 1
@@ -270,7 +264,6 @@ Module PrintScreenModule
                 xG = PrintWidth / 2 - 5
                 yB = PrintLineHeight * Lines
                 e.Graphics.DrawRectangle(Pens.Black, xM, yT, xG, yB)
-                myPen = New Pen(Color.LightGray, 1)
                 xM = LeftMargin + PrintWidth / 2 + 10
                 xG = xM + PrintWidth / 2 - 5
                 For Idx = 1 To Lines - 1
@@ -300,7 +293,6 @@ Module PrintScreenModule
             xG = PrintWidth
             yB = PrintLineHeight * Lines
             e.Graphics.DrawRectangle(Pens.Black, xM, yT, xG, yB)
-            myPen = New Pen(Color.LightGray, 1)
             xM = LeftMargin
             xG = xM + PrintWidth
             For Idx = 1 To Lines - 1
