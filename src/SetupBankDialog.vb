@@ -409,7 +409,7 @@ Public Class SetupBankDialog
                     Bank_Name = TotalBanks(s).Name
                     Bank_ID = TotalBanks(s).ID
                     ' Accounts still in use are refused and stay defined.
-                    If CheckUsedCodes(3, CStr(Bank_ID)) Then
+                    If CheckUsedCodes(clBank, CStr(Bank_ID)) Then
                         MsgBox("使用中の口座は削除できません。", MsgBoxStyle.Exclamation)
                         SelRow = -1     '行選択位置を初期化する
                         Timer1.Enabled = True

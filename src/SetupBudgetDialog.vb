@@ -413,7 +413,7 @@ Public Class SetupBudgetDialog
                 If (DG = 2) Then
                     ' A code in use cannot switch between income (1) and expense (2). The check
                     ' runs only when the group actually changes.
-                    If CheckUsedCodes(2, NC) = True Then
+                    If CheckUsedCodes(clItem, NC) = True Then
                         MsgBox("使用中の科目名の収支は変更できません。", MsgBoxStyle.Exclamation)
                         Timer1.Enabled = True
                         Exit Sub
@@ -422,7 +422,7 @@ Public Class SetupBudgetDialog
                 DG = 1
             Else
                 If (DG = 1) Then
-                    If CheckUsedCodes(2, NC) = True Then
+                    If CheckUsedCodes(clItem, NC) = True Then
                         MsgBox("使用中の科目名の収支は変更できません。", MsgBoxStyle.Exclamation)
                         Timer1.Enabled = True
                         Exit Sub
@@ -498,7 +498,7 @@ Public Class SetupBudgetDialog
                     TC = TotalCodes(I).Name
                     NC = TotalCodes(I).ID
                     ' Codes reported in use by CheckUsedCodes cannot be deleted.
-                    If CheckUsedCodes(2, NC) = True Then
+                    If CheckUsedCodes(clItem, NC) = True Then
                         MsgBox("使用中の科目は削除できません。", MsgBoxStyle.Exclamation)
                         SelRow = -1
                         Timer1.Enabled = True

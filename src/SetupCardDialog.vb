@@ -388,7 +388,7 @@ Public Class SetupCardDialog
                 oldBankName = GetBankName(TotalCards((TopRow + SelRow)).Bank)
                 ' A card that CheckUsedCodes reports as in use keeps its bank. Its name and
                 ' balance can still change.
-                If CheckUsedCodes(4, n1) = True AndAlso BankCombo.Text <> oldBankName Then
+                If CheckUsedCodes(clCard, n1) = True AndAlso BankCombo.Text <> oldBankName Then
                     MsgBox("使用中のカードの口座は変更できません。")
                     Timer1.Enabled = True
                     Exit Sub
@@ -483,7 +483,7 @@ Public Class SetupCardDialog
             AccountName = TotalCards(RowNumb).Name
             AccountID = TotalCards(RowNumb).ID
             ' Cards in use cannot be deleted.
-            If CheckUsedCodes(4, AccountID) = True Then
+            If CheckUsedCodes(clCard, AccountID) = True Then
                 MsgBox("使用中の口座は削除できません。", MsgBoxStyle.Exclamation)
                 SelRow = 0 - (TopRow + SelRow)
                 Timer1.Enabled = True
