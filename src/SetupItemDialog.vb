@@ -45,7 +45,7 @@ Public Class SetupItemDialog
         For i As Integer = 0 To ItemCounts - 1
             ' ItemComboBox index N is the Nth matching entry in array order. Edit and Delete rely
             ' on this to find the array entry.
-            If Item(i).LinkGroup = 2 And Item(i).LinkID = SelID Then
+            If Item(i).LinkGroup = clItem And Item(i).LinkID = SelID Then
 
                 ItemComboBox.Items.Add(Item(i).Name)
                 pCount += 1
@@ -142,7 +142,7 @@ Public Class SetupItemDialog
             cName = Item(i).Name
 
             ' Flag makes sure only the first entry with this name is removed.
-            If Name = cName And Item(i).LinkGroup = 2 And Item(i).LinkID = SelID And Flag = False Then
+            If Name = cName And Item(i).LinkGroup = clItem And Item(i).LinkID = SelID And Flag = False Then
 
                 ItemCounts = ItemCounts - 1
                 Flag = True
@@ -173,7 +173,7 @@ Public Class SetupItemDialog
 
         For i As Integer = 0 To ItemCounts - 1
 
-            If Item(i).LinkGroup = 2 And Item(i).LinkID = SelID Then
+            If Item(i).LinkGroup = clItem And Item(i).LinkID = SelID Then
 
                 ItemComboBox.Items.Add(Item(i).Name)
                 pCount += 1
@@ -208,7 +208,7 @@ Public Class SetupItemDialog
 
             Dim pCount As Integer = 0
             For i As Integer = 0 To ItemCounts - 1
-                If Item(i).LinkGroup = 2 And Item(i).LinkID = SelID Then
+                If Item(i).LinkGroup = clItem And Item(i).LinkID = SelID Then
                     If pCount = Index Then
                         Item(i).Name = TextBox.Text
                         Exit For
@@ -222,7 +222,7 @@ Public Class SetupItemDialog
 
             For i As Integer = 0 To ItemCounts - 1
 
-                If Item(i).LinkGroup = 2 And Item(i).LinkID = SelID Then
+                If Item(i).LinkGroup = clItem And Item(i).LinkID = SelID Then
                     ItemComboBox.Items.Add(Item(i).Name)
 
                 End If
@@ -243,7 +243,7 @@ Public Class SetupItemDialog
         For i As Integer = 0 To ItemCounts - 1
 
             ' Duplicates are checked only within the selected category.
-            If Item(i).Name = TextBox.Text And Item(i).LinkGroup = 2 And Item(i).LinkID = SelID Then
+            If Item(i).Name = TextBox.Text And Item(i).LinkGroup = clItem And Item(i).LinkID = SelID Then
                 MsgBox("「" & TextBox.Text & "」は既に登録されています。", MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
@@ -257,7 +257,7 @@ Public Class SetupItemDialog
         Item(ItemCounts).Name = TextBox.Text
 
         Item(ItemCounts).LinkID = SelID
-        Item(ItemCounts).LinkGroup = 2
+        Item(ItemCounts).LinkGroup = clItem
 
         ItemCounts += 1
 
@@ -265,7 +265,7 @@ Public Class SetupItemDialog
 
         For i As Integer = 0 To ItemCounts - 1
 
-            If Item(i).LinkGroup = 2 And Item(i).LinkID = SelID Then
+            If Item(i).LinkGroup = clItem And Item(i).LinkID = SelID Then
                 ItemComboBox.Items.Add(Item(i).Name)
 
             End If
@@ -298,7 +298,7 @@ Public Class SetupItemDialog
         Dim Count As Integer = 0
 
         For i As Integer = 0 To ItemCounts - 1
-            If Item(i).LinkGroup = 2 And Item(i).LinkID = SelID Then
+            If Item(i).LinkGroup = clItem And Item(i).LinkID = SelID Then
 
                 ItemComboBox.Items.Add(Item(i).Name)
 
