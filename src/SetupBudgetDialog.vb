@@ -204,7 +204,7 @@ Public Class SetupBudgetDialog
                     IDText.Text = Format(TotalCodes(I).ID, "")
                     CodeText.Text = TotalCodes(I).Name
                     BudgetText.Text = Format(TotalCodes(I).Budget(ToMonth - 1), "0")
-                    If TotalCodes(I).Group = 1 Then
+                    If TotalCodes(I).Group = IncomeGroup Then
                         IncomeButton.Checked = True
                     Else
                         PaymentButton.Checked = True
@@ -243,7 +243,7 @@ Public Class SetupBudgetDialog
 
                 '収入支出
                 'タイトル行の描画
-                If TotalCodes(I).Group = 1 Then
+                If TotalCodes(I).Group = IncomeGroup Then
                     tb = "収入"
                 Else
                     tb = "支出"
@@ -322,9 +322,9 @@ Public Class SetupBudgetDialog
         End If
         ' Group 1 is income and 2 is expense. One of the two must be chosen.
         If IncomeButton.Checked = True Then
-            DG = 1
+            DG = IncomeGroup
         ElseIf PaymentButton.Checked = True Then
-            DG = 2
+            DG = PaymentGroup
         Else
             MsgBox("収支を設定してください。", MsgBoxStyle.Exclamation)
             Timer1.Enabled = True
@@ -410,7 +410,7 @@ Public Class SetupBudgetDialog
             Next
             DG = TotalCodes(TopRow + SelRow).Group
             If IncomeButton.Checked = True Then
-                If (DG = 2) Then
+                If (DG = PaymentGroup) Then
                     ' A code in use cannot switch between income (1) and expense (2). The check
                     ' runs only when the group actually changes.
                     If CheckUsedCodes(clItem, NC) = True Then
@@ -419,16 +419,16 @@ Public Class SetupBudgetDialog
                         Exit Sub
                     End If
                 End If
-                DG = 1
+                DG = IncomeGroup
             Else
-                If (DG = 1) Then
+                If (DG = IncomeGroup) Then
                     If CheckUsedCodes(clItem, NC) = True Then
                         MsgBox("使用中の科目名の収支は変更できません。", MsgBoxStyle.Exclamation)
                         Timer1.Enabled = True
                         Exit Sub
                     End If
                 End If
-                DG = 2
+                DG = PaymentGroup
             End If
             If BudgetText.Text <> "" Then
                 If IsNumeric(BudgetText.Text) = True Then
