@@ -256,7 +256,7 @@ Public Class SetupCardDialog
         Dim BankName As String
         Dim newBankID As Integer
         If CardText.Text = "" Then
-            MsgBox("カード名称を指定してください。", 48)
+            MsgBox("カード名称を指定してください。", MsgBoxStyle.Exclamation)
             Timer1.Enabled = True
             Exit Sub
         End If
@@ -267,14 +267,14 @@ Public Class SetupCardDialog
         For i = 0 To MaxCardCounts - 1
             ' Names are compared against every entry, including cards deleted for this month.
             If n1 = TotalCards(i).Name Then
-                MsgBox("「" & n1 & "」は既に登録済です。", 48)
+                MsgBox("「" & n1 & "」は既に登録済です。", MsgBoxStyle.Exclamation)
                 Timer1.Enabled = True
                 Exit Sub
             End If
         Next i
         BankName = ""
         If BankCombo.Text = "" Then
-            MsgBox("口座名称を指定してください。", 48)
+            MsgBox("口座名称を指定してください。", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
         For i = 0 To BankCounts - 1
@@ -284,7 +284,7 @@ Public Class SetupCardDialog
             End If
         Next i
         If BankName = "" Then
-            MsgBox("口座名称が未定義です。", 48)
+            MsgBox("口座名称が未定義です。", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
         If CreditText.Text <> "" Then
@@ -293,12 +293,12 @@ Public Class SetupCardDialog
                 ' even, so 12.5 becomes 12.
                 n2 = CLng(CreditText.Text)
             Else
-                MsgBox("月初残高が不正です。", 48)
+                MsgBox("月初残高が不正です。", MsgBoxStyle.Exclamation)
                 Timer1.Enabled = True
                 Exit Sub
             End If
         Else
-            MsgBox("月初残高を指定してください。", 48)
+            MsgBox("月初残高を指定してください。", MsgBoxStyle.Exclamation)
             Timer1.Enabled = True
             Exit Sub
         End If
@@ -379,7 +379,7 @@ Public Class SetupCardDialog
                 For i = 0 To MaxCardCounts - 1
                     ' The card's own ID is skipped, so saving an unchanged name is allowed.
                     If CardText.Text = TotalCards(i).Name And n1 <> TotalCards(i).ID Then
-                        MsgBox("「" & CardText.Text & "」は既に登録済です。", 48)
+                        MsgBox("「" & CardText.Text & "」は既に登録済です。", MsgBoxStyle.Exclamation)
                         Timer1.Enabled = True
                         Exit Sub
                     End If
