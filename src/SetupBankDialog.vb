@@ -125,7 +125,7 @@ Public Class SetupBankDialog
         Dim myG As Graphics = PictureBox1.CreateGraphics
         Dim i, s As Integer
         Dim C_Str As String
-        Dim A_Len, AA_Len As Integer
+        Dim AA_Len As Integer
         Dim N_pos, T_pos, D_pos As Integer
         Dim FC As Color
 
@@ -209,7 +209,6 @@ Public Class SetupBankDialog
                     End If
                 End If
                 C_Str = RSet(Format(TotalBanks(s).CurrentAccount(ToMonth - 1), "#,##0"), bkColSize(4) * 2)
-                A_Len = C_Str.Length
                 myG.DrawString(C_Str, myFont, (New SolidBrush(FC)), bkColPos(4), CInt(RowHeight * (i + 0.3)))
                 s = s + 1
                 ' Stops once the list runs out, leaving the lower rows empty.
@@ -396,7 +395,6 @@ Public Class SetupBankDialog
     End Sub
 
     Private Sub DeleteButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
-        Dim Bank_Name As String
         Dim Bank_ID As Integer, s As Integer
         If SelRow >= 0 Then
             ' After scrolling, SelRow can be non-negative but beyond the page; only a row on the
@@ -406,7 +404,6 @@ Public Class SetupBankDialog
                 ' The button caption carries the mode: PictureBox1_MouseClick sets it to 削除 for a
                 ' defined account and 復元 for a deleted one.
                 If DeleteButton.Text = "削除" Then    '削除であれば削除フラグをセットする
-                    Bank_Name = TotalBanks(s).Name
                     Bank_ID = TotalBanks(s).ID
                     ' Accounts still in use are refused and stay defined.
                     If CheckUsedCodes(clBank, CStr(Bank_ID)) Then

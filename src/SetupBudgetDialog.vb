@@ -255,7 +255,6 @@ Public Class SetupBudgetDialog
                 '予算金額
                 'タイトル行の描画
                 tb = RSet(Format(TotalCodes(I).Budget(ToMonth - 1), "#,##0"), bgColSize(4) * 2)
-                L = tb.Length
                 dtl = bgColPos(4)
                 dtt = RowHeight * (J + 0.3)
                 To_Mem.DrawString(tb, myFont, New SolidBrush(tc), dtl, dtt)
@@ -488,14 +487,12 @@ Public Class SetupBudgetDialog
     '行削除処理
     Private Sub DeleteButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
         Dim I As Integer
-        Dim TC As String
         Dim NC As Integer
         If SelRow >= 0 Then
             If SelRow >= 0 And SelRow < bgRows Then
                 I = TopRow + SelRow
                 ' The button caption selects the action: 削除 deletes and 復元 restores.
                 If DeleteButton.Text = "削除" Then
-                    TC = TotalCodes(I).Name
                     NC = TotalCodes(I).ID
                     ' Codes reported in use by CheckUsedCodes cannot be deleted.
                     If CheckUsedCodes(clItem, NC) = True Then

@@ -231,7 +231,6 @@ Public Class SetupCardDialog
                     End If
                 End If
                 TextString = (RSet(Format(TotalCards(i).CurrentResidue(ToMonth - 1), "#,##0"), cdColSize(5) * 2))
-                TextLen = TextString.Length
                 TextLeft = cdColPos(5)
                 TextTop = RowHeight * (RowCount + 0.3)
                 Call graphic.DrawString((TextString), myFont, New SolidBrush(TextColor), _
@@ -478,9 +477,7 @@ Public Class SetupCardDialog
         If SelRow < 0 OrElse SelRow >= 0 And Not (SelRow < bkRows) Then Exit Sub
         RowNumb = TopRow + SelRow
         If DeleteButton.Text = "削除" Then
-            Dim AccountName As String
             Dim AccountID As Integer
-            AccountName = TotalCards(RowNumb).Name
             AccountID = TotalCards(RowNumb).ID
             ' Cards in use cannot be deleted.
             If CheckUsedCodes(clCard, AccountID) = True Then
