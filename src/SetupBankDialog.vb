@@ -575,9 +575,6 @@ Public Class SetupBankDialog
         ' result may be negative, or bkRows or more, once the row leaves the page; Timer1_Tick
         ' then highlights nothing.
         SelRow = SelRow + (s - TopRow)
-        If SelRow >= 0 Then
-            SelRow = SelRow
-        End If
         Timer1.Enabled = True
     End Sub
 
@@ -603,9 +600,6 @@ Public Class SetupBankDialog
                 s = TopRow
                 TopRow = VScrollBar.Value
                 SelRow = SelRow + (s - TopRow)
-                If SelRow >= 0 Then
-                    SelRow = SelRow
-                End If
                 Timer1.Enabled = True
             End If
         End If

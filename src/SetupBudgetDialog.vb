@@ -676,9 +676,6 @@ Public Class SetupBudgetDialog
         ' on the same record. For example, TopRow 2 to 5 with SelRow 4 gives 1. The result may
         ' fall outside 0 to bgRows - 1, and then no row is highlighted.
         SelRow = SelRow + (OldRow - TopRow)
-        If SelRow >= 0 Then
-            SelRow = SelRow
-        End If
         Timer1.Enabled = True
     End Sub
 
@@ -706,9 +703,6 @@ Public Class SetupBudgetDialog
                 OldRow = TopRow
                 TopRow = VScrollBar.Value
                 SelRow = SelRow + (OldRow - TopRow)
-                If SelRow >= 0 Then
-                    SelRow = SelRow
-                End If
                 Timer1.Enabled = True
             End If
         End If

@@ -638,9 +638,6 @@ Public Class SetupCardDialog
         ' card. For example, scrolling TopRow from 2 to 5 turns SelRow 4 into 1. A card scrolled
         ' out above goes negative and is highlighted again when scrolled back.
         SelRow = SelRow + (v - TopRow)
-        If SelRow >= 0 Then
-            SelRow = SelRow
-        End If
         Timer1.Enabled = True
 
     End Sub
@@ -665,9 +662,6 @@ Public Class SetupCardDialog
             oldVal = TopRow
             TopRow = VScrollBar.Value
             SelRow = SelRow + (oldVal - TopRow)
-            If SelRow >= 0 Then
-                SelRow = SelRow
-            End If
             Timer1.Enabled = True
         End If
 
