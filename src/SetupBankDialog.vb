@@ -316,7 +316,7 @@ Public Class SetupBankDialog
     End Sub
 
     Private Sub Edit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Edit.Click
-        Dim D_byte As Long
+        Dim D_newdepo As Long
         Dim C_Str As String
         Dim D_ID As Integer
         Dim D_depo As Long, D_used As Long
@@ -341,7 +341,7 @@ Public Class SetupBankDialog
             Next
             If DepositText.Text <> "" Then
                 If IsNumeric(DepositText.Text) Then
-                    D_byte = CLng(DepositText.Text)
+                    D_newdepo = CLng(DepositText.Text)
                 Else
                     MsgBox("月初残高が不正です。", MsgBoxStyle.Exclamation)
                     Timer1.Enabled = True
@@ -357,11 +357,11 @@ Public Class SetupBankDialog
                     D_depo = TotalBanks(i).InitialAccount(ToMonth - 1)
                     D_used = TotalBanks(i).CurrentAccount(ToMonth - 1)
                     TotalBanks(i).Name = C_Str
-                    TotalBanks(i).InitialAccount(ToMonth - 1) = D_byte
+                    TotalBanks(i).InitialAccount(ToMonth - 1) = D_newdepo
                     ' The current balance moves by the same amount as the opening balance, so the
                     ' month's movements are kept. For example, opening 10,000 and current 7,000
                     ' with a new opening of 12,000 give 12,000 - 10,000 + 7,000 = 9,000.
-                    TotalBanks(i).CurrentAccount(ToMonth - 1) = D_byte - D_depo + D_used
+                    TotalBanks(i).CurrentAccount(ToMonth - 1) = D_newdepo - D_depo + D_used
                     Exit For
                 End If
             Next
@@ -370,7 +370,7 @@ Public Class SetupBankDialog
                 ' newValue keeps the latest opening balance.
                 If ReNewTable(i).newID = D_ID Then
                     ReNewTable(i).newName = C_Str
-                    ReNewTable(i).newValue = D_byte
+                    ReNewTable(i).newValue = D_newdepo
                 End If
             Next
             Renew = True
