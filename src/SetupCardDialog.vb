@@ -477,10 +477,10 @@ Public Class SetupCardDialog
         If SelRow < 0 OrElse SelRow >= 0 And Not (SelRow < bkRows) Then Exit Sub
         RowNumb = TopRow + SelRow
         If DeleteButton.Text = "削除" Then
-            Dim AccountID As Integer
-            AccountID = TotalCards(RowNumb).ID
+            Dim CardID As Integer
+            CardID = TotalCards(RowNumb).ID
             ' Cards in use cannot be deleted.
-            If CheckUsedCodes(clCard, AccountID) = True Then
+            If CheckUsedCodes(clCard, CardID) = True Then
                 MsgBox("使用中の口座は削除できません。", MsgBoxStyle.Exclamation)
                 SelRow = 0 - (TopRow + SelRow)
                 Timer1.Enabled = True
@@ -492,7 +492,7 @@ Public Class SetupCardDialog
             TotalCards(RowNumb).Defined(ToMonth - 1) = False
             For i = 0 To MaxCardCounts - 1
                 ' newID 0 marks the card as deleted in ReNewTable.
-                If ReNewTable(i).oldID = AccountID Then ReNewTable(i).newID = 0
+                If ReNewTable(i).oldID = CardID Then ReNewTable(i).newID = 0
             Next i
             SelRow = 0 - (TopRow + SelRow)
             Panel2.Enabled = False
