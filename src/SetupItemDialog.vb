@@ -10,11 +10,11 @@ Public Class SetupItemDialog
     Dim SelID As Integer
     Dim cName As String
 
-    Dim Restore As Boolean
+    Dim SkipRestore As Boolean
 
     Private Sub SetupItemDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Restore = False
+        SkipRestore = False
 
         tCounts = ItemCounts
         If ItemCounts > 0 Then
@@ -65,8 +65,8 @@ Public Class SetupItemDialog
 
     Private Sub ButtonExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonExit.Click
 
-        ' Setting Restore stops FormClosing from rolling the changes back.
-        Restore = True
+        ' Setting SkipRestore stops FormClosing from rolling the changes back.
+        SkipRestore = True
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
 
@@ -90,7 +90,7 @@ Public Class SetupItemDialog
         End If
 
         ' The list is already restored here, so FormClosing must not restore it a second time.
-        Restore = True
+        SkipRestore = True
 
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
 
@@ -100,7 +100,7 @@ Public Class SetupItemDialog
 
     Private Sub Me_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
-        If Restore = False Then
+        If SkipRestore = False Then
 
 
             'まず元に戻してしまう
