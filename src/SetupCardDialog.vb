@@ -365,7 +365,6 @@ Public Class SetupCardDialog
             Dim oldBankName As String
             Dim BankName As String
             Dim newBankID As Integer
-            Dim oldName As String
             Dim newName As String
             ' IDText is read-only and is filled from the selected card by the redraw.
             n1 = IDText.Text
@@ -383,7 +382,6 @@ Public Class SetupCardDialog
                         Exit Sub
                     End If
                 Next i
-                oldName = TotalCards(TopRow + SelRow).Name
                 oldBankName = GetBankName(TotalCards((TopRow + SelRow)).Bank)
                 ' A card that CheckUsedCodes reports as in use keeps its bank. Its name and
                 ' balance can still change.
