@@ -1,18 +1,18 @@
 Public Class SelectAllDialog
 
-    ' ### 256 Graphicsオブジェクト
+    ' Graphicsオブジェクト
     Private g1 As System.Drawing.Graphics
     Private g2 As System.Drawing.Graphics
     Private g3 As System.Drawing.Graphics
 
-    ' ### 256 描画領域の設定
+    ' 描画領域の設定
     Private Counts As Integer
     Private Rows As Integer
     Private Cols As Integer
     Private ColWidth As Integer
     Private RowHeight As Integer
 
-    ' ### 256　Codeテーブル（Member Subデータ付き）の宣言
+    ' Codeテーブル（Member Subデータ付き）の宣言
     Dim tCode() As CodeType
     Dim tBank() As BankType
     Dim tCard() As CardType
@@ -34,7 +34,7 @@ Public Class SelectAllDialog
         Dim j As Integer = 0
         Dim i As Integer
 
-        ' ### 256 Codeテーブル（Member Subデータ付き）の作成・設定
+        ' Codeテーブル（Member Subデータ付き）の作成・設定
         ReDim tCode(CodeCounts)
 
         ' Slot 0 is cash, so list entry i goes to slot i + 1. ReDim gives CodeCounts + 1 elements,
@@ -83,10 +83,10 @@ Public Class SelectAllDialog
         Next i
         tCardCounts = j
 
-        ' ### 245 Fontの設定
+        ' Fontの設定
         Me.Font = myFont
 
-        ' ### 256 描画領域の設定
+        ' 描画領域の設定
         Counts = Math.Max(CodeCounts, BankCounts)
         ' The largest of the three lists plus one for the cash slot sets one shared size for all
         ' grids. For a largest list of 12: Counts 13, Int(13 / 5) = 2, remainder 3, so Rows is 3.
@@ -110,7 +110,7 @@ Public Class SelectAllDialog
         PictureBox3.Width = ColWidth * 5
         PictureBox3.Height = RowHeight * Rows
 
-        ' ### 256 Form位置・大きさの設定
+        ' Form位置・大きさの設定
         TabControl1.Width = PictureBox1.Width + 18
         TabControl1.Height = PictureBox1.Height + 35
         Me.Width = DialogWidth
@@ -165,7 +165,7 @@ Public Class SelectAllDialog
         Dim x2 As Integer
         Dim y2 As Integer
 
-        ' ### 272 枠の作成と描画
+        ' 枠の作成と描画
         x1 = 0
         y1 = 0
         ' y2 takes the box height, so the vertical lines run the full height. PictureBox1's size
@@ -186,7 +186,7 @@ Public Class SelectAllDialog
             g1.DrawLine(Pens.Black, x1, y1, x2, y2)
         Next
 
-        ' ### 272　科目名の作成と描画
+        ' 科目名の作成と描画
         j = 0
         k = 0
         ' Runs to CodeCounts inclusive, covering cash and every list entry, and wraps to a new row
@@ -205,7 +205,7 @@ Public Class SelectAllDialog
 
         g2.Clear(Color.White)
 
-        ' ### 272 枠の作成と描画
+        ' 枠の作成と描画
         x1 = 0
         y1 = 0
         x2 = PictureBox1.Height
@@ -224,7 +224,7 @@ Public Class SelectAllDialog
             g2.DrawLine(Pens.Black, x1, y1, x2, y2)
         Next
 
-        ' ### 272　科目名の作成と描画
+        ' 科目名の作成と描画
         j = 0
         k = 0
         For i = 0 To BankCounts
@@ -241,7 +241,7 @@ Public Class SelectAllDialog
 
         g3.Clear(Color.White)
 
-        ' ### 272 枠の作成と描画
+        ' 枠の作成と描画
         x1 = 0
         y1 = 0
         x2 = PictureBox1.Height
@@ -260,7 +260,7 @@ Public Class SelectAllDialog
             g3.DrawLine(Pens.Black, x1, y1, x2, y2)
         Next
 
-        ' ### 272　科目名の作成と描画
+        ' 科目名の作成と描画
         j = 0
         k = 0
         For i = 0 To CardCounts
@@ -293,14 +293,14 @@ Public Class SelectAllDialog
 
     Private Sub PictureBox1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseClick
 
-        ' ### 279 左クリックの処理
+        ' 左クリックの処理
         Dim X As Integer
         Dim Y As Integer
         Dim CharNumber As Integer
 
         If e.Button = Windows.Forms.MouseButtons.Left Then
 
-            ' ### 274 座標と行番号の特定と確認
+            ' 座標と行番号の特定と確認
             Y = Int(e.Y / RowHeight)
             X = Int(e.X / ColWidth)
             ' Cells are numbered left to right, then down: a click in column 2 of row 1 gives 2 +
@@ -335,14 +335,14 @@ Public Class SelectAllDialog
 
     Private Sub PictureBox2_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox2.MouseClick
 
-        ' ### 279 左クリックの処理
+        ' 左クリックの処理
         Dim X As Integer
         Dim Y As Integer
         Dim CharNumber As Integer
 
         If e.Button = Windows.Forms.MouseButtons.Left Then
 
-            ' ### 274 座標と行番号の特定と確認
+            ' 座標と行番号の特定と確認
             Y = Int(e.Y / RowHeight)
             X = Int(e.X / ColWidth)
             CharNumber = X + (Y * Cols)
@@ -372,14 +372,14 @@ Public Class SelectAllDialog
 
     Private Sub PictureBox3_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox3.MouseClick
 
-        ' ### 279 左クリックの処理
+        ' 左クリックの処理
         Dim X As Integer
         Dim Y As Integer
         Dim CharNumber As Integer
 
         If e.Button = Windows.Forms.MouseButtons.Left Then
 
-            ' ### 274 座標と行番号の特定と確認
+            ' 座標と行番号の特定と確認
             Y = Int(e.Y / RowHeight)
             X = Int(e.X / ColWidth)
             CharNumber = X + (Y * Cols)
