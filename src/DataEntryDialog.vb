@@ -249,14 +249,14 @@ Public Class DataEntryDialog
             NewTable.Group = -1
             NewTable.InOut = -1
             NewTable.PayCode = 1
-            NewTable.PayGrp = 1
+            NewTable.PayGrp = clCash
             NewTable.Residual = -1
             NewTable.Comment = ""
         End If
         ' Cash lines always use payment source 1 and group 1, even when an older line is edited.
         If DispStatus = Cash Then
             NewTable.PayCode = 1
-            NewTable.PayGrp = 1
+            NewTable.PayGrp = clCash
         End If
 
         ' ColPos(i) is the left edge of column i in pixels, and ColPos(Cols) is the right edge of
@@ -274,23 +274,23 @@ Public Class DataEntryDialog
         ' The ledger's own group is fixed here as 2, 3 or 4, matching the group the row draws
         ' names from. Cash has no fixed group, and its group comes from the category chosen.
         If DispStatus = Account Then
-            NewTable.Group = 2
+            NewTable.Group = clItem
             InPos = ColPos(5)
             OutPos = ColPos(6)
             ComPos = ColPos(7)
         ElseIf DispStatus = Deposit Then
-            NewTable.Group = 3
+            NewTable.Group = clBank
             InPos = ColPos(5)
             OutPos = ColPos(6)
             ComPos = ColPos(7)
         ElseIf DispStatus = Credit Then
-            NewTable.Group = 4
+            NewTable.Group = clCard
             InPos = ColPos(5)
             OutPos = ColPos(6)
             ComPos = ColPos(7)
         ElseIf DispStatus = Cash Then
             NewTable.PayCode = 1
-            NewTable.PayGrp = 1
+            NewTable.PayGrp = clCash
             InPos = ColPos(4)
             OutPos = ColPos(5)
             ComPos = ColPos(6)
@@ -407,7 +407,7 @@ Public Class DataEntryDialog
             ' A code of -1 or 0 means nothing has been chosen yet and leaves the cell blank.
             If NewTable.Code > 0 Then
                 z = NewTable.Code
-                s = CripString(GetGroupCodeName(2, z), ColSize(2))
+                s = CripString(GetGroupCodeName(clItem, z), ColSize(2))
                 p2.X = ColPos(2) + PixelCount(myFontSize, 0.5)
                 g.DrawString(s, myFont, Brushes.Black, p2.X, p2.Y)
             End If
@@ -442,7 +442,7 @@ Public Class DataEntryDialog
             ' ledger's own code, 3 the counterpart and 4 the item.
             If NewTable.Code > 0 Then
                 z = NewTable.Code
-                s = CripString(GetGroupCodeName(3, z), ColSize(2))
+                s = CripString(GetGroupCodeName(clBank, z), ColSize(2))
                 p2.X = ColPos(2) + PixelCount(myFontSize, 0.5)
                 g.DrawString(s, myFont, Brushes.Black, p2.X, p2.Y)
             End If
@@ -472,7 +472,7 @@ Public Class DataEntryDialog
         ElseIf DispStatus = Credit Then
             If NewTable.Code > 0 Then
                 z = NewTable.Code
-                s = CripString(GetGroupCodeName(4, z), ColSize(2))
+                s = CripString(GetGroupCodeName(clCard, z), ColSize(2))
                 p2.X = ColPos(2) + PixelCount(myFontSize, 0.5)
                 g.DrawString(s, myFont, Brushes.Black, p2.X, p2.Y)
             End If

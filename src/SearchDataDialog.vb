@@ -93,7 +93,7 @@ Public Class SearchDataDialog
         For i = 0 To ItemCounts - 1
             ' linkID is still 0 here, so only items with LinkID 0 and LinkGroup 2 are listed until
             ' a category is chosen.
-            If Item(i).LinkID = linkID And Item(i).LinkGroup = 2 Then
+            If Item(i).LinkID = linkID And Item(i).LinkGroup = clItem Then
                 Me.ComboBox.Items.Add(Item(i).Name)
             End If
         Next
@@ -153,7 +153,7 @@ Public Class SearchDataDialog
             Me.ComboBox.Items.Clear()
             Me.ComboBox.Items.Add("")
             For i = 0 To ItemCounts - 1
-                If Item(i).LinkID = linkID And Item(i).LinkGroup = 2 Then
+                If Item(i).LinkID = linkID And Item(i).LinkGroup = clItem Then
                     Me.ComboBox.Items.Add(Item(i).Name)
                 End If
             Next

@@ -312,11 +312,11 @@ Public Class SelectAllDialog
             If CharNumber = 0 Then
                 EntryData = 1
                 EntryText = "現金"
-                EntryGroup = 1
+                EntryGroup = clCash
             ElseIf CharNumber < tCodeCounts Then
                 EntryData = tCode(CharNumber).ID
                 EntryText = tCode(CharNumber).Name
-                EntryGroup = 2
+                EntryGroup = clItem
             Else
                 ' A click on an empty cell past the last item leaves the dialog open.
                 Exit Sub
@@ -350,11 +350,11 @@ Public Class SelectAllDialog
             If CharNumber = 0 Then
                 EntryData = 1
                 EntryText = "現金"
-                EntryGroup = 1
+                EntryGroup = clCash
             ElseIf CharNumber < tBankCounts Then
                 EntryData = tBank(CharNumber).ID
                 EntryText = tBank(CharNumber).Name
-                EntryGroup = 3
+                EntryGroup = clBank
             Else
                 Exit Sub
             End If
@@ -387,11 +387,11 @@ Public Class SelectAllDialog
             If CharNumber = 0 Then
                 EntryData = 1
                 EntryText = "現金"
-                EntryGroup = 1
+                EntryGroup = clCash
             ElseIf CharNumber < tCardCounts Then
                 EntryData = tCard(CharNumber).ID
                 EntryText = tCard(CharNumber).Name
-                EntryGroup = 4
+                EntryGroup = clCard
             Else
                 Exit Sub
             End If

@@ -144,7 +144,7 @@ Public Class SelectCodeDialog
             ' Empty cells after the last code in the final row ignore clicks.
             If selectNumber < CodeCounts Then
                 EntryData = Code(selectNumber).ID  'Code():Array of Code Object
-                EntryGroup = 2
+                EntryGroup = clItem
                 g.Dispose()
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()

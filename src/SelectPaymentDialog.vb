@@ -243,7 +243,7 @@ Public Class SelectPaymentDialog
             ' Cell 0 is cash on every tab and always returns EntryData 1 and group 1, not the ID
             ' stored in slot 0.
             If Select_Number = 0 Then
-                EntryData = 1 : EntryText = "現金" : EntryGroup = 1
+                EntryData = 1 : EntryText = "現金" : EntryGroup = clCash
             Else
                 Select Case Tabs(0)
                     Case "code"
@@ -253,15 +253,15 @@ Public Class SelectPaymentDialog
                         EntryData = tCode(Select_Number).ID : EntryText = tCode(Select_Number).Name
                         ' EntryGroup tells the caller the kind: 1 cash, 2 category, 3 bank
                         ' account, 4 card.
-                        EntryGroup = 2
+                        EntryGroup = clItem
                     Case "bank"
                         If Select_Number >= tBankCounts Then Exit Sub
                         EntryData = tBank(Select_Number).ID : EntryText = tBank(Select_Number).Name
-                        EntryGroup = 3
+                        EntryGroup = clBank
                     Case "card"
                         If Select_Number >= tCardCounts Then Exit Sub
                         EntryData = tCard(Select_Number).ID : EntryText = tCard(Select_Number).Name
-                        EntryGroup = 4
+                        EntryGroup = clCard
                 End Select
             End If
             g1.Dispose()
@@ -279,21 +279,21 @@ Public Class SelectPaymentDialog
             Select_Number = Column + Row * Cols
 
             If Select_Number = 0 Then
-                EntryData = 1 : EntryText = "現金" : EntryGroup = 1
+                EntryData = 1 : EntryText = "現金" : EntryGroup = clCash
             Else
                 Select Case Tabs(1)
                     Case "code"
                         If Select_Number >= tCodeCounts Then Exit Sub
                         EntryData = tCode(Select_Number).ID : EntryText = tCode(Select_Number).Name
-                        EntryGroup = 2
+                        EntryGroup = clItem
                     Case "bank"
                         If Select_Number >= tBankCounts Then Exit Sub
                         EntryData = tBank(Select_Number).ID : EntryText = tBank(Select_Number).Name
-                        EntryGroup = 3
+                        EntryGroup = clBank
                     Case "card"
                         If Select_Number >= tCardCounts Then Exit Sub
                         EntryData = tCard(Select_Number).ID : EntryText = tCard(Select_Number).Name
-                        EntryGroup = 4
+                        EntryGroup = clCard
                 End Select
             End If
 

@@ -141,13 +141,13 @@ Public Class ShowDataDialog
             Group = tData.Group1
             GroupName = ""
             Select Case Group
-                Case 2 : GroupName = "科目"
-                Case 3 : GroupName = "口座"
-                Case 4 : GroupName = "カード"
+                Case clItem : GroupName = "科目"
+                Case clBank : GroupName = "口座"
+                Case clCard : GroupName = "カード"
             End Select
             Code = tData.Code1
             ' Group 1 shows the name alone. Other groups append the kind and the code.
-            If Group <> 1 Then
+            If Group <> clCash Then
                 DispItem = GetGroupCodeName(Group, Code) & "(" & GroupName & "-" & Format(Code, "") & ")"
             Else
                 DispItem = GetGroupCodeName(Group, Code)
@@ -166,12 +166,12 @@ Public Class ShowDataDialog
             Group = tData.Group2
             GroupName = ""
             Select Case Group
-                Case 2 : GroupName = "科目"
-                Case 3 : GroupName = "口座"
-                Case 4 : GroupName = "カード"
+                Case clItem : GroupName = "科目"
+                Case clBank : GroupName = "口座"
+                Case clCard : GroupName = "カード"
             End Select
             Code = tData.Code2
-            If Group <> 1 Then
+            If Group <> clCash Then
                 DispItem = GetGroupCodeName(Group, Code) & "(" & GroupName & "-" & Format(Code, "") & ")"
             Else
                 DispItem = GetGroupCodeName(Group, Code)
