@@ -126,8 +126,6 @@ Public Class BalanceSheetEntryDialog
 
         ' No and Day are kept so the caller can still find the record to remove.
         If MsgBox("伝票番号" & Format(NewData.No) & "のデータを削除します。", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
-            NewData.No = NewData.No
-            NewData.Day = NewData.Day
             NewData.Item = "" : NewData.Code1 = -1 : NewData.Group1 = -1 : NewData.Code2 = -1 : NewData.Group2 = -1 : NewData.Account = -1 : NewData.Comment = ""
             DialogLeft = Me.Left
             DialogTop = Me.Top
