@@ -550,14 +550,13 @@ Public Class DataEntryDialog
 
         DialogLeft = Left
         DialogTop = Top
-        Dim i, xn As Integer
+        Dim i As Integer
         If DispStatus = Account Then
             For i = 0 To Cols - 1
                 ' A click exactly on a border matches the left column first. In this ledger, Exit
                 ' For ends the scan once a column is handled.
                 If e.X >= ColPos(i) And e.X <= ColPos(i + 1) Then
-                    xn = i
-                    Select Case xn
+                    Select Case i
                         Case 0, 1
                             ' Columns 0 and 1 both open the calendar, and the chosen day comes
                             ' back in ToDay.
@@ -653,8 +652,7 @@ Public Class DataEntryDialog
         ElseIf DispStatus = Deposit Then
             For i = 0 To Cols - 1
                 If e.X >= ColPos(i) And e.X < ColPos(i + 1) Then
-                    xn = i
-                    Select Case xn
+                    Select Case i
                         Case 0, 1
                             If CalenderDialog.ShowDialog <> System.Windows.Forms.DialogResult.OK Then Continue For
                             NewTable.Day = ToDay
@@ -735,8 +733,7 @@ M1:
         ElseIf DispStatus = Credit Then
             For i = 0 To Cols - 1
                 If e.X >= ColPos(i) And e.X < ColPos(i + 1) Then
-                    xn = i
-                    Select Case xn
+                    Select Case i
                         Case 0, 1
                             If CalenderDialog.ShowDialog <> System.Windows.Forms.DialogResult.OK Then Continue For
                             NewTable.Day = ToDay
@@ -813,8 +810,7 @@ M2:
         ElseIf DispStatus = Cash Then
             For i = 0 To Cols - 1
                 If e.X >= ColPos(i) And e.X < ColPos(i + 1) Then
-                    xn = i
-                    Select Case xn
+                    Select Case i
                         Case 0, 1
                             If CalenderDialog.ShowDialog <> System.Windows.Forms.DialogResult.OK Then Continue For
                             NewTable.Day = ToDay
