@@ -15,49 +15,49 @@ Public Class SelectPaymentDialog
     End Sub
 
     Private Sub SelectPaymentDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim Start, last As Integer
+        Dim i, j As Integer
         ' The caller's text becomes the title here; a pick later overwrites EntryText with the
         ' chosen name.
         Me.Text = EntryText
         ' PaymentType must name at least two kinds, each "code", "bank" or "card"; the first fills
         ' tab 1, the second tab 2, and Tabs(1) is read without a check.
         Tabs = PaymentType.Split(",")
-        Start = 0
+        j = 0
 
         ' Slot 0 is cash, so each table has one more slot than its source and source item n sits
         ' at n+1; tCodeCounts ends as CodeCounts + 1.
         ReDim tCode(CodeCounts)
-        tCode(0).Name = "現金" : tCode(0).ID = 0 : Start = 1
-        For last = 0 To CodeCounts - 1
-            tCode(Start).ID = Code(last).ID
-            tCode(Start).Name = GetCodeName(Code(last).ID)
-            Start = Start + 1
+        tCode(0).Name = "現金" : tCode(0).ID = 0 : j = 1
+        For i = 0 To CodeCounts - 1
+            tCode(j).ID = Code(i).ID
+            tCode(j).Name = GetCodeName(Code(i).ID)
+            j = j + 1
         Next
-        tCodeCounts = Start
+        tCodeCounts = j
 
-        Start = 0
+        j = 0
 
         ReDim tBank(BankCounts)
-        tBank(0).Name = "現金" : tBank(0).ID = 0 : Start = 1
+        tBank(0).Name = "現金" : tBank(0).ID = 0 : j = 1
 
-        For last = 0 To BankCounts - 1
-            tBank(Start).ID = Bank(last).ID
-            tBank(Start).Name = GetBankName(Bank(last).ID)
-            Start = Start + 1
+        For i = 0 To BankCounts - 1
+            tBank(j).ID = Bank(i).ID
+            tBank(j).Name = GetBankName(Bank(i).ID)
+            j = j + 1
         Next
-        tBankCounts = Start
+        tBankCounts = j
 
-        Start = 0
+        j = 0
 
         ReDim tCard(CardCounts)
-        tCard(0).Name = "現金" : tCard(0).ID = 0 : Start = 1
+        tCard(0).Name = "現金" : tCard(0).ID = 0 : j = 1
 
-        For last = 0 To CardCounts - 1
-            tCard(Start).ID = Card(last).ID
-            tCard(Start).Name = GetCardName(Card(last).ID)
-            Start = Start + 1
+        For i = 0 To CardCounts - 1
+            tCard(j).ID = Card(i).ID
+            tCard(j).Name = GetCardName(Card(i).ID)
+            j = j + 1
         Next
-        tCardCounts = Start
+        tCardCounts = j
         '---------------------------------
         Me.Font = myFont
         Select Case Tabs(0)
@@ -121,7 +121,7 @@ Public Class SelectPaymentDialog
     ''' </summary>
     Private Sub Timer1_Tick_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Dim D As String
-        Dim Start, Last, Number, ColPosition, RowPosition As Integer
+        Dim i, j, k, ColPosition, RowPosition As Integer
         Dim x1, y1, x2, y2 As Integer
         Timer1.Enabled = False
         g1 = PictureBox1.CreateGraphics : g2 = PictureBox2.CreateGraphics
@@ -129,49 +129,49 @@ Public Class SelectPaymentDialog
 
         '罫線描画（１）
         y1 = 0 : y2 = PictureBox1.Height
-        For Start = 1 To Cols - 1
-            x1 = ColWidth * Start : x2 = x1
+        For k = 1 To Cols - 1
+            x1 = ColWidth * k : x2 = x1
             g1.DrawLine(Pens.Black, x1, y1, x2, y2)
         Next
 
         '罫線描画（２）
         x1 = 0 : x2 = PictureBox1.Width
-        For Start = 1 To Rows
-            y1 = RowHeight * Start : y2 = y1
+        For k = 1 To Rows
+            y1 = RowHeight * k : y2 = y1
             g1.DrawLine(Pens.Black, x1, y1, x2, y2)
         Next
 
-        Number = 0 : Start = 0
+        j = 0 : k = 0
 
         Select Case Tabs(0)
             Case "code"
-                For Last = 0 To CodeCounts
-                    D = CripString(tCode(Last).Name, 12)
-                    ColPosition = ColWidth * Number + PixelCount(myFontSize, 0.5)
+                For i = 0 To CodeCounts
+                    D = CripString(tCode(i).Name, 12)
+                    ColPosition = ColWidth * j + PixelCount(myFontSize, 0.5)
                     ' Text starts half a character in from the column line and a quarter row below
                     ' the row line.
-                    RowPosition = RowHeight * (Start + 0.25)
+                    RowPosition = RowHeight * (k + 0.25)
                     g1.DrawString(D, myFont, Brushes.Black, ColPosition, RowPosition)
-                    Number = Number + 1
-                    If Number = Cols Then Number = 0 : Start = Start + 1
+                    j = j + 1
+                    If j = Cols Then j = 0 : k = k + 1
                 Next
             Case "bank"
-                For Last = 0 To BankCounts
-                    D = CripString(tBank(Last).Name, 12)
-                    ColPosition = ColWidth * Number + PixelCount(myFontSize, 0.5)
-                    RowPosition = RowHeight * (Start + 0.25)
+                For i = 0 To BankCounts
+                    D = CripString(tBank(i).Name, 12)
+                    ColPosition = ColWidth * j + PixelCount(myFontSize, 0.5)
+                    RowPosition = RowHeight * (k + 0.25)
                     g1.DrawString(D, myFont, Brushes.Black, ColPosition, RowPosition)
-                    Number = Number + 1
-                    If Number = Cols Then Number = 0 : Start = Start + 1
+                    j = j + 1
+                    If j = Cols Then j = 0 : k = k + 1
                 Next
             Case "card"
-                For Last = 0 To CardCounts
-                    D = CripString(tCard(Last).Name, 12)
-                    ColPosition = ColWidth * Number + PixelCount(myFontSize, 0.5)
-                    RowPosition = RowHeight * (Start + 0.25)
+                For i = 0 To CardCounts
+                    D = CripString(tCard(i).Name, 12)
+                    ColPosition = ColWidth * j + PixelCount(myFontSize, 0.5)
+                    RowPosition = RowHeight * (k + 0.25)
                     g1.DrawString(D, myFont, Brushes.Black, ColPosition, RowPosition)
-                    Number = Number + 1
-                    If Number = Cols Then Number = 0 : Start = Start + 1
+                    j = j + 1
+                    If j = Cols Then j = 0 : k = k + 1
                 Next
         End Select
 
@@ -179,47 +179,47 @@ Public Class SelectPaymentDialog
         g2.Clear(Color.White)
         '罫線描画（１）
         y1 = 0 : y2 = PictureBox1.Height
-        For Start = 1 To Cols - 1
-            x1 = ColWidth * Start : x2 = x1
+        For k = 1 To Cols - 1
+            x1 = ColWidth * k : x2 = x1
             g2.DrawLine(Pens.Black, x1, y1, x2, y2)
         Next
 
         '罫線描画（２）
         x1 = 0 : x2 = PictureBox1.Width
-        For Start = 1 To Rows - 1
-            y1 = RowHeight * Start : y2 = y1
+        For k = 1 To Rows - 1
+            y1 = RowHeight * k : y2 = y1
             g2.DrawLine(Pens.Black, x1, y1, x2, y2)
         Next
 
-        Number = 0 : Start = 0
+        j = 0 : k = 0
 
         Select Case Tabs(1)
             Case "code"
-                For Last = 0 To CodeCounts
-                    D = CripString(tCode(Last).Name, 12)
-                    ColPosition = ColWidth * Number + PixelCount(myFontSize, 0.5)
-                    RowPosition = RowHeight * (Start + 0.25)
+                For i = 0 To CodeCounts
+                    D = CripString(tCode(i).Name, 12)
+                    ColPosition = ColWidth * j + PixelCount(myFontSize, 0.5)
+                    RowPosition = RowHeight * (k + 0.25)
                     g2.DrawString(D, myFont, Brushes.Black, ColPosition, RowPosition)
-                    Number = Number + 1
-                    If Number = Cols Then Number = 0 : Start = Start + 1
+                    j = j + 1
+                    If j = Cols Then j = 0 : k = k + 1
                 Next
             Case "bank"
-                For Last = 0 To BankCounts
-                    D = CripString(tBank(Last).Name, 12)
-                    ColPosition = ColWidth * Number + PixelCount(myFontSize, 0.5)
-                    RowPosition = RowHeight * (Start + 0.25)
+                For i = 0 To BankCounts
+                    D = CripString(tBank(i).Name, 12)
+                    ColPosition = ColWidth * j + PixelCount(myFontSize, 0.5)
+                    RowPosition = RowHeight * (k + 0.25)
                     g2.DrawString(D, myFont, Brushes.Black, ColPosition, RowPosition)
-                    Number = Number + 1
-                    If Number = Cols Then Number = 0 : Start = Start + 1
+                    j = j + 1
+                    If j = Cols Then j = 0 : k = k + 1
                 Next
             Case "card"
-                For Last = 0 To CardCounts
-                    D = CripString(tCard(Last).Name, 12)
-                    ColPosition = ColWidth * Number + PixelCount(myFontSize, 0.5)
-                    RowPosition = RowHeight * (Start + 0.25)
+                For i = 0 To CardCounts
+                    D = CripString(tCard(i).Name, 12)
+                    ColPosition = ColWidth * j + PixelCount(myFontSize, 0.5)
+                    RowPosition = RowHeight * (k + 0.25)
                     g2.DrawString(D, myFont, Brushes.Black, ColPosition, RowPosition)
-                    Number = Number + 1
-                    If Number = Cols Then Number = 0 : Start = Start + 1
+                    j = j + 1
+                    If j = Cols Then j = 0 : k = k + 1
                 Next
         End Select
         g1.Dispose() : g2.Dispose()
