@@ -3,7 +3,7 @@ Module CommonModule
     ''' Both values are read once, when the module is first used. A mouse change after that is not
     ''' seen.
     ''' </summary>
-    Public Mousee As Boolean = My.Computer.Mouse.WheelExists
+    Public MouseWheelExists As Boolean = My.Computer.Mouse.WheelExists
     Public Wheel As Integer = My.Computer.Mouse.WheelScrollLines
 
     'DLL to access the inifile
