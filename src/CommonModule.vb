@@ -280,7 +280,7 @@ Module CommonModule
     Public DispLines As Integer
     Public DispIndex() As Integer
     Public SelectedData As Integer
-    Public ScrollBottonHeight As Integer
+    Public ScrollBottomHeight As Integer
 
     'From settle sheet
     Public IncomeData() As AssetType

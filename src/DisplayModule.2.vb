@@ -60,8 +60,8 @@ Partial Module DisplayModule
             If AccountTopPos > AccountTop Then
                 AccountTopPos = AccountTop
             End If
-            ScrollBottonHeight = 7
-            ' Maximum is the top index plus a page plus the same 7 set in ScrollBottonHeight; keep
+            ScrollBottomHeight = 7
+            ' Maximum is the top index plus a page plus the same 7 set in ScrollBottomHeight; keep
             ' the two in step. For example, top 11 and 20 lines give a Maximum of 38.
             FormMain.VScrollBar1.Maximum = AccountTop + LinesInPage + 7
             FormMain.VScrollBar1.Minimum = 0
@@ -240,7 +240,7 @@ Partial Module DisplayModule
         End If
         If DispLines >= LinesInPage Then 'スクロールバーを初期化する
             If BankTopPos > BankTop Then BankTopPos = BankTop
-            ScrollBottonHeight = 7
+            ScrollBottomHeight = 7
             FormMain.VScrollBar1.Maximum = BankTop + LinesInPage + 7
             FormMain.VScrollBar1.Minimum = 0
             FormMain.VScrollBar1.Value = BankTopPos
@@ -384,7 +384,7 @@ Partial Module DisplayModule
         End If
         If DispLines >= LinesInPage Then 'スクロールバーを初期化する
             If CardTopPos > CardTop Then CardTopPos = CardTop
-            ScrollBottonHeight = 7
+            ScrollBottomHeight = 7
             FormMain.VScrollBar1.Maximum = CardTop + LinesInPage + 7
             FormMain.VScrollBar1.Minimum = 0
             FormMain.VScrollBar1.Value = CardTopPos

@@ -80,8 +80,8 @@ Partial Module DisplayModule
             ' Keep the remembered position within the new range when the row count has shrunk.
             ' Value must lie between Minimum and Maximum or the scroll bar throws.
             If CashTopPos > CashTop Then CashTopPos = CashTop
-            ScrollBottonHeight = 7
-            ' The 7 added here matches ScrollBottonHeight. Minimum is -1 so the bar can scroll
+            ScrollBottomHeight = 7
+            ' The 7 added here matches ScrollBottomHeight. Minimum is -1 so the bar can scroll
             ' back to the carried-forward row.
             FormMain.VScrollBar1.Maximum = CashTop + LinesInPage + 7
             FormMain.VScrollBar1.Minimum = -1
@@ -271,7 +271,7 @@ Partial Module DisplayModule
 
         If DataCounts >= LinesInPage Then
             If DataTopPos > DataTop Then DataTopPos = DataTop
-            ScrollBottonHeight = 7
+            ScrollBottomHeight = 7
             FormMain.VScrollBar1.Maximum = DataTop + LinesInPage + 7
             ' Unlike the cash ledger, there is no -1 position above the first row.
             FormMain.VScrollBar1.Minimum = 0
@@ -427,7 +427,7 @@ Partial Module DisplayModule
 
         If IncomeCounts + 2 > LinesInPage Then
             If SettleInTopPos > SettleInTop Then SettleInTopPos = SettleInTop
-            ScrollBottonHeight = 7
+            ScrollBottomHeight = 7
             ' With the numbers above, Maximum = 25 - 20 + 10 = 15, which is SettleInTop + 8.
             FormMain.VScrollBar1.Maximum = IncomeCounts - LinesInPage + 10
             FormMain.VScrollBar1.Minimum = 0
@@ -447,7 +447,7 @@ Partial Module DisplayModule
             End If
         End If
         If PaymentCounts + 2 > LinesInPage Then
-            ScrollBottonHeight = 7
+            ScrollBottomHeight = 7
             FormMain.VScrollBar2.Maximum = PaymentCounts - LinesInPage + 10
             FormMain.VScrollBar2.Minimum = 0
             FormMain.VScrollBar2.Value = SettlePayTopPos
@@ -579,7 +579,7 @@ Partial Module DisplayModule
 
         If BankCounts + 2 > LinesInPage Then
             If AssetTopPos > AssetTop Then AssetTopPos = AssetTop
-            ScrollBottonHeight = 7
+            ScrollBottomHeight = 7
             FormMain.VScrollBar1.Maximum = BankCounts - LinesInPage + 10
             FormMain.VScrollBar1.Minimum = 0
             FormMain.VScrollBar1.Value = AssetTopPos
@@ -598,7 +598,7 @@ Partial Module DisplayModule
             End If
         End If
         If CardCounts + 2 > LinesInPage Then
-            ScrollBottonHeight = 7
+            ScrollBottomHeight = 7
             FormMain.VScrollBar2.Maximum = CardCounts - LinesInPage + 10
             FormMain.VScrollBar2.Value = DebtTopPos
             FormMain.VScrollBar2.Visible = True

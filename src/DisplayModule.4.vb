@@ -122,7 +122,7 @@ Partial Module DisplayModule
                 If TotalSettleTopPos > TotalSettleTop Then
                     TotalSettleTopPos = TotalSettleTop
                 End If
-                ScrollBottonHeight = 7
+                ScrollBottomHeight = 7
                 FormMain.VScrollBar1.Maximum = (TotalSettleLines - LinesInPage) + 9
                 FormMain.VScrollBar1.Minimum = 0
                 FormMain.VScrollBar1.Value = TotalSettleTopPos
@@ -351,7 +351,7 @@ Partial Module DisplayModule
                 If TotalAssetsTopPos > TotalAssetsTop Then
                     TotalAssetsTopPos = TotalAssetsTop
                 End If
-                ScrollBottonHeight = 7
+                ScrollBottomHeight = 7
                 FormMain.VScrollBar1.Maximum = (TotalAssetsLines - LinesInPage) + 9
                 FormMain.VScrollBar1.Minimum = 0
                 FormMain.VScrollBar1.Value = TotalAssetsTopPos
@@ -598,7 +598,7 @@ Partial Module DisplayModule
                 If TotalBudgetTopPos > TotalBudgetTop Then
                     TotalBudgetTopPos = TotalBudgetTop
                 End If
-                ScrollBottonHeight = 7
+                ScrollBottomHeight = 7
                 FormMain.VScrollBar1.Maximum = (TotalBudgetLines - LinesInPage) + 9
                 FormMain.VScrollBar1.Minimum = 0
                 FormMain.VScrollBar1.Value = TotalBudgetTopPos

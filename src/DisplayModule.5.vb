@@ -157,8 +157,8 @@ Partial Module DisplayModule
             End If
             If TotalBudgetLines > LinesInPage Then
                 If TotalBudgetTopPos > TotalBudgetTop Then TotalBudgetTopPos = TotalBudgetTop
-                ScrollBottonHeight = 7
-                FormMain.VScrollBar1.Maximum = TotalBudgetLines - LinesInPage + ScrollBottonHeight + 2
+                ScrollBottomHeight = 7
+                FormMain.VScrollBar1.Maximum = TotalBudgetLines - LinesInPage + ScrollBottomHeight + 2
                 FormMain.VScrollBar1.Minimum = 0
                 FormMain.VScrollBar1.Value = TotalBudgetTopPos
                 FormMain.VScrollBar1.Visible = True

@@ -876,10 +876,10 @@ Partial Public Class FormMain
                 n = VScrollBar1.Minimum
             End If
             If n >= VScrollBar1.Minimum Then
-                ' The value is held a further ScrollBottonHeight + 2 below Maximum. With Maximum
-                ' 100 and ScrollBottonHeight 20, the wheel stops at 78.
-                If n > VScrollBar1.Maximum - ScrollBottonHeight - 2 Then
-                    n = VScrollBar1.Maximum - ScrollBottonHeight - 2
+                ' The value is held a further ScrollBottomHeight + 2 below Maximum. With Maximum
+                ' 100 and ScrollBottomHeight 20, the wheel stops at 78.
+                If n > VScrollBar1.Maximum - ScrollBottomHeight - 2 Then
+                    n = VScrollBar1.Maximum - ScrollBottomHeight - 2
                 End If
                 ' Setting Value from code does not raise the Scroll event, so the table is
                 ' scrolled by the explicit call on the next line. Without it, the bar and the
@@ -984,8 +984,8 @@ Partial Public Class FormMain
                 n = VScrollBar2.Minimum
             End If
             If n >= VScrollBar2.Minimum Then
-                If n > VScrollBar2.Maximum - ScrollBottonHeight - 2 Then
-                    n = VScrollBar2.Maximum - ScrollBottonHeight - 2
+                If n > VScrollBar2.Maximum - ScrollBottomHeight - 2 Then
+                    n = VScrollBar2.Maximum - ScrollBottomHeight - 2
                 End If
                 VScrollBar2.Value = n           ' ScrollTable（引数を整数nとする）を呼び出す
                 ScrollTable2(n)
