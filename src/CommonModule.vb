@@ -449,7 +449,7 @@ Module CommonModule
     Public TableDebt As String = "負債の部"
     Public TotalBudgets As String = "年間予算表"
     Public TotalDiffer As String = "年間予実表"
-    Public DocumetType As String
+    Public DocumentType As String
 
     Public DocumentDisplay As String = "Display"
     Public DocumentCodeTable As String = "CodeTable"

@@ -662,7 +662,7 @@ Partial Public Class FormMain
                         PrintPages = Int(PrintCounts / (PrintLines - 1))
                         If PrintCounts Mod (PrintLines - 1) > 0 Then PrintPages += 1
                         TableName = "家計簿データ"
-                        DocumetType = DocumentDataTable
+                        DocumentType = DocumentDataTable
                         ' Page and item counters are reset before every Print call, so each print
                         ' run starts from the first entry.
                         PageNumber = 1

@@ -381,7 +381,7 @@ ReCoo4:
                 End Select
                 ' Print() raises the page events before it returns, so the page number and data
                 ' index must be set first.
-                DocumetType = DocumentDisplay
+                DocumentType = DocumentDisplay
                 PageNumber = 1
                 PrintDataNo = 0
                 ' The document name is what appears in the printer queue for this job.

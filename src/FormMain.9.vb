@@ -66,7 +66,7 @@ Partial Public Class FormMain
 
             Next
 
-            DocumetType = Type
+            DocumentType = Type
             ' PrintPage keeps its place in these fields from one page to the next, so they are
             ' reset before Print raises the first page.
             ItemsCount = 0
@@ -87,7 +87,7 @@ Partial Public Class FormMain
         e.Graphics.ResetTransform()
         e.Graphics.ScaleTransform(0.72F, 0.72F)
 
-        If DocumetType = DocumentDisplay Then       '月毎データの印刷
+        If DocumentType = DocumentDisplay Then       '月毎データの印刷
             '初期化ルーチン
             PrintRow = 0            '印刷中の行番号
 
@@ -107,7 +107,7 @@ Partial Public Class FormMain
             End If
 
 
-        ElseIf DocumetType = DocumentCodeTable Then 'コード表の印刷処理
+        ElseIf DocumentType = DocumentCodeTable Then 'コード表の印刷処理
             DataCount = PrintCodePage(DataCount, CodeCounts, sender, e)
             If ItemsCount < CodeCounts Then
                 ' A DataCount of zero or more means the table at ItemsCount goes on, or starts
@@ -136,7 +136,7 @@ Partial Public Class FormMain
                 e.HasMorePages = False
             End If
 
-        ElseIf DocumetType = DocumentBankTable Then '金融機関コード表の印刷処理
+        ElseIf DocumentType = DocumentBankTable Then '金融機関コード表の印刷処理
             DataCount = PrintBankPage(DataCount, BankCounts, sender, e)
             If ItemsCount < BankCounts Then
                 If DataCount >= 0 Then
@@ -160,7 +160,7 @@ Partial Public Class FormMain
                 e.HasMorePages = False
             End If
 
-        ElseIf DocumetType = DocumentCardTable Then  'カードコード表の印刷処理
+        ElseIf DocumentType = DocumentCardTable Then  'カードコード表の印刷処理
             DataCount = PrintCardPage(DataCount, CardCounts, sender, e)
             If ItemsCount < CardCounts Then
                 If DataCount >= 0 Then
@@ -187,7 +187,7 @@ Partial Public Class FormMain
         Else 'DataのPrint
             ' Any type not listed above is printed as data. The type is set here so that later
             ' pages also take this branch.
-            DocumetType = DocumentDataTable
+            DocumentType = DocumentDataTable
 
             DataCount = PrintDataPage(DataCount, CardCounts, sender, e)
             If DataCount < DataCounts Then
