@@ -375,7 +375,7 @@ Module CommonModule
         Public ID As Integer
         Public Name As String
         Public Type As Integer
-        Public Munth As Long()
+        Public Month As Long()
         Public Total As Long
     End Structure
 

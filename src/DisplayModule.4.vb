@@ -72,9 +72,9 @@ Partial Module DisplayModule
 
         d = 0
         For i = 0 To (MaxCodeCounts + 1)
-            ' Each row's Munth array has to be created before it is filled. Index m holds the
+            ' Each row's Month array has to be created before it is filled. Index m holds the
             ' amount for month m + 1.
-            ReDim YearSettleTotals(i).Munth(11)
+            ReDim YearSettleTotals(i).Month(11)
         Next
 
         d = 0
@@ -137,14 +137,14 @@ Partial Module DisplayModule
             If ReadMonthlyFile(m + 1, DataFileName(m)) Then
                 MakeTables()
                 ' Amounts come from Code(i).Account after MakeTables has run for the month.
-                ' Munth(m) takes the month's amount, while Total adds it into the yearly column.
+                ' Month(m) takes the month's amount, while Total adds it into the yearly column.
                 For i = 0 To (CodeCounts - 1)
                     If Code(i).Group = IncomeGroup Then
                         j = Code(i).Account
                         For d = 0 To (TotalGroupCnt - 1)
                             ' 収入項目のみの金額を集計する
                             If YearSettleTotals(d).ID = Code(i).ID Then
-                                YearSettleTotals(d).Munth(m) = j
+                                YearSettleTotals(d).Month(m) = j
                                 YearSettleTotals(d).Total += j
                                 Total += j
                             End If
@@ -153,7 +153,7 @@ Partial Module DisplayModule
                 Next
                 ' Row TotalGroupCnt is the income total, and its Total accumulates the twelve
                 ' monthly sums.
-                YearSettleTotals(TotalGroupCnt).Munth(m) = Total
+                YearSettleTotals(TotalGroupCnt).Month(m) = Total
                 YearSettleTotals(TotalGroupCnt).Total += Total
                 Total = 0
 
@@ -163,14 +163,14 @@ Partial Module DisplayModule
                         For d = 0 To (Cnt - 1)
                             ' 支出項目のみの金額を集計する
                             If YearSettleTotals(d).ID = Code(i).ID Then
-                                YearSettleTotals(d).Munth(m) = j
+                                YearSettleTotals(d).Month(m) = j
                                 YearSettleTotals(d).Total += j
                                 Total += j
                             End If
                         Next
                     End If
                 Next
-                YearSettleTotals(Cnt).Munth(m) = Total
+                YearSettleTotals(Cnt).Month(m) = Total
                 YearSettleTotals(Cnt).Total += Total
             Else
                 ' A failed month leaves the table partly filled and the print and CSV controls
@@ -333,7 +333,7 @@ Partial Module DisplayModule
         DivLine2 = CountB + CountC + 1
 
         For i = 0 To (TotalAssetsLines - 1)
-            ReDim YearAssetsTotals(i).Munth(11)
+            ReDim YearAssetsTotals(i).Month(11)
         Next
 
         ' Same scroll rule as the settlement table: with 30 rows and 20 per page, the last top row
@@ -370,25 +370,25 @@ Partial Module DisplayModule
                     Total1 = Bank(i).CurrentAccount
                     For j = 0 To (CountB - 1)
                         If YearAssetsTotals(j).ID = Bank(i).ID Then
-                            YearAssetsTotals(j).Munth(Month) = Total1
+                            YearAssetsTotals(j).Month(Month) = Total1
                             Total = Total + Total1
                         End If
                     Next
                 Next
                 ' Row CountB is the asset total for the month.
-                YearAssetsTotals(CountB).Munth(Month) = Total
+                YearAssetsTotals(CountB).Month(Month) = Total
                 Total = 0
                 For i = 0 To (CardCounts - 1)
                     Total1 = Card(i).CurrentResidue
                     For j = 0 To (CountC - 1)
                         ' Card rows start after the asset total, hence the offset CountB + 1.
                         If YearAssetsTotals(CountB + 1 + j).ID = Card(i).ID Then
-                            YearAssetsTotals(CountB + 1 + j).Munth(Month) = Total1
+                            YearAssetsTotals(CountB + 1 + j).Month(Month) = Total1
                             Total = Total + Total1
                         End If
                     Next
                 Next
-                YearAssetsTotals(TotalAssetsLines - 1).Munth(Month) = Total
+                YearAssetsTotals(TotalAssetsLines - 1).Month(Month) = Total
             Else
                 MsgBox("月次ファイルが不正です。", MsgBoxStyle.Exclamation) : RestoreBook(True) : Exit Sub
             End If

@@ -177,13 +177,13 @@ Partial Module DisplayModule
                 If YearSettleTotals(i).Name = YearBudgetTotals(j).Name Then
                     total = 0
                     For k = 0 To 11
-                        YearSettleTotals(i).Munth(k) = YearSettleTotals(i).Munth(k) - YearBudgetTotals(j).Budget(k)
+                        YearSettleTotals(i).Month(k) = YearSettleTotals(i).Month(k) - YearBudgetTotals(j).Budget(k)
                         ' Expense differences are negated so a positive figure means a favourable
                         ' result in both groups. For example, an expense budget of 50000 against
                         ' 42000 spent gives 42000 - 50000 = -8000, shown as 8000, while income of
                         ' 42000 against a budget of 50000 stays at -8000.
-                        If YearSettleTotals(i).Type = 2 Then YearSettleTotals(i).Munth(k) = -YearSettleTotals(i).Munth(k)
-                        total = total + YearSettleTotals(i).Munth(k)
+                        If YearSettleTotals(i).Type = 2 Then YearSettleTotals(i).Month(k) = -YearSettleTotals(i).Month(k)
+                        total = total + YearSettleTotals(i).Month(k)
                     Next k
                     YearSettleTotals(i).Total = total
                     Exit For

@@ -337,7 +337,7 @@ Partial Module DisplayModule
 
         ' Month i goes in column i + 1, because column 0 holds the row name.
         For i = 0 To 11
-            Text = RSet(Format(YearSettleTotals(cd).Munth(i), "#,##0"), CInt(yColSize(i + 1) * 2))
+            Text = RSet(Format(YearSettleTotals(cd).Month(i), "#,##0"), CInt(yColSize(i + 1) * 2))
 
             x = yColPos(i + 1) + 1
             y = LineHeight * Row + 1
@@ -351,7 +351,7 @@ Partial Module DisplayModule
             End If
             x = yColPos(i + 1) + w4p
             y = LineHeight * (Row + 1) - h1p25
-            g.DrawString(Text, DispFont, If(MinusRed And YearSettleTotals(cd).Munth(i) < 0, Brushes.Red, Brushes.Black), x, y)
+            g.DrawString(Text, DispFont, If(MinusRed And YearSettleTotals(cd).Month(i) < 0, Brushes.Red, Brushes.Black), x, y)
         Next
 
         '集計
@@ -412,9 +412,9 @@ Partial Module DisplayModule
         g.DrawString(Text, DispFont, Brushes.Black, x, y)
 
         For i = 0 To 11
-            Text = RSet(Format(YearAssetsTotals(cd).Munth(i), "#,##0"), CInt(ysColSize(i + 1) * 2))
+            Text = RSet(Format(YearAssetsTotals(cd).Month(i), "#,##0"), CInt(ysColSize(i + 1) * 2))
             ' The colour is picked per month, so a row can mix black and red cells.
-            If YearAssetsTotals(cd).Munth(i) >= 0 Then
+            If YearAssetsTotals(cd).Month(i) >= 0 Then
                 c = Color.Black
             Else
                 c = Color.Red

@@ -781,7 +781,7 @@ Module PrintScreenModule
 
 #Region "収支計算書累計１行の印刷"
     ''' <summary>
-    ''' One yearly row: the name in column 0, Munth(0) to Munth(11) in columns 1 to 12, and the
+    ''' One yearly row: the name in column 0, Month(0) to Month(11) in columns 1 to 12, and the
     ''' total in column 13.
     ''' </summary>
     Private Sub WriteSettleTotalLine(ByVal dNo As Integer, ByVal Row As Integer, ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
@@ -802,7 +802,7 @@ Module PrintScreenModule
         e.Graphics.DrawString(YearSettleTotals(dNo).Name, PrtFont, Brushes.Black, xM, yT)
         ' 月ごとの計上額（月額）の印刷
         For Idx = 0 To 11
-            Str = RSet(Format(YearSettleTotals(dNo).Munth(Idx), "#,##0"), PrintSize(Idx + 1) * 2)
+            Str = RSet(Format(YearSettleTotals(dNo).Month(Idx), "#,##0"), PrintSize(Idx + 1) * 2)
             xM = PrintPos(Idx + 1) - ct
             yT = PrintTop + PrintLineHeight * (Row + 1) - vG
             e.Graphics.DrawString(Str, PrtFont, Brushes.Black, xM, yT)
@@ -841,8 +841,8 @@ Module PrintScreenModule
         e.Graphics.DrawString(YearAssetsTotals(dNo).Name, PrtFont, Brushes.Black, xM, yT)
         ' 月ごとの計上額（月額）の印刷
         For Idx = 0 To 11
-            Str = RSet(Format(YearAssetsTotals(dNo).Munth(Idx), "#,##0"), PrintSize(Idx + 1) * 2)
-            If YearAssetsTotals(dNo).Munth(Idx) >= 0 Then
+            Str = RSet(Format(YearAssetsTotals(dNo).Month(Idx), "#,##0"), PrintSize(Idx + 1) * 2)
+            If YearAssetsTotals(dNo).Month(Idx) >= 0 Then
                 Clr = Color.Black
             Else
                 Clr = Color.Red
@@ -915,8 +915,8 @@ Module PrintScreenModule
         e.Graphics.DrawString(YearSettleTotals(dNo).Name, PrtFont, Brushes.Black, xM, yT)
         ' 月ごとの計上額（月額）の印刷
         For Idx = 0 To 11
-            Str = RSet(Format(YearSettleTotals(dNo).Munth(Idx), "#,##0"), PrintSize(Idx + 1) * 2)
-            If YearSettleTotals(dNo).Munth(Idx) >= 0 Then
+            Str = RSet(Format(YearSettleTotals(dNo).Month(Idx), "#,##0"), PrintSize(Idx + 1) * 2)
+            If YearSettleTotals(dNo).Month(Idx) >= 0 Then
                 Clr = Color.Black
             Else
                 Clr = Color.Red

@@ -184,7 +184,7 @@ Module SaveCSVModule
         For i = 0 To TotalAssetsLines - 1
             Str = YearAssetsTotals(i).Name
             For m = 0 To 11
-                Str = Str & "," & YearAssetsTotals(i).Munth(m)
+                Str = Str & "," & YearAssetsTotals(i).Month(m)
             Next
             cWriter.WriteLine(Str)
         Next
@@ -226,7 +226,7 @@ Module SaveCSVModule
         For i = 0 To TotalSettleLines - 1
             Str = YearSettleTotals(i).Name
             For m = 0 To 11
-                Str = Str & "," & YearSettleTotals(i).Munth(m)
+                Str = Str & "," & YearSettleTotals(i).Month(m)
             Next
             cWriter.WriteLine(Str & "," & YearSettleTotals(i).Total)
         Next

@@ -23,7 +23,7 @@ Public Class DifferTableTests
     Private Function Figures() As String()
         Dim rows As New List(Of String)
         For i As Integer = 0 To TotalBudgetLines - 1
-            rows.Add(YearSettleTotals(i).Name & " " & YearSettleTotals(i).Munth(0) & " " & YearSettleTotals(i).Munth(1) & " " & YearSettleTotals(i).Total)
+            rows.Add(YearSettleTotals(i).Name & " " & YearSettleTotals(i).Month(0) & " " & YearSettleTotals(i).Month(1) & " " & YearSettleTotals(i).Total)
         Next
         Return rows.ToArray()
     End Function

@@ -19,7 +19,7 @@ Public Class YearTableTests
         SetupAssetsTable(-1)
         Dim rows As New List(Of String)
         For i As Integer = 0 To TotalAssetsLines - 1
-            rows.Add(YearAssetsTotals(i).Name & " " & YearAssetsTotals(i).Munth(0) & " " & YearAssetsTotals(i).Munth(1))
+            rows.Add(YearAssetsTotals(i).Name & " " & YearAssetsTotals(i).Month(0) & " " & YearAssetsTotals(i).Month(1))
         Next
         Assert.Equal({"A銀行 100000 0", "B銀行 0 50000", "　資　産　合　計 100000 50000", "　負　債　合　計 0 0"}, rows.ToArray())
     End Sub
@@ -49,7 +49,7 @@ Public Class YearTableTests
         SetupDifferTable(-1)
         rows.Clear()
         For i As Integer = 0 To TotalBudgetLines - 1
-            rows.Add(YearSettleTotals(i).Name & " " & YearSettleTotals(i).Munth(0) & " " & YearSettleTotals(i).Munth(1) & " " & YearSettleTotals(i).Total)
+            rows.Add(YearSettleTotals(i).Name & " " & YearSettleTotals(i).Month(0) & " " & YearSettleTotals(i).Month(1) & " " & YearSettleTotals(i).Total)
         Next
         Assert.Equal({"給与 -20000 0 -20000", "　収　入　合　計 -20000 0 -20000",
                       "食費 8000 0 8000", "光熱費 0 2000 2000", "　支　出　合　計 8000 2000 10000"}, rows.ToArray())
