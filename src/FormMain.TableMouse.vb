@@ -1,5 +1,3 @@
-Imports Microsoft.VisualBasic.PowerPacks
-
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
