@@ -269,9 +269,6 @@ Module CommonModule
     Public CardLines As Integer
     Public CashLines As Integer
     Public MaxTableLines As Integer = 999
-    ''' <summary>
-    ''' Same value as Integer.MaxValue.
-    ''' </summary>
     Public MaxInteger As Integer = Integer.MaxValue
     Public BookTable() As TableType
     Public NoteTable() As TableType
