@@ -11,8 +11,6 @@ Partial Module DisplayModule
         Dim TotalOutCnt As Integer
         Dim i, j, k As Integer
         Dim total, gtotal As Long
-        Dim InNames As New System.Collections.Generic.List(Of String)
-        Dim OutNames As New System.Collections.Generic.List(Of String)
         Dim b1(), b2() As BudgetType
 
         ' DispReady stays False if any month fails to read, since only the last line of this
@@ -22,24 +20,10 @@ Partial Module DisplayModule
         ' makes that call, including both failure exits.
         Call SaveBook()
 
-        TotalInCnt = 0
-        TotalOutCnt = 0
         ' The first pass only collects the names of the year to size the arrays, and the files are
         ' read again below to fill them. A bad file in either pass ends the routine before
         ' YearBudgetTotals is touched.
-        For j = 0 To 11
-            If ReadMonthlyFile(j + 1, DataFileName(j)) = True Then
-                For k = 0 To CodeCounts - 1
-                    If Code(k).Group = IncomeGroup And Not InNames.Contains(Code(k).Name) Then InNames.Add(Code(k).Name)
-                    If Code(k).Group = PaymentGroup And Not OutNames.Contains(Code(k).Name) Then OutNames.Add(Code(k).Name)
-                Next k
-                TotalInCnt = InNames.Count : TotalOutCnt = OutNames.Count
-            Else
-                MsgBox(Format(j + 1, "") & "月ファイルが不正です。", MsgBoxStyle.Exclamation)
-                Call RestoreBook(True)
-                Exit Sub
-            End If
-        Next j
+        If Not CountYearNames(TotalInCnt, TotalOutCnt) Then Exit Sub
         ' Each group gets one slot per name used in any month, plus a last slot at index
         ' TotalInCnt or TotalOutCnt reserved for the monthly total row. If no month has income
         ' codes, TotalInCnt is 0 and the income section is just its total row.

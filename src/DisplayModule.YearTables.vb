@@ -405,6 +405,34 @@ Partial Module DisplayModule
     End Sub
 
     '----------------------------------------
+    ' 年間の科目名を数える
+    '----------------------------------------
+    ''' <summary>
+    ''' Counts the income and expense names used in any month of the year, for the budget and
+    ''' differ tables. One unreadable month shows its message, puts the book back and gives False.
+    ''' </summary>
+    Private Function CountYearNames(ByRef InCnt As Integer, ByRef OutCnt As Integer) As Boolean
+        Dim InNames As New System.Collections.Generic.List(Of String)
+        Dim OutNames As New System.Collections.Generic.List(Of String)
+        Dim i, m As Integer
+
+        For m = 0 To 11
+            If ReadMonthlyFile(m + 1, DataFileName(m)) Then
+                For i = 0 To (CodeCounts - 1)
+                    If Code(i).Group = IncomeGroup And Not InNames.Contains(Code(i).Name) Then InNames.Add(Code(i).Name)
+                    If Code(i).Group = PaymentGroup And Not OutNames.Contains(Code(i).Name) Then OutNames.Add(Code(i).Name)
+                Next
+            Else
+                MsgBox(Format(m + 1, "") & "月ファイルが不正です。", MsgBoxStyle.Exclamation)
+                RestoreBook(True)
+                Return False
+            End If
+        Next
+        InCnt = InNames.Count : OutCnt = OutNames.Count
+        Return True
+    End Function
+
+    '----------------------------------------
     ' IDでソートする
     '----------------------------------------
     Public Sub SortIds(ByRef Names() As String, ByRef IDs() As Integer)
@@ -452,8 +480,6 @@ Partial Module DisplayModule
     Public Sub SetupBudgetTable(ByVal Pos As Integer)
         Dim i, j, m As Integer
         Dim TotalInCnt, TotalOutCnt As Integer
-        Dim InNames As New System.Collections.Generic.List(Of String)
-        Dim OutNames As New System.Collections.Generic.List(Of String)
         Dim Cnt As Integer
         ' Monthly budget sums are kept in Long.
         Dim TotalIn As Long : Dim TotalOut As Long
@@ -467,20 +493,7 @@ Partial Module DisplayModule
 
         ' Counts the income and expense names used in any month of the year. One unreadable month
         ' aborts the table.
-        TotalInCnt = 0 : TotalOutCnt = 0
-        For m = 0 To 11
-            If ReadMonthlyFile(m + 1, DataFileName(m)) Then
-                For i = 0 To (CodeCounts - 1)
-                    If Code(i).Group = IncomeGroup And Not InNames.Contains(Code(i).Name) Then InNames.Add(Code(i).Name)
-                    If Code(i).Group = PaymentGroup And Not OutNames.Contains(Code(i).Name) Then OutNames.Add(Code(i).Name)
-                Next
-                TotalInCnt = InNames.Count : TotalOutCnt = OutNames.Count
-            Else
-                MsgBox(Format(m + 1, "") & "月ファイルが不正です。", MsgBoxStyle.Exclamation)
-                RestoreBook(True)
-                Exit Sub
-            End If
-        Next
+        If Not CountYearNames(TotalInCnt, TotalOutCnt) Then Exit Sub
         ' One extra element at the end of each array holds the total row.
         ReDim InTotal(TotalInCnt)
         ReDim OutTotal(TotalOutCnt)
