@@ -72,8 +72,12 @@ Partial Public Class FormMain
     '**********************************************************************************
     Private Sub DoCarryMonth(ByVal mm As Integer)
         ' The carried values are written to month mm + 1 before the month buttons move to it. On a
-        ' write error or a refused switch, the book saved by the caller is restored.
+        ' write error or a refused switch, the book saved by the caller is restored. MakeTables
+        ' first brings the current balances in line with the carried opening balances; ToMonth is
+        ' mm + 1 so that an entry it deletes is saved to that month.
         CarryToNextMonth()     ' 繰越し処理
+        ToMonth = mm + 1
+        MakeTables()           ' 現在額を繰越し後の初期額から計算し直す
 
         If SaveMonthlyData(mm + 1, DataFileName(mm)) = True Then ' データの保存
             If SetMonthButton(mm + 1) = False Then  ' 月保存後に次の月に移るので月ボタンの設定
